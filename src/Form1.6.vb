@@ -1,0 +1,303 @@
+Option Strict On
+Option Explicit On
+
+Imports System.ComponentModel
+
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    'Datagridview1    kolom aanmaken 
+
+    'eigen locals
+
+    Private Sub ToonMailInfo(ByRef mM As EmailInfo)
+        Dim aXid As String = "hele" + UniekNummer(False)
+        Dim bXid As String = "html" + UniekNummer(False)
+        Dim kopHtml As String = "" : Dim kopStijl As String = ""
+        If mM.HtmlAan Then HtmlUitpluizen(True, mM.HtmlStr, kopStijl, kopHtml, bXid, aXid, mM.HtmlAan, False)
+        Dim bijlagen As List(Of EmailItem) = mM.Attachments
+        Dim bericht As EmailItem = New EmailItem
+        bericht = mM.MessageBody
+        Dim alternatieven As List(Of EmailItem) = mM.AlternateViews
+
+        kopRtf = "<html>" + vbCrLf
+        kopRtf += Space(4) + "<head>" + vbCrLf
+        kopRtf += Space(8) + "<title>PaleMail print</title>" + vbCrLf
+        kopRtf += Space(8) + "<style type=""text/css"">" + vbCrLf
+        kopRtf += Space(12) + "a:link  {" + vbCrLf
+        kopRtf += Space(12) + "text-decoration: underline" + vbCrLf
+        kopRtf += Space(12) + "color: #00ccff  }" + vbCrLf
+        kopRtf += Space(12) + "a:visited  {" + vbCrLf
+        kopRtf += Space(12) + "text-decoration: underline" + vbCrLf
+        kopRtf += Space(12) + "color: #00ccff  }" + vbCrLf
+        kopRtf += Space(12) + "a:hover  {" + vbCrLf
+        kopRtf += Space(12) + "text-decoration: underline;" + vbCrLf
+        kopRtf += Space(12) + "color: #ff1dce  }" + vbCrLf
+        kopRtf += Space(12) + "a:active  {" + vbCrLf
+        kopRtf += Space(12) + "text-decoration: underline;" + vbCrLf
+        kopRtf += Space(12) + "color: #ff1dce  }" + vbCrLf
+        If mM.GrRgl.atMelding = "" Then
+            kopRtf += Space(8) + "</style>" + vbCrLf
+            kopRtf += kopStijl + vbCrLf
+        Else
+            kopRtf += Space(12) + "a.PaleAttachmentLink:link  {" + vbCrLf
+            kopRtf += Space(12) + "text-decoration: underline" + vbCrLf
+            kopRtf += Space(12) + "color: #1d90ff  }" + vbCrLf
+            kopRtf += Space(12) + "a.PaleAttachmentLink:visited  {" + vbCrLf
+            kopRtf += Space(12) + "text-decoration: underline" + vbCrLf
+            kopRtf += Space(12) + "color: #1d90ff  }" + vbCrLf
+            kopRtf += Space(12) + "a.PaleAttachmentLink:hover  {" + vbCrLf
+            kopRtf += Space(12) + "text-decoration: underline;" + vbCrLf
+            kopRtf += Space(12) + "color: #ff8c00  }" + vbCrLf
+            kopRtf += Space(12) + "a.PaleAttachmentLink:active  {" + vbCrLf
+            kopRtf += Space(12) + "text-decoration: underline;" + vbCrLf
+            kopRtf += Space(12) + "color: #ff8c00  }" + vbCrLf
+
+            kopRtf += Space(8) + "</style>" + vbCrLf
+            kopRtf += kopStijl
+            kopRtf += Space(8) + "<script type=""text/javascript"">" + vbCrLf
+            kopRtf += Space(12) + "function tonen()   {" + vbCrLf
+            kopRtf += Space(12) + "  varlAct = "":over""  ;" + vbCrLf
+            kopRtf += Space(12) + "  varid = event.target.id+varlAct  ;" + vbCrLf
+            kopRtf += Space(12) + "}" + vbCrLf
+            kopRtf += Space(12) + "function downen()   {" + vbCrLf
+            kopRtf += Space(12) + "  varlAct = "":down""  ;" + vbCrLf
+            kopRtf += Space(12) + "  varid = event.target.id+varlAct  ;" + vbCrLf
+            kopRtf += Space(12) + "}" + vbCrLf
+            kopRtf += Space(12) + "function uppen()   {" + vbCrLf
+            kopRtf += Space(12) + "  varlAct = "":upup""  ;" + vbCrLf
+            kopRtf += Space(12) + "  varid = event.target.id+varlAct  ;" + vbCrLf
+            kopRtf += Space(12) + "}" + vbCrLf
+            kopRtf += Space(12) + "function ontfocus()   {" + vbCrLf
+            kopRtf += Space(12) + "  varlAct = "":ouut""  ;" + vbCrLf
+            kopRtf += Space(12) + "  varid = document.activeElement.id+varlAct  ;" + vbCrLf
+            kopRtf += Space(16) + "  { document.getElementById(varid).blur();  }" + vbCrLf
+            kopRtf += Space(12) + "}" + vbCrLf
+            kopRtf += Space(8) + "</script>" + vbCrLf
+        End If
+
+        kopRtf += Space(4) + "</head>" + vbCrLf
+        kopRtf += Space(4) + "<body>" + vbCrLf
+        kopRtf += Space(4) + "<section id=""" + aXid + """>"
+        kopRtf += Space(8) + "<div style=""text-align:left; font-family:tahoma; font-size:10pt; font-size-adjust:none; font-stretch:normal; font-color:black"">" + vbCrLf
+
+        If Not BW.CancellationPending Then
+
+            If Len(mM.GrRgl.FromData) <> 0 Then
+                kopRtf += Space(8) + "<b>From: </b>  " + SpecTekensNaarHtml(mM.GrRgl.FromData)
+                NaarAdresBron(mM.GrRgl.FromData)
+                If Len(mM.OrgData) <> 0 Then kopRtf += "<br />(" + SpecTekensNaarHtml(mM.OrgData) + ")"
+                kopRtf += "<br />" + vbCrLf
+            End If
+
+            If Len(mM.GrRgl.DateData) <> 0 Then
+                Dim sent As String
+                sent = "Sent: "
+                If mM.GrRgl.FileNmData.EndsWith("_paleconcept.eml") Then sent = "Concept: "
+                Try
+                    kopRtf += Space(8) + "<b>" + sent + "</b>  " + Format(CDate(mM.GrRgl.DateData), "dddd d MMMM yyyy  H:mm ")
+                Catch ex As Exception
+                End Try
+                If Len(mM.GrRgl.PrioData) <> 0 AndAlso Not LCase(mM.GrRgl.PrioData).Contains("normal") Then
+                    kopRtf += " &nbsp; <font style=""background-color: #ffff00"">" + " (prio " + mM.GrRgl.PrioData + ")</font>"
+                End If
+                If Len(mM.GrRgl.NotifData) <> 0 Then
+                    Dim notifRegels() As String = Split(mM.GrRgl.NotifData, "  -  ")
+                    Dim befTekstSent As String = "notification of receipt"
+                    Dim msgA As String = ""
+                    Dim msg2 As String = ""
+                    Dim bKleurA As String
+                    Dim sentFound As Boolean = False
+                    Dim prepFound As Boolean = False
+                    Dim defaultFound As Boolean = False
+
+                    For i As Integer = notifRegels.Count - 1 To 0 Step -1  'NotifData stonken in een array
+                        msgA = " " + notifRegels(i).Trim + " "
+                        Try
+                            Dim snglChar As String = ""
+                            If Len(msgA) > 4 Then snglChar = msgA.Substring(0, 5)
+                            Select Case snglChar
+                                Case " sent"
+                                    If sentFound Then Continue For
+                                    bKleurA = "#00ff00"
+                                Case " prep"
+                                    If prepFound Then Continue For
+                                    bKleurA = "#cceeff"
+                                Case Else
+                                    If defaultFound Then Continue For
+                                    If notifRegels(i) = "" Then
+                                        msgA = befTekstSent + " (was not requested) "
+                                    Else
+                                        msgA = befTekstSent + " requested " + msgA
+                                    End If
+                                    bKleurA = "#ffff00"
+                            End Select
+                            msg2 += "<font style="" background-color: " + bKleurA + """>" + CType(IIf(i < notifRegels.Length - 1, "&nbsp;", ""), String) + SpecTekensNaarHtml(msgA) + " </font> "
+                        Catch ex As Exception
+                        End Try
+                    Next
+                    kopRtf += "<br />" + msg2
+                End If
+                kopRtf += "<br />" + vbCrLf
+            End If
+
+            If mM.GrRgl.ToData = "" AndAlso mM.CcData = "" Then mM.GrRgl.ToData = "undisclosed recipient(s)"
+
+            If Len(mM.GrRgl.ToData) <> 0 Then
+                kopRtf += Space(8) + "<b>To: </b>  " + SpecTekensNaarHtml(mM.GrRgl.ToData) + "<br />" + vbCrLf
+                NaarAdresBron(mM.GrRgl.ToData)
+            End If
+            If Len(mM.CcData) <> 0 Then
+                kopRtf += Space(8) + "<b>Cc: </b>  " + SpecTekensNaarHtml(mM.CcData) + "<br />" + vbCrLf
+                NaarAdresBron(mM.CcData)
+            End If
+            If Len(mM.GrRgl.SubjectData) <> 0 Then kopRtf += Space(8) + "<b>Subject: </b>  " + SpecTekensNaarHtml(mM.GrRgl.SubjectData) + "<br />" + vbCrLf
+            Dim mI As Integer = 0
+            For Each bijlage As EmailItem In bijlagen
+                If bijlage.ContentIsFile Then
+                    mI += 1
+                    If mI = 1 Then kopRtf += Space(24) + "<ul style=""list-style-type:none;color:#ff8c00;padding:6;border:dotted;border-width:1"" >" + vbCrLf
+                    Dim bijlageNaamHtml As String = System.Net.WebUtility.HtmlEncode(bijlage.ContentFileName)
+                    If mM.GrRgl.FileNmData.EndsWith("_paleconcept.eml") Then
+                        kopRtf += Space(28) + "<li> attachment " + CStr(mI) + " : &nbsp; <font color=""#1d90ff"">" + bijlageNaamHtml + " &nbsp; </font>" + vbCrLf + Space(28) + "</li>" + vbCrLf
+                    Else
+                        Dim tst As String = AttachPad(mM.GrRgl) + bijlage.ContentFileName
+                        Dim ziten As String = tst.Replace("C:\", "file C://").Replace("\", "/").Replace(" ", "&20")
+
+                        kopRtf += Space(28) + "<li> attachment " + CStr(mI) + " : &nbsp; <a class=""PaleAttachmentLink""; " +
+                           "id=""AttachmentLink:" + bijlageNaamHtml + """; href=""#"" draggable=""False""; " +
+                           "onMouseOver=""tonen()""; onMouseDown=""downen()""; onMouseUp=""uppen()""; onMouseOut=""ontfocus()""; >" +
+                           bijlageNaamHtml + " &nbsp; " + FileGrootte(bijlage.ContentBytes, False) + "</a>" + vbCrLf + Space(28) + "</li>" + vbCrLf
+                    End If
+                End If
+
+            Next
+            If mI > 0 Then kopRtf += Space(24) + "</ul>" + vbCrLf
+            kopRtf += Space(8) + "<br />" + vbCrLf
+            kopRtf += Space(8) + "</div>" + vbCrLf
+            If Len(kopRtf) > -1 Then
+                rtbTxt += vbCrLf + vbCrLf + vbCrLf
+                rtbTxt += "==================================" & vbCrLf
+                rtbTxt += Chr(9) + Chr(9) + "e-mail data" + vbCrLf
+                rtbTxt += "==================================" + vbCrLf
+                If Not IsNothing(bericht) Then
+                    If bericht.ContentIsFile Then
+                        rtbTxt += "content type: " + Chr(9) + Chr(9) + bericht.ContentType + vbCrLf
+                        If bericht.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + bericht.ContentID + vbCrLf
+                        rtbTxt += "file name: " + Chr(9) + Chr(9) + bericht.ContentFileName + vbCrLf
+                        rtbTxt += "charset: " + Chr(9) + Chr(9) + bericht.ContentCharset + vbCrLf
+                        rtbTxt += "content encoding: " + Chr(9) + bericht.ContentEncoding + vbCrLf
+                        rtbTxt += "content bytes:       " + Chr(9) + bericht.ContentBytes.ToString + vbCrLf
+                        rtbTxt += "... attachment (mI) ..." + vbCrLf
+                    Else
+                        rtbTxt += "content type: " + Chr(9) + Chr(9) + bericht.ContentType + vbCrLf
+                        If bericht.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + bericht.ContentID + vbCrLf
+                        rtbTxt += "charset: " + Chr(9) + Chr(9) + bericht.ContentCharset + vbCrLf
+                        rtbTxt += "content encoding: " + Chr(9) + bericht.ContentEncoding + vbCrLf
+                        rtbTxt += "content bytes:       " + Chr(9) + bericht.ContentBytes.ToString + vbCrLf
+                        rtbTxt += "... basic text ..." + vbCrLf
+                    End If
+                End If
+                rtbTxt += "------------------------------------------------------------" + vbCrLf
+                rtbTxt += "alternative items:  " + CStr(alternatieven.Count) + vbCrLf
+                rtbTxt += "attachments:  " + CStr(bijlagen.Count) + vbCrLf
+                rtbTxt += "------------------------------------------------------------" + vbCrLf
+
+                If BW.CancellationPending Then Exit Sub
+
+                If Not IsNothing(bericht) Then
+                    For Each alternateItem As EmailItem In alternatieven
+                        If alternateItem.ContentIsFile Then
+                            rtbTxt += "content type: " + Chr(9) + Chr(9) + alternateItem.ContentType + vbCrLf
+                            If alternateItem.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + alternateItem.ContentID + vbCrLf
+                            rtbTxt += "file name: " + Chr(9) + Chr(9) + alternateItem.ContentFileName + vbCrLf
+                            rtbTxt += "charset: " + Chr(9) + Chr(9) + alternateItem.ContentCharset + vbCrLf
+                            rtbTxt += "content encoding: " + Chr(9) + alternateItem.ContentEncoding + vbCrLf
+                            rtbTxt += "content bytes:       " + Chr(9) + alternateItem.ContentBytes.ToString + vbCrLf
+                            rtbTxt += "... attachment (aV) ..." + vbCrLf
+                            rtbTxt += "------------------------------------------------------------" + vbCrLf
+                        Else
+                            rtbTxt += "content type: " + Chr(9) + Chr(9) + alternateItem.ContentType + vbCrLf
+                            If alternateItem.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + alternateItem.ContentID + vbCrLf
+                            rtbTxt += "charset: " + Chr(9) + Chr(9) + alternateItem.ContentCharset + vbCrLf
+                            rtbTxt += "content encoding: " + Chr(9) + alternateItem.ContentEncoding + vbCrLf
+                            rtbTxt += "content bytes:       " + Chr(9) + alternateItem.ContentBytes.ToString + vbCrLf
+                            rtbTxt += "... alternative ..." + vbCrLf
+                            rtbTxt += "------------------------------------------------------------" + vbCrLf
+                            If Not IsNothing(alternateItem) AndAlso InStr(alternateItem.ContentType, "html") = 0 Then   'geen html en indien geen body=html:
+                                contentTxt += alternateItem.ContentBody
+                            End If
+                        End If
+
+                    Next
+                    For Each item As EmailItem In bijlagen
+                        rtbTxt += "content type: " + Chr(9) + Chr(9) + item.ContentType + vbCrLf
+                        If item.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + item.ContentID + vbCrLf
+                        rtbTxt += "file name: " + Chr(9) + Chr(9) + item.ContentFileName + vbCrLf
+                        rtbTxt += "charset: " + Chr(9) + Chr(9) + item.ContentCharset + vbCrLf
+                        rtbTxt += "content encoding: " + Chr(9) + item.ContentEncoding + vbCrLf
+                        rtbTxt += "content bytes:       " + Chr(9) + FileGrootte(item.ContentBytes, True) + vbCrLf
+                        rtbTxt += "... attachment ..." + vbCrLf
+                        rtbTxt += "------------------------------------------------------------" + vbCrLf
+
+                    Next
+                    If contentTxt = "" Then contentTxt = bericht.ContentBody
+                End If
+            End If
+
+            If Not BW.CancellationPending Then
+                Dim bXHtml As String = ""
+                If mM.GrRgl.SubjectData.StartsWith("PaleEncrypted message!") Then
+                    bXHtml = Chr(9) + "</style></head><body><p><font color=""#a31515""" +
+                             "face=""Consolas"" size=""2""><font color=""#a31515""" +
+                             " face=""Consolas"" size=""2""><font color=""#a31515""" +
+                             " face=""Consolas"" size=""2"">This message is encrypted." +
+                             " Reopen it in a new window to decrypt it there...</font></font>" +
+                             "</font></p></section></section></body></html>"
+                End If
+                If Not mM.HtmlAan Then
+                    mM.HtmlStrMetKop = TekstNaarHtml(SpecTekensNaarHtml(contentTxt), "Microsoft sans serif", 10.0F, "00000")
+                    If bXHtml <> "" Then mM.HtmlStrMetKop = bXHtml
+                    mM.HtmlStrMetKop = kopRtf + vbCrLf + "<section id=""" + bXid + """>" + mM.HtmlStrMetKop + "</section></section>" + vbCrLf
+                    mM.HtmlAan = True
+                Else
+                    If bXHtml <> "" Then mM.HtmlStr = bXHtml
+
+                    mM.HtmlStrMetKop = kopRtf + vbCrLf + kopHtml + Space(8) + "</section>" + vbCrLf
+                End If
+                mM.HtmlStrMetKop += Space(4) + "</body>" + vbCrLf
+                mM.HtmlStrMetKop += "</html>" + vbCrLf
+                mM.HtmlStrMetKop = HtmlDecode(mM.HtmlStrMetKop)
+                rtbTxt = contentTxt + vbCrLf + "--------------------------------------------------------------------------------------" + vbCrLf + rtbTxt
+                mM.PlainText = rtbTxt
+                kopRtf = ""
+                rtbTxt = ""
+                alternatieven = Nothing : bijlagen = Nothing : bericht = Nothing
+            End If
+        End If
+
+    End Sub
+
+    Private Sub BE_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BE.DoWork
+        Select Case beNr
+            Case 1
+                beStrUit = PaleCodeer(beStrIN, beSL, beVerhoogCorr)
+            Case 2
+                beStrUit = CodeerVBstringTOstring(beStrIN, beSL)
+        End Select
+    End Sub
+
+    Private Sub BE_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BE.RunWorkerCompleted
+        eOutput = beStrUit
+    End Sub
+
+    Private Sub BD_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BD.DoWork
+        Select Case bdNr
+            Case 1
+                bdStrUit = PaleDecodeer(bdStrIn, bdSL, bdPrmt, bdVerlaagCorr)
+            Case 2
+                bdStrUit = DecodeerVBstringTOstring(bdStrIn, bdSL)
+        End Select
+    End Sub
+
+End Class
