@@ -50,4 +50,35 @@ Partial Public Class Dialog1
     Friend WithEvents GroupBox10 As GroupBox
     Friend WithEvents TextBox16 As TextBox
     Friend WithEvents CheckBox11 As CheckBox
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label23 As Label
+    Friend WithEvents Label24 As Label
+    Friend WithEvents Label26 As Label
+    Friend WithEvents Label27 As Label
+    Friend WithEvents Label28 As Label
+    Friend WithEvents Label29 As Label
+    Friend WithEvents Label30 As Label
+    Friend WithEvents Label32 As Label
+    Friend WithEvents Label33 As Label
+    Friend WithEvents Label34 As Label
+    Friend WithEvents Label35 As Label
+    Friend WithEvents Label36 As Label
+    Friend WithEvents Label37 As Label
+    Friend WithEvents Label38 As Label
+    Friend WithEvents Label39 As Label
+    Friend WithEvents Label40 As Label
+    Friend WithEvents Label41 As Label
+    Friend WithEvents Label42 As Label
+    Friend WithEvents RadioButton10 As RadioButton
+    Friend WithEvents GroupBox9 As GroupBox
+    Friend WithEvents GroupBox12 As GroupBox
+    Friend WithEvents GroupBox14 As GroupBox
+    Friend WithEvents CheckBox14 As CheckBox
+    Friend WithEvents CheckBox15 As CheckBox
+    Friend WithEvents CheckBox20 As CheckBox
+    Friend WithEvents TextBox21 As TextBox
+    Friend WithEvents TabPage4 As TabPage
+    Friend WithEvents PictureBox2 As PictureBox
+    Friend WithEvents HelpWB As WebBrowser
+    Friend WithEvents AboutWB As WebBrowser
 End Class

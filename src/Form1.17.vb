@@ -6,12 +6,6 @@ Partial Public Class Form1
 
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' mailTel counts new incoming messages. A value of -n-1 means the UI thread has handled count
-    ''' n.
-    ''' </summary>
-    Private oIdVar As List(Of String), zwarT As Boolean, reedS As Boolean, bwmailReedsVernieuwd As Boolean, bleekOffline As Boolean,
-        inFO2 As EmailInfo, mailBeziG As Boolean, netGeweest As Int32, binnenGehaald As Int32, isUitgBrt As Boolean, mailTel As Int32, paleMsgId As String
 
 #Region "INCOMING MAIL POP3-HIELP-PROC'S"
 

@@ -29,16 +29,14 @@ Partial Public Class Form1
     Dim bezigeMailIndex As Integer = -1
     Dim binnenGehaald As Integer = -1
     Dim isUitgBrt As Boolean = False
+    ''' <summary>
+    ''' mailTel counts new incoming messages. A value of -n-1 means the UI thread has handled count
+    ''' n.
+    ''' </summary>
     Dim mailTel As Integer = 0
     Dim bestaandConcept As Boolean = False
     Dim paleMsgId As String = ""
     Dim initWBklaar As Boolean = False
-
-    Private Property ToTb As New PlakTb
-    Private Property CcTb As New PlakTb
-    Private Property BccTb As New PlakTb
-    Private Property SubjTb As New PlakTb
-    Private Property EditTb As New PlakTb
 
     ''' <summary>
     ''' Field initializers, including the PlakTb boxes and pin images, run before

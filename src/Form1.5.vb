@@ -22,11 +22,11 @@ Partial Public Class Form1
 #End Region
 
 #Region "Controls"
-    Private WithEvents ToTb As PlakTb
-    Private WithEvents CcTb As PlakTb
-    Private WithEvents BccTb As PlakTb
-    Private WithEvents SubjTb As PlakTb
-    Private WithEvents EditTb As PlakTb
+    Private WithEvents ToTb As New PlakTb
+    Private WithEvents CcTb As New PlakTb
+    Private WithEvents BccTb As New PlakTb
+    Private WithEvents SubjTb As New PlakTb
+    Private WithEvents EditTb As New PlakTb
     Private WithEvents WB As Microsoft.Web.WebView2.WinForms.WebView2
 #End Region
 

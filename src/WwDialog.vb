@@ -6,7 +6,7 @@ Imports System.Drawing.Drawing2D
 ''' Key dialog. The caller sets Tag before showing it; a Tag ending in "decrypt" switches the texts
 ''' to decryption, and on OK the Tag is replaced by the key text.
 ''' </summary>
-Public Class WwDialog
+Partial Public Class WwDialog
     Dim beZig As Boolean = False
     Dim keySrt As String = " "          'tXxxxxx   t0 * t1            (typed dropped pasted text in some way)
     'dXxxxxx   d0  d1  d2  d3  (dropped text in some way)       |          |          |          |         |          |
