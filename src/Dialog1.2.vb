@@ -8,7 +8,7 @@ Partial Public Class Dialog1
     Private Sub Vastleggen()
         If indeX > accUB + 1 Then
             accUB = indeX - 1
-            ReDim accSett(29, accUB)
+            ReDim Preserve accSett(UBound(accSett), accUB)
         End If
         SaveAchtergrond()
         achtergrParams = TextBox15.Text

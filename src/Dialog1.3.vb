@@ -13,6 +13,7 @@ Partial Public Class Dialog1
     Private drawBrush As SolidBrush
     Private drawY As Single
     Private drawFormat As StringFormat
+    Private beziG, nW As Boolean, sslPort As String = "465", achtergrParams As String = ""
 
     Friend WithEvents Button5 As Button
     Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
@@ -546,6 +547,59 @@ Partial Public Class Dialog1
 #End Region
 
 #Region "tabcontrol"
+    Private Sub Dialog1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        inTro = True
+        ' Tag is the 1-based account number the caller chose; without one the first account shows.
+        indeX = If(Tag Is Nothing, 1, CInt(Tag))
+        drawFont = New Font("Arial", 18, FontStyle.Bold)
+        drawBrush = New SolidBrush(Color.White)
+        drawFormat = New StringFormat()
+        drawY = (OvaalBox.Height - drawFont.Height) / 2
+        Tab1Instellen()
+        Tab2Instellen()
+        inTro = False
+    End Sub
+    Private Sub TabControl1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControl1.SelectedIndexChanged
+        ' het getoonde account opnieuw instellen, zolang er niets gewijzigd is
+        If Not inTro AndAlso Not geWijz AndAlso TabControl1.SelectedTab Is TabPage1 Then Tab1Instellen()
+    End Sub
+    Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
+        If geWijz Then Vastleggen()
+        If geWijz2 OrElse geWijz3 Then
+            ' algemene instellingen; Register(2) van het hoofdvenster schrijft ze weg
+            emailDataAlleenMetControl = CheckBox10.Checked
+            leesBevAan = CheckBox11.Checked
+            leesBevTekst = TextBox16.Text
+            leesBevOdwTekst = TextBox21.Text
+            autoOpenNwMail = CheckBox12.Checked
+            comPactDefault = CheckBox13.Checked
+            pinGeluid = Not CheckBox14.Checked
+            mailGeluid = Not CheckBox15.Checked
+            laagNaarHoog = CheckBox20.Checked
+            defaultFontNaam = ComboBox2.Text
+            defaultFontGrootte = ComboBox3.Text
+            ingestGewSmtpServer = ComboBox4.Text
+        End If
+        ' de lijst met gewone smtp-servers, zoals Register(1) van het hoofdvenster ze inleest
+        If geWijz3 Then SaveSetting(Application.ProductName, "SysServers", "SysForm", Join(gewoneSmtpServer.ToArray, Chr(28)))
+        KlaarzettenDefaultSmtp()
+        DialogResult = DialogResult.OK
+        Close()
+    End Sub
+    Private Sub RemoveButton_Click(sender As Object, e As EventArgs) Handles RemoveButton.Click
+        If Not AanpasVraagOK("Remove account « " & accSett(2, indeX - 1) & " » from the settings?") Then Return
+        ' de volgende accounts schuiven een plaats op, de laatste plaats vervalt
+        For i As Integer = indeX To accUB
+            SchrijfAccountWegAsync(i + 1, i)
+        Next
+        SchrijfAccountWegAsync(accUB + 2, accUB + 1)
+        DialogResult = DialogResult.OK
+        Close()
+    End Sub
+    Private Sub Cancel_Button_Click(sender As Object, e As EventArgs) Handles Cancel_Button.Click
+        DialogResult = DialogResult.Cancel
+        Close()
+    End Sub
     ''' <summary>
     ''' TabPage3 and TabPage4 run both Enter handlers, and both hide RemoveButton. OK returns on
     ''' Leave.
@@ -585,16 +639,16 @@ Partial Public Class Dialog1
         GroupBox13.Hide()
     End Sub
     ' remover
-    Private Sub RemoveButton_MouseHover(sender As Object, e As EventArgs)
+    Private Sub RemoveButton_MouseHover(sender As Object, e As EventArgs) Handles RemoveButton.MouseHover
         RemoveButton.ForeColor = Color.Red
     End Sub
-    Private Sub RemoveButton_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub RemoveButton_MouseLeave(sender As Object, e As EventArgs) Handles RemoveButton.MouseLeave
         RemoveButton.ForeColor = Color.Yellow
     End Sub
 #End Region
 #End Region
 
-    Private Sub RadioButton15_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RadioButton15_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton15.CheckedChanged
         ' The IMAP choice is turned back to RadioButton14.
         If RadioButton15.Checked Then RadioButton14.Checked = True
         MsgBox("The IMAP4 protocol is in PaleMail not available. Check if the POP3 protocol " +

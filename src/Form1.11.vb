@@ -577,7 +577,7 @@ klaar:
             End If
         Next
         ' Set once, after the whole walk.
-        If reseT Then TREEsys.Top = TreeTop(TREE)
+        If reseT Then TREEsys.Top = TreeTop(TREE, Nothing)
     End Sub
 
     Private Sub LevelCollapsen(tN As TreeNode)

@@ -275,7 +275,7 @@ Partial Public Class Form1
         If muisOpAttLink = True Then
             attLinkMouseDown = False
             ' When lAct is "upup", nothing is dragged.
-            If lAct <> "upup" AndAlso File.Exists(atchPdNm) Then
+            If lAct <> "upup" AndAlso System.IO.File.Exists(atchPdNm) Then
                 Dim Files(0) As String
                 Files(0) = atchPdNm
                 ' Dragged .eml attachments are remembered in flSe with dragDropBetreft 4. Other

@@ -622,7 +622,7 @@ XXX:
                 If t = voorrangsMailIndex OrElse alleMailVoorrang OrElse accSett(UBound(accSett), t) = "" OrElse _
                         (accSett(23, t) <> "" AndAlso IsNumeric(accSett(23, t)) AndAlso CInt(accSett(23, t)) > 0 AndAlso _
                          IsDate(accSett(UBound(accSett), t)) AndAlso
-                            DateDiff(DateInterval.Minute, accSett(UBound(accSett), t), Now) >= _
+                            DateDiff(DateInterval.Minute, CDate(accSett(UBound(accSett), t)), Now) >= _
                             CInt(accSett(23, t))) Then 'automail per account
                     mailMsg = "" : mailTel = 0
 

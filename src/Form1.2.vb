@@ -37,6 +37,11 @@ Partial Public Class Form1
     Dim bestaandConcept As Boolean = False
     Dim paleMsgId As String = ""
     Dim initWBklaar As Boolean = False
+    ' Per window: Enter moves to the next header box; skin-label countdown; teL is 1 for a maximized
+    ' window (Register) and counts the listed files in the main window's BW.
+    Dim enterTab As Boolean = False
+    Dim slZb As Integer = 0
+    Dim teL As Integer = 0
 
     ''' <summary>
     ''' Field initializers, including the PlakTb boxes and pin images, run before

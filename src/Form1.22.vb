@@ -452,7 +452,7 @@ Partial Public Class Form1
                     ugime.NotifData = "sent notif " & Now.ToString & "  -  " & ugime.NotifData
 
                     inFO1.PaleInfo = ""
-                    PaleInfoVastleggen(inFO1)
+                    PaleInfoVastleggen(inFO1, False)
                     GridPerRegel(inFO1.GrRgl, geopRow.Index)
                     ToonMailInfo(inFO1)
                     HetUiteindelijkeTonenVanDeMail()
@@ -462,7 +462,7 @@ Partial Public Class Form1
                     inFO1.GrRgl.ReadData = "verzonden crypto activatiecode " & Now & "  -  " & inFO1.GrRgl.ReadData
 
                     inFO1.PaleInfo = ""
-                    PaleInfoVastleggen(inFO1)
+                    PaleInfoVastleggen(inFO1, False)
                     GridPerRegel(inFO1.GrRgl, geopRow.Index)
                     ToonMailInfo(inFO1)
                     HetUiteindelijkeTonenVanDeMail()
