@@ -6,7 +6,8 @@
 ''' 2525, both on the Maildir under $VBNETEMAIL_MAIL.
 ''' </summary>
 Public Module TestMail
-    Public Const PopPoort As String = "11110", SmtpPoort As Integer = 2525
+    Public ReadOnly PopPoort As String = If(Environment.GetEnvironmentVariable("VBNETEMAIL_POP"), "11110")
+    Public ReadOnly SmtpPoort As Integer = CInt(If(Environment.GetEnvironmentVariable("VBNETEMAIL_SMTP"), "2525"))
     Public Const Gebruiker As String = "tester", Wachtwoord As String = "geheim"
     Public ReadOnly Maildir As String = Path.Combine(If(Environment.GetEnvironmentVariable("VBNETEMAIL_MAIL"), "/tmp/vbnetemail-mail"), "Maildir")
 

@@ -20,6 +20,6 @@ trap 'bash tests/servers.sh stop' EXIT
 bash tests/servers.sh start || exit 1
 
 # The program keeps its files under "My documents", which is $HOME under Mono: a fresh one per run.
-thuis=/tmp/vbnetemail-home
+thuis=${VBNETEMAIL_HOME:-/tmp/vbnetemail-home}
 rm -rf "$thuis" && mkdir -p "$thuis"
-HOME=$thuis MONO_IOMAP=all xvfb-run -a mono "$runner" tests/bin/Debug/net48/Tests.dll
+HOME=$thuis MONO_IOMAP=all xvfb-run -a mono "$runner" tests/bin/Debug/net48/Tests.exe "$@"

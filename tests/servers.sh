@@ -1,9 +1,10 @@
 #!/usr/bin/env bash
 # bash tests/servers.sh start|stop
-# Test mail servers on 127.0.0.1: SMTP (aiosmtpd, port 2525) stores every message it is sent into
-# $VBNETEMAIL_MAIL/Maildir, and POP3 (dovecot, port 11110) serves that Maildir to user "tester",
+# Test mail servers on 127.0.0.1: SMTP (aiosmtpd, port $VBNETEMAIL_SMTP or 2525) stores every message it is sent into
+# $VBNETEMAIL_MAIL/Maildir, and POP3 (dovecot, port $VBNETEMAIL_POP or 11110) serves that Maildir to user "tester",
 # password "geheim". Starting again first stops what an earlier start left running.
 DIR=${VBNETEMAIL_MAIL:-/tmp/vbnetemail-mail}
+POP=${VBNETEMAIL_POP:-11110} SMTP=${VBNETEMAIL_SMTP:-2525}
 
 poort_open() { (echo > /dev/tcp/127.0.0.1/$1) 2>/dev/null; }
 
@@ -11,8 +12,8 @@ stop() {
     [ -f "$DIR/dovecot.conf" ] && doveadm -c "$DIR/dovecot.conf" stop 2>/dev/null
     [ -f "$DIR/aiosmtpd.pid" ] && kill "$(cat "$DIR/aiosmtpd.pid")" 2>/dev/null
     rm -f "$DIR/aiosmtpd.pid"
-    for i in $(seq 50); do poort_open 11110 || poort_open 2525 || return 0; sleep 0.2; done
-    echo "servers.sh: port 11110 or 2525 is still in use" >&2; return 1
+    for i in $(seq 50); do poort_open $POP || poort_open $SMTP || return 0; sleep 0.2; done
+    echo "servers.sh: port $POP or $SMTP is still in use" >&2; return 1
 }
 
 start() {
@@ -42,7 +43,7 @@ userdb {
 service pop3-login {
   inet_listener pop3 {
     address = 127.0.0.1
-    port = 11110
+    port = $POP
   }
 }
 EOF
@@ -50,9 +51,9 @@ EOF
     chown -R dovecot:dovecot "$DIR/Maildir" && chmod -R 0777 "$DIR/Maildir"
     dovecot -c "$DIR/dovecot.conf" || return 1
     (umask 000; exec /usr/bin/python3 -m aiosmtpd -n -c aiosmtpd.handlers.Mailbox "$DIR/Maildir" \
-        -l 127.0.0.1:2525 > "$DIR/aiosmtpd.log" 2>&1 < /dev/null) &
+        -l 127.0.0.1:$SMTP > "$DIR/aiosmtpd.log" 2>&1 < /dev/null) &
     echo $! > "$DIR/aiosmtpd.pid"
-    for i in $(seq 50); do poort_open 11110 && poort_open 2525 && return 0; sleep 0.2; done
+    for i in $(seq 50); do poort_open $POP && poort_open $SMTP && return 0; sleep 0.2; done
     echo "servers.sh: the servers did not start; see $DIR/*.log" >&2; return 1
 }
 

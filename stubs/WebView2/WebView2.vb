@@ -128,18 +128,38 @@ Namespace Microsoft.Web.WebView2.WinForms
 
         ' WinForms' print preview of the box's text, page after page.
         Private Sub AfdrukVoorbeeld()
-            Dim rest = ""
-            Using doc As New Printing.PrintDocument With {.DocumentName = titel}, dlg As New PrintPreviewDialog With {.Document = doc}
-                AddHandler doc.BeginPrint, Sub() rest = vak.Text
-                AddHandler doc.PrintPage,
-                    Sub(s, e)
-                        Dim tekens, regels As Integer
-                        e.Graphics.MeasureString(rest, vak.Font, e.MarginBounds.Size, StringFormat.GenericTypographic, tekens, regels)
-                        e.Graphics.DrawString(rest.Substring(0, tekens), vak.Font, Brushes.Black, e.MarginBounds, StringFormat.GenericTypographic)
-                        rest = rest.Substring(tekens)
-                        e.HasMorePages = tekens > 0 AndAlso rest.Length > 0
-                    End Sub
-                dlg.ShowDialog(FindForm())
+            Dim rest = vak.Text
+            Dim pagina As Printing.PrintPageEventHandler =
+                Sub(s, e)
+                    Dim tekens, regels As Integer
+                    e.Graphics.MeasureString(rest, vak.Font, e.MarginBounds.Size, StringFormat.GenericTypographic, tekens, regels)
+                    e.Graphics.DrawString(rest.Substring(0, tekens), vak.Font, Brushes.Black, e.MarginBounds, StringFormat.GenericTypographic)
+                    rest = rest.Substring(tekens)
+                    e.HasMorePages = tekens > 0 AndAlso rest.Length > 0
+                End Sub
+            Using doc As New Printing.PrintDocument With {.DocumentName = titel}
+                If doc.PrinterSettings.IsValid Then
+                    AddHandler doc.BeginPrint, Sub() rest = vak.Text
+                    AddHandler doc.PrintPage, pagina
+                    Using dlg As New PrintPreviewDialog With {.Document = doc}
+                        dlg.ShowDialog(FindForm())
+                    End Using
+                    Return
+                End If
+            End Using
+            ' No printer installed, so WinForms' preview makes no pages: the same pages, A4 at 100 dpi, in a window.
+            Using vw As New Form With {.Text = "Print preview - " & titel, .AutoScroll = True, .Size = New Size(880, 900)}
+                Dim e As Printing.PrintPageEventArgs
+                Do
+                    Dim bmp As New Bitmap(827, 1169)
+                    Using g = Graphics.FromImage(bmp)
+                        g.Clear(Color.White)
+                        e = New Printing.PrintPageEventArgs(g, New Rectangle(100, 100, 627, 969), New Rectangle(0, 0, 827, 1169), Nothing)
+                        pagina(Me, e)
+                    End Using
+                    vw.Controls.Add(New PictureBox With {.Image = bmp, .Size = bmp.Size, .Top = vw.Controls.Count * 1180})
+                Loop While e.HasMorePages
+                vw.ShowDialog(FindForm())
             End Using
         End Sub
 

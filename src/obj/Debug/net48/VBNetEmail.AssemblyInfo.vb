@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("VBNetEmail"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+06ca704656361063472a8f597a2cfa59b866552f"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+349752e0d08a10104d63dd613b8bb7ea754dd6d9"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("VBNetEmail"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("VBNetEmail"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0"),  _
