@@ -478,12 +478,8 @@ L1:
                 geWijz2 = True
                 Exit Sub
             End If
+            ' accSett(2) keeps the stored name until Vastleggen, which moves the folder from it.
             geWijz = True
-            Try
-                ' A new account has no column yet, so the index error is swallowed.
-                If sender Is TextBox2 Then accSett(2, indeX - 1) = TextBox2.Text
-            Catch ex As Exception
-            End Try
         End If
     End Sub
 

@@ -54,7 +54,8 @@ Partial Public Class Dialog1
         End If
     End Function
     Private Sub AccBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles AccBox.SelectedIndexChanged
-        ' account selecteren
+        ' account selecteren; eventuele veranderingen aan het vorige account eerst opslaan
+        If geWijz AndAlso AccBox.SelectedIndex + 1 <> indeX AndAlso AanpasVraagOK("Save the changes?") Then Vastleggen()
         indeX = AccBox.SelectedIndex + 1
         ' indeX = accUB + 2 marks a new, not yet stored account. Remove is offered only for lower
         ' indices, which are stored accounts.
@@ -323,6 +324,8 @@ Partial Public Class Dialog1
 
     Private Sub ComboBoxen_DrawItem(sender As Object, e As DrawItemEventArgs) Handles ComboBox2.DrawItem,
             ComboBox3.DrawItem, ComboBox4.DrawItem, AccBox.DrawItem
+        ' Without a selection (e.g. a default font that is not installed) the box asks for item -1.
+        If e.Index < 0 Then Return
         Dim cbX As ComboBox = DirectCast(sender, ComboBox)
         Dim itemText As String = cbX.Items(e.Index).ToString()
         Dim itemBrush As New SolidBrush(e.ForeColor)

@@ -239,8 +239,12 @@ Partial Public Class Form1
 
         Try
 
-            ' Concept mails are stored as a directory, so they are removed with DeleteDirectory.
-            If mySubject.EndsWith("_paleconcept.eml") Then
+            ' The waste bin and the dialogs of these calls are the Windows shell's; elsewhere
+            ' MailWeggooien does the same.
+            If Environment.OSVersion.Platform <> PlatformID.Win32NT Then
+                MailWeggooien(myAttFfN, opT, recycL)
+                ' Concept mails are stored as a directory, so they are removed with DeleteDirectory.
+            ElseIf mySubject.EndsWith("_paleconcept.eml") Then
                 ' ThrowException makes a cancel in the shell dialog land in the Catch like any
                 ' failure.
                 My.Computer.FileSystem.DeleteDirectory(myAttFfN, opT, recycL, FileIO.UICancelOption.ThrowException)
@@ -673,8 +677,9 @@ NietalssmailEnOfLeeg:
     End Sub
 
     Private Sub GRID_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GRID.DoubleClick
-        ' The Hand cursor, set in GRID_MouseMove, means the pointer is over a cell.
-        If GRID.Cursor = Cursors.Hand Then
+        ' The Hand cursor, set in GRID_MouseMove, means the pointer is over a cell. Mono's grid puts
+        ' its own cursor back right after that handler, so the hit that chose Hand is asked instead.
+        If grHitInf IsNot Nothing AndAlso grHitInf.Type = DataGridViewHitTestType.Cell Then
             If Not BW.IsBusy Then
                 TweedeFormDocLaden()
             Else

@@ -41,6 +41,8 @@ Partial Public Class Form1
                             Left = (posPlus - overloopVoorPosPlus) * 30
                             Top = Left
                         End If
+                        ' Mono centres a CenterScreen form after Load; Windows keeps the place set here.
+                        StartPosition = FormStartPosition.Manual
                         Width = CInt(registerData.Substring(12, 6))
                         Height = CInt(registerData.Substring(18, 6))
                         If Name <> "SysForm" Then Exit Sub ' De navolgende alleen voor Hoofdform : Name = "SysForm" ----------------------------------

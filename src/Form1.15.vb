@@ -97,8 +97,13 @@ Partial Public Class Form1
     Private Sub DirVanConceptWeghalen(ByVal conceptDirNm As String)
 
         Try
-            ' Sent to the recycle bin. Any error, including a missing folder, is ignored.
-            My.Computer.FileSystem.DeleteDirectory(conceptDirNm, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+            ' Sent to the recycle bin (MailWeggooien where it is not Windows'). Any error,
+            ' including a missing folder, is ignored.
+            If Environment.OSVersion.Platform <> PlatformID.Win32NT Then
+                MailWeggooien(conceptDirNm, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+            Else
+                My.Computer.FileSystem.DeleteDirectory(conceptDirNm, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+            End If
         Catch ex As Exception
         End Try
 

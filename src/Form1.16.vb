@@ -96,7 +96,9 @@ XXX:
                     ' serves To, Cc and Bcc.
                     EditTb.Parent = tb
                     fTb = EditTb
-                    EditTb.Focus()
+                    ' Mono raises tb's LostFocus before EditTb counts as focused; beziG keeps that
+                    ' from parking EditTb again, as Tb_LostFocus does on Windows.
+                    beziG = True : EditTb.Focus() : beziG = False
                 End If
             End If
         End If

@@ -374,8 +374,9 @@ HetVolgende: If mailmsgsecs < 2 Then Threading.Thread.Sleep(wachtTijd) : mailmsg
     End Sub
 
     Private Sub BWmail_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BWmail.RunWorkerCompleted
-        ' Resets the counter and busy flags so the next check starts from zero.
-        bwMailMagVernieuwdWordenNa = DateAdd(DateInterval.Second, 90, Now) : mailTel = 0 : alleMailVoorrang = False : mailBeziG = False
+        ' Resets the counter and busy flags so the next check starts from zero. netGeweest (the
+        ' account the loop just did, which OphalenPop3 sets) is skipped in that loop only.
+        bwMailMagVernieuwdWordenNa = DateAdd(DateInterval.Second, 90, Now) : mailTel = 0 : alleMailVoorrang = False : mailBeziG = False : netGeweest = -1
     End Sub
 
     Private Sub Form1_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown

@@ -122,6 +122,8 @@ Partial Public Class Form1
             Next
             StatusLbl1.Text = "Compose mail..."
 
+            ' Send was switched off above; the mail stays to be completed and sent again.
+            SendButton.Enabled = True
             WachtCursorUit(Me)
             nietGeklaard = False
             Exit Sub
@@ -519,7 +521,7 @@ Partial Public Class Form1
                 Do
                     mailTel = 0
                     If accSett(28, nodeFilter) = "1" Then
-                        HaalBerichtenOpPop3(nodeFilter)
+                        HaalBerichtenOpPop3(nodeFilter, True)
                     ElseIf accSett(28, nodeFilter) = "2" Then
                         ' A "2" is switched to "1" so the next pass polls POP3.
                         accSett(28, nodeFilter) = "1"

@@ -492,6 +492,10 @@ EindeVerversingGrid:
 
         If IsNothing(inFO1) = False AndAlso BW.CancellationPending = False Then
 
+            ' The mail shown is read: PaleInfoVastleggen records it in its file and grid row, and
+            ' VerplaatsNewNaarRead moves it out of "IN new" by this ReadData.
+            If inFO1.GrRgl.ReadData = "" Then inFO1.GrRgl.ReadData = "read " & Now
+
             ' Als fout is verdwenen en er wordt dus geen laanWizard uitgevoerd, dan pallienfo opnieuw vastleggen
             ' indien paleinfo niet in het bestand stond, dan gebeurt er niets.....
             If nwGridList.Contains(inFO1.GrRgl) = False Then

@@ -316,6 +316,10 @@ Partial Public Class Form1
             ' plain .eml files, growing the array by one per directory.
             Dim conceptMappen As String() = Directory.GetDirectories(filePd, "*_paleconcept.eml")
             fileEntries = Directory.GetFiles(filePd, "*.eml", SearchOption.TopDirectoryOnly)
+            ' As Windows (NTFS) gives them: by name, and as filePd & "\" & name, the form in which
+            ' GridData finds them in the grid list.
+            Dim alsWindows = Function(l As String()) l.Select(Function(p) filePd & "\" & Path.GetFileName(p)).OrderBy(Function(p) p, StringComparer.OrdinalIgnoreCase).ToArray
+            fileEntries = alsWindows(fileEntries) : conceptMappen = alsWindows(conceptMappen)
             For Each itEm As String In conceptMappen
                 ReDim Preserve fileEntries(UBound(fileEntries) + 1)
                 fileEntries(UBound(fileEntries)) = itEm

@@ -205,6 +205,8 @@ Partial Public Class Form1
         Dim geelOfActiv As Boolean = geelTonen OrElse actiV
         ' Nothing is drawn during the intro.
         If inTro Then Exit Sub
+        ' Mono fills the node's text box (Node.Bounds) white before this event; Windows leaves the tree's colour.
+        e.Graphics.FillRectangle(bcBr, e.Node.Bounds)
         Dim plusMin As String = ""
         If e.Node.Level > 2 AndAlso Not e.Node.Name.StartsWith("sys") AndAlso e.Node.Nodes.Count > 0 Then
             If e.Node.IsExpanded Then

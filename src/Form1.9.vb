@@ -126,7 +126,9 @@ Partial Public Class Form1
                 If filtr.EndsWith("_paleconcept.eml") Then
                     My.Computer.FileSystem.CopyDirectory(f, nwPdNm, UIOption.AllDialogs, UICancelOption.ThrowException)
                 Else
-                    My.Computer.FileSystem.CopyFile(f, nwPdNm, UIOption.AllDialogs, UICancelOption.ThrowException)
+                    ' FileIO.FileSystem itself: Mono's My.Computer.FileSystem.CopyFile with dialogs
+                    ' copies as a directory and fails on a file.
+                    FileIO.FileSystem.CopyFile(f, nwPdNm, UIOption.AllDialogs, UICancelOption.ThrowException)
                 End If
             Catch ex As Exception
                 Exit Sub
@@ -224,9 +226,9 @@ Partial Public Class Form1
             .RowCount = aantalRows
             Dim i As Integer
             ' adresBron is merged into witteLijst itself, so the white column shows both sources
-            ' sorted together.
+            ' sorted together. A book left unchanged keeps them merged, so they are added once.
             For Each adr As String In adresBron
-                witteLijst.Add(adr)
+                If Not witteLijst.Contains(adr) Then witteLijst.Add(adr)
             Next
             witteLijst.Sort()
             i = 0
@@ -293,10 +295,14 @@ Partial Public Class Form1
                             ' Only the cell text is dragged, and only as a Move. The DragDrop
                             ' handler clears the source cell.
                             dObj = New DataObject(grHitCell.Value.ToString)
+                            ' Mono, unlike Windows, sends the grid a mouse move during the drag,
+                            ' which would make the drop cell the source (grHitCell).
+                            RemoveHandler ADRESgrid.MouseMove, AddressOf ADRESgrid_MouseMove
                             Try
                                 .DoDragDrop(dObj, DragDropEffects.Move)
                             Catch ex As Exception
                             End Try
+                            AddHandler ADRESgrid.MouseMove, AddressOf ADRESgrid_MouseMove
                         End With
                     End If
                 End If
@@ -445,10 +451,10 @@ Partial Public Class Form1
         If Not grHitDroCell.Value Is Nothing AndAlso grHitDroCell.Value.ToString <> "" Then
             ' A drop never overwrites an entry. It walks down the column to the first empty cell.
             ' Rows.Add with a count adds that many rows, so each step past the end doubles the row
-            ' count.
+            ' count. The last row is Rows.Count - 1 (GetLastRow(None) gives -1 under Mono).
             Do While Not grHitDroCell.Value Is Nothing AndAlso grHitDroCell.Value.ToString <> ""
                 rowNr += 1
-                If rowNr > grid.Rows.GetLastRow(DataGridViewElementStates.None) Then
+                If rowNr > grid.Rows.Count - 1 Then
                     grid.Rows.Add(grid.Rows.Count)
                 End If
                 grHitDroCell = grid.Rows(rowNr).Cells(colNr)

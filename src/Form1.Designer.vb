@@ -1513,6 +1513,8 @@ Partial Class Form1
         Me.GRID.DefaultCellStyle = DataGridViewCellStyle2
         Me.GRID.Dock = System.Windows.Forms.DockStyle.Fill
         Me.GRID.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
+        ' Mono's grid edits a cell clicked a second time whatever the EditMode; ReadOnly stops that.
+        Me.GRID.ReadOnly = True
         Me.GRID.EnableHeadersVisualStyles = False
         Me.GRID.Location = New System.Drawing.Point(0, 20)
         Me.GRID.Margin = New System.Windows.Forms.Padding(3, 3, 3, 8)
@@ -1607,6 +1609,8 @@ Partial Class Form1
         Me.dt.HeaderText = "date / time"
         Me.dt.MinimumWidth = 120
         Me.dt.Name = "dt"
+        ' Mono's grid sorts a column by its cells' text unless its ValueType is Date.
+        Me.dt.CellTemplate.ValueType = GetType(Date)
         Me.dt.ToolTipText = "date / time on which message is sent"
         Me.dt.Width = 120
         '

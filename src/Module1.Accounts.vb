@@ -212,17 +212,17 @@ Partial Module Module1
 
 #Region "prullenbak en vensters"
     ''' <summary>
-    ''' The real waste bin, where deleted mails go (SendToRecycleBin): the user's $Recycle.Bin
-    ''' folder on Windows, the freedesktop Trash/files folder elsewhere. Its mails (*.eml files
-    ''' and concept folders) become the count of recycNode and, while the recycler node is open,
-    ''' fileEntries. Returns the folder.
+    ''' The waste bin, where deleted mails go: the user's $Recycle.Bin folder on Windows
+    ''' (SendToRecycleBin), elsewhere the recycler node's own folder, where MailWeggooien puts
+    ''' them. Its mails (*.eml files and concept folders) become the count of recycNode and, while
+    ''' the recycler node is open, fileEntries. Returns the folder.
     ''' </summary>
     Friend Function PrullenbakMails() As String
         Dim pD As String
         If Environment.OSVersion.Platform = PlatformID.Win32NT Then
             pD = IO.Path.GetPathRoot(Environment.SystemDirectory) & "$Recycle.Bin\" & Security.Principal.WindowsIdentity.GetCurrent.User.Value
         Else
-            pD = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Trash", "files")
+            pD = dataPath & "My e-mail\Trash (recycler)"
         End If
         Dim mailS As String() = {}
         Try
@@ -235,12 +235,37 @@ Partial Module Module1
     End Function
 
     ''' <summary>
-    ''' Opens a new Form1 for inFo: a mail window ("MailForm") when vlag and knop are empty,
-    ''' otherwise a compose window "ComposeForm " &amp; knop &amp; vlag ("*": read receipt; see
-    ''' Form1_Loadasync). Returns the number of open windows.
+    ''' Deletes a mail (a .eml file or a concept folder; a "\" at the end of its path is dropped)
+    ''' as My.Computer.FileSystem's DeleteFile and DeleteDirectory do on Windows, whose waste bin
+    ''' and dialogs are the shell's: with SendToRecycleBin it moves into PrullenbakMails under a
+    ''' free name (NaamHoger); with DeletePermanently and AllDialogs it asks first, and No throws
+    ''' as UICancelOption.ThrowException does.
+    ''' </summary>
+    Friend Sub MailWeggooien(paD As String, opT As FileIO.UIOption, recycL As FileIO.RecycleOption)
+        paD = paD.TrimEnd("\"c, "/"c)
+        Dim isMaP As Boolean = IO.Directory.Exists(paD), naaM As String = paD.Substring(paD.LastIndexOfAny({"\"c, "/"c}) + 1)
+        If recycL = FileIO.RecycleOption.SendToRecycleBin Then
+            Dim pD As String = PrullenbakMails() & "\", nBestand As String = "", nLet As String = "", nBasis As String = ""
+            Do While naaM <> "" AndAlso (IO.File.Exists(pD & naaM) OrElse IO.Directory.Exists(pD & naaM))
+                NaamHoger(naaM, nBestand, nLet, nBasis)
+            Loop
+            If isMaP Then IO.Directory.Move(paD, pD & naaM) Else IO.File.Move(paD, pD & naaM)
+        Else
+            If opT = FileIO.UIOption.AllDialogs AndAlso MsgBox("Are you sure you want to permanently delete " & naaM & "?",
+                                                               MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Delete") <> MsgBoxResult.Yes Then Throw New OperationCanceledException
+            If isMaP Then IO.Directory.Delete(paD, True) Else IO.File.Delete(paD)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Opens a new Form1 for inFo: a mail window ("MailForm") when vlag and knop are empty and
+    ''' inFo is no concept, otherwise a compose window "ComposeForm " &amp; knop &amp; vlag ("*": read
+    ''' receipt; a concept without knop is reopened to edit; see Form1_Loadasync). Returns the
+    ''' number of open windows.
     ''' </summary>
     Friend Async Function NieuwVensterAsync(inFo As EmailInfo, vlag As String, knop As String) As Task(Of Integer)
-        Dim nF As New Form1 With {.Name = If(vlag = "" AndAlso knop = "", "MailForm", "ComposeForm " & knop & vlag), .Tag = inFo}
+        Dim concepT As Boolean = inFo IsNot Nothing AndAlso inFo.GrRgl IsNot Nothing AndAlso inFo.GrRgl.FileNmData.EndsWith("_paleconcept.eml")
+        Dim nF As New Form1 With {.Name = If(vlag = "" AndAlso knop = "" AndAlso Not concepT, "MailForm", "ComposeForm " & knop & vlag), .Tag = inFo}
         newForm = nF
         nF.Show()
         ' The awaited part of its Load runs first.

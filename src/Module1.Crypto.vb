@@ -127,8 +127,6 @@ Partial Module Module1
     ''' the payment reference and the request text. vanAdres picks the sending account.
     ''' </summary>
     Friend Sub CryptoPassAanvragen(vanAdres As String)
-        MsgBox("The crypto-functionality of PaleMail is not activated on this computer. A request for the activationcode is prepared; send it to activate it.",
-               vbInformation, "PaleMail  -  crypto-facility")
         newForm = New Form1
         With newForm
             .Name = "ComposeForm NewButton#"

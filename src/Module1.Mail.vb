@@ -8,7 +8,7 @@ Partial Module Module1
     ''' the grid row; otherwise the headers do, and PaleInfo stays "" so PaleInfoVastleggen writes
     ''' it. With alleenKop only the row is wanted: a message with a PaleInfo line is not parsed,
     ''' and no attachment is written. Otherwise attachments and inline images are written to
-    ''' AttachPad. Nothing when the worker is cancelled or the message cannot be read.
+    ''' AttachPad. Nothing when the worker is cancelled or the file cannot be read.
     ''' </summary>
     Friend Function HaalEmailInfo(ByVal bW As ComponentModel.BackgroundWorker, ByVal pdNm As String,
                                   ByVal alleenKop As Boolean, ByVal tekst As String) As EmailInfo
@@ -44,7 +44,8 @@ Partial Module Module1
         Try
             msG = MimeKit.MimeMessage.Load(New IO.MemoryStream(byteS, sTart, byteS.Length - sTart))
         Catch
-            Return Nothing
+            ' An empty or broken file is an empty mail (dated now): GridData gives every file a row.
+            msG = New MimeKit.MimeMessage
         End Try
         If bW IsNot Nothing AndAlso bW.CancellationPending Then Return Nothing
         Dim kopWaarde = Function(nm As String) As String
@@ -511,7 +512,8 @@ Partial Module Module1
     Friend Function AttachPad(ByVal grRgl As GridRegel) As String
         If grRgl Is Nothing OrElse grRgl.FileNmData = "" Then Return ""
         If grRgl.FileNmData.EndsWith("_paleconcept.eml") Then Return grRgl.FilePdData & grRgl.FileNmData & If(grRgl.FilePdData = "", "\", Right(grRgl.FilePdData, 1))
-        Return IO.Path.Combine(Application.CommonAppDataPath, "Attachments", IO.Path.GetFileNameWithoutExtension(grRgl.FileNmData)) & IO.Path.DirectorySeparatorChar
+        ' de tijdelijke bijlagen; het hoofdvenster ruimt "E-mail attachments" op bij het sluiten
+        Return dataPath & "My e-mail\E-mail attachments\" & IO.Path.GetFileNameWithoutExtension(grRgl.FileNmData) & "\"
     End Function
 
 End Module

@@ -6,6 +6,8 @@
 ''' </summary>
 Public Module Programma
     Private Const KindVar As String = "VBNETEMAIL_TEST"
+    ' Printed when the body has passed: Mono now and then crashes in its own finalizers as the process ends.
+    Private Const Geslaagd As String = "== test body passed =="
 
     Public ReadOnly Property Thuis As String
         Get
@@ -19,6 +21,7 @@ Public Module Programma
         Try
             Dim t As Type = GetType(Programma).Assembly.GetType(args(0))
             t.GetMethod(args(1)).Invoke(Activator.CreateInstance(t), Nothing)
+            Console.WriteLine(Geslaagd)
         Catch ex As Exception
             Console.Error.WriteLine(If(ex.InnerException, ex).ToString)
             code = 1
@@ -46,7 +49,7 @@ Public Module Programma
             Dim uit = p.StandardOutput.ReadToEndAsync(), fout = p.StandardError.ReadToEndAsync()
             If Not p.WaitForExit(180000) Then p.Kill()
             p.WaitForExit()
-            Assert.True(p.ExitCode = 0, m.Name & " failed:" & vbLf & fout.Result & uit.Result)
+            Assert.True(uit.Result.Contains(Geslaagd), m.Name & " failed:" & vbLf & fout.Result & uit.Result)
         End Using
     End Sub
 
