@@ -79,7 +79,7 @@ Partial Module Module1
             End If
         Catch
         End Try
-        If prompT Then MsgBox("Wrong key!" & vbCr & vbCr & "PaleMail cannot decrypt the message...", MsgBoxStyle.Critical, "PaleMail  -  decoding")
+        If prompT Then MsgBox("Wrong key!" & vbCr & vbCr & "The message cannot be decrypted...", MsgBoxStyle.Critical, Application.ProductName & "  -  decoding")
         Return ""
     End Function
 

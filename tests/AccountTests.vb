@@ -102,7 +102,7 @@ Public Class AccountTests
                                              d.Cancel_Button.PerformClick()
                                          End Sub)
                   MenuKlik(f, Knoop("My e-mail\E-mail accounts\Prive"), "edit accountproperties")
-                  Assert.Equal("PaleMail  -  accountsettings", vraag())
+                  Assert.EndsWith("-  accountsettings", vraag())
                   Assert.True(nogOpen)
                   Assert.Equal("Club", Opgeslagen(3, 2))
                   ' OK removes it; the next ones move up
@@ -144,6 +144,26 @@ Public Class AccountTests
     End Sub
 
     <Fact>
+    Public Sub SwitchingAccountsAsksToSaveTheChanges()
+        Apart(Sub()
+                  TestAccountZetten(1, "Werk") : TestAccountZetten(2, "Prive")
+                  Dim f As Form1 = StartHoofdvenster()
+                  Dim vraag As Func(Of String) = Nothing
+                  BijVenster(Of Dialog1)(Sub(d)
+                                             d.TextBox3.Text = "Nieuwe naam"
+                                             vraag = BijMsgBox("OK")
+                                             d.AccBox.SelectedIndex = 1
+                                             Wacht(Function() vraag() IsNot Nothing)
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+                  MenuKlik(f, Knoop("My e-mail\E-mail accounts\Werk"), "edit accountproperties")
+                  Assert.NotNull(vraag())
+                  Assert.Equal("Nieuwe naam", Opgeslagen(1, 3))
+                  Assert.Equal("Tester", Opgeslagen(2, 3))
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub MalformedAddressIsRefused()
         Apart(Sub()
                   Dim f As Form1 = StartHoofdvenster()
@@ -156,7 +176,7 @@ Public Class AccountTests
                                              d.Cancel_Button.PerformClick()
                                          End Sub)
                   MenuKlik(f, Knoop("My e-mail\E-mail accounts"), "add an e-mail account")
-                  Assert.Equal("PaleMail  -  accountproperties", melding())
+                  Assert.EndsWith("-  accountproperties", melding())
                   Assert.Equal("", servers)
                   Assert.Equal("", Opgeslagen(1, 0))
               End Sub)

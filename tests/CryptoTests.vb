@@ -19,7 +19,7 @@ Public Class CryptoTests
                   Dim r As Form1 = Venster("CryptoRequest")
                   Assert.True(c.IsDisposed)
                   Assert.Equal("info@mailvendor.example", Tb(r, "_ToTb").Text)
-                  Assert.Equal("request PaleMail cryptofunctionality", Tb(r, "_SubjTb").Text)
+                  Assert.Matches("^request \w+ cryptofunctionality$", Tb(r, "_SubjTb").Text)
                   Assert.Equal("Tester <tester@example.org>", r.FromList.Text)
                   Dim info As EmailInfo = Veld(r, "inFO1")
                   Assert.Equal(PcKenmerk(True), PcKenmerk(True))
@@ -45,12 +45,12 @@ Public Class CryptoTests
     Public Sub ActivationMailWithAWrongCodeIsRefusedAndMarked()
         Apart(Sub()
                   Dim code = Convert.ToBase64String(Enumerable.Repeat(CByte(7), 256).ToArray)
-                  Dim f As Form1 = Hoofdvenster("From: PaleMail <info@mailvendor.example>" & vbCrLf & Kop & "Subject: Crypto Activationcode " & code & vbCrLf & vbCrLf & "Code." & vbCrLf)
+                  Dim f As Form1 = Hoofdvenster("From: Vendor <info@mailvendor.example>" & vbCrLf & Kop & "Subject: Crypto Activationcode " & code & vbCrLf & vbCrLf & "Code." & vbCrLf)
                   Dim boxen = BijMsgBoxen("Yes", "OK")
                   MapOpenen(f)
                   Wacht(Function() boxen.Count = 2)
-                  Assert.StartsWith("PaleMail received a mail with an ActivationCode", boxen(0))
-                  Assert.StartsWith("PaleMail could not activate its crypto-funtionality", boxen(1))
+                  Assert.Contains(" received a mail with an ActivationCode", boxen(0))
+                  Assert.Contains(" could not activate its crypto-funtionality", boxen(1))
                   Even()
                   Assert.StartsWith("WrongActivationCode  -  ", CStr(f.GRID.Rows(0).Cells("read").Value))
                   Assert.Contains("WrongActivationCode", File.ReadAllText(Map("E-mail accounts", "Werk", "IN new", "a.eml")))
@@ -83,7 +83,7 @@ Public Class CryptoTests
                                                                      Clipboard.SetText("geplakt-ñ")
                                                                      Process.Start("xdotool", "key ctrl+v").WaitForExit()
                                                                  End Sub))
-                  Assert.Equal("PaleMail  -  decryption", titel)
+                  Assert.EndsWith("-  decryption", titel)
                   Assert.Equal("gesleept é", Sleutel(f, "1", Sub(d, tb) Slepen(tb, New DataObject(DataFormats.StringFormat, "gesleept é"))))
                   Assert.Equal("inhoud van het bestand", Sleutel(f, "1", Sub(d, tb) Slepen(tb, New DataObject(DataFormats.FileDrop, {bestand}))))
                   Assert.Equal("inhoud van het bestand", Sleutel(f, "1", Sub(d, tb) tb.Text = bestand))
@@ -103,13 +103,13 @@ Public Class CryptoTests
                   Dim inhoud = Convert.ToBase64String(bytes), pass = "sleutel ÿ"
                   Dim blok = f.EncryptAsync(subj & Chr(28) & html.Substring(0, 29), pass, 1, 70).Result & Chr(28) & html.Substring(29) &
                       Chr(29) & f.EncryptAsync("foto.bin" & Chr(27) & "PALEid.1@example.org" & Chr(28) & inhoud.Substring(0, 29), pass, 1, 70).Result & Chr(28) & inhoud.Substring(29)
-                  Dim mail = f.EncryptAsync("PaleMailEncryptedBlok: " & blok, pass, 2, 0).Result
+                  Dim mail = f.EncryptAsync("TestMailEncryptedBlok: " & blok, pass, 2, 0).Result
                   Assert.DoesNotContain("Grüße", mail)
                   ' the body as sent: quoted by the editor's getData (JSON), and broken into lines
                   Dim body = """" & String.Join(vbCrLf, Enumerable.Range(0, (mail.Length + 75) \ 76).Select(Function(i) Mid(mail, i * 76 + 1, 76))) & """"
 
                   Dim open = f.DecryptAsync(body, pass, 2, False, 0).Result
-                  Assert.StartsWith("PaleMailEncryptedBlok: ", open)
+                  Assert.StartsWith("TestMailEncryptedBlok: ", open)
                   Dim blokken = Split(open.Substring(23), ChrW(&H1D))
                   Assert.Equal(2, blokken.Length)
                   Dim deel = Split(blokken(0), ChrW(&H1C), 2)

@@ -106,7 +106,7 @@ Public Class OrderTests
         BijVenster(Of Form)(Sub(v)
                                 v.Controls.OfType(Of TextBox).First.Text = naam
                                 v.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
-                            End Sub, Function(v) v.Text = "PaleMail  -  foldername")
+                            End Sub, Function(v) v.Text.EndsWith("-  foldername"))
     End Sub
 
     <Fact>

@@ -3,7 +3,7 @@
 # xunit tests under Mono and Xvfb. Exits with the test runner's code.
 cd "$(dirname "$0")/.." || exit 1
 nodig=""
-for p in mono-devel xvfb xauth dovecot-pop3d python3-aiosmtpd poppler-utils; do
+for p in mono-devel xvfb xauth dovecot-pop3d python3-aiosmtpd poppler-utils xdotool; do
     dpkg -s "$p" > /dev/null 2>&1 || nodig="$nodig $p"
 done
 if [ -n "$nodig" ]; then
