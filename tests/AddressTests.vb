@@ -18,16 +18,6 @@ Public Class AddressTests
         Return File.ReadAllLines(Map("E-mail addressbook", naam)).Where(Function(r) r <> "").ToArray
     End Function
 
-    ' A click on a node in the tree as the mouse gives it: the move makes it the hovered node, the click opens it.
-    Private Shared Sub KlikMap(ByVal f As Form1, ByVal pad As String)
-        Dim n As TreeNode = Knoop(pad)
-        n.EnsureVisible()
-        Dim x As Integer = n.Bounds.Left + 5, y As Integer = n.Bounds.Top + n.Bounds.Height \ 2
-        Roep(f, "TREE_MouseMove", Veld(f, "_TREE"), New MouseEventArgs(MouseButtons.None, 0, x, y, 0))
-        Roep(f, "TREE_MouseClick", Veld(f, "_TREE"), New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
-        Wacht(Function() Not f.BW.IsBusy)
-        Even()
-    End Sub
 
     Private Shared Function Grid(ByVal f As Form1) As DataGridView
         Return DirectCast(Veld(f, "_ADRESgrid"), DataGridView)

@@ -190,15 +190,6 @@ Public Class ComposeTests
         Return f
     End Function
 
-    ' Clicks the account's folder in the tree as the mouse does.
-    Private Shared Sub KlikMap(ByVal f As Form1, ByVal pad As String)
-        Dim n As TreeNode = Knoop(pad)
-        n.EnsureVisible()
-        Dim p As New Drawing.Point(n.Bounds.Left + 5, n.Bounds.Top + n.Bounds.Height \ 2)
-        Roep(f, "TREE_MouseMove", Veld(f, "_TREE"), New MouseEventArgs(MouseButtons.None, 0, p.X, p.Y, 0))
-        Roep(f, "TREE_MouseClick", Veld(f, "_TREE"), New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0))
-        Wacht(Function() Not f.BW.IsBusy)
-    End Sub
 
     ' The compose window once it stands.
     Private Shared Function Schrijfvenster() As Form1

@@ -194,12 +194,4 @@ Public Class CryptoTests
         Return teksten
     End Function
 
-    ' Clicks a folder in the tree as the mouse does: the move makes it the hovered node, the click opens it.
-    Private Shared Sub KlikMap(ByVal f As Form1, ByVal pad As String)
-        Dim n As TreeNode = Knoop(pad)
-        n.EnsureVisible()
-        Dim p As New Drawing.Point(n.Bounds.Left + 5, n.Bounds.Top + n.Bounds.Height \ 2)
-        Roep(f, "TREE_MouseMove", Veld(f, "_TREE"), New MouseEventArgs(MouseButtons.None, 0, p.X, p.Y, 0))
-        Roep(f, "TREE_MouseClick", Veld(f, "_TREE"), New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0))
-    End Sub
 End Class

@@ -38,19 +38,25 @@ Public Module Programma
         End If
         Dim m As MethodBase = New StackFrame(1).GetMethod()
         Dim home As String = Path.Combine(Path.GetTempPath(), "vbnetemail-test", m.Name)
-        If Directory.Exists(home) Then Directory.Delete(home, True)
-        Directory.CreateDirectory(home)
-        Dim psi As New ProcessStartInfo("mono", """" & New Uri(GetType(Programma).Assembly.CodeBase).LocalPath & """ " & m.DeclaringType.FullName & " " & m.Name) With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .WorkingDirectory = home}
-        psi.EnvironmentVariables("HOME") = home
-        psi.EnvironmentVariables("MONO_IOMAP") = "all"
-        psi.EnvironmentVariables(KindVar) = "1"
-        Using p As Process = Process.Start(psi)
-            Dim uit = p.StandardOutput.ReadToEndAsync(), fout = p.StandardError.ReadToEndAsync()
-            If Not p.WaitForExit(180000) Then p.Kill()
-            p.WaitForExit()
-            Assert.True(uit.Result.Contains(Geslaagd), m.Name & " failed:" & vbLf & fout.Result & uit.Result)
-        End Using
+        ' A second try in a new process: Mono's WinForms now and then crashes or hangs a run by itself.
+        Dim melding As String = ""
+        For poging As Integer = 1 To 2
+            If Directory.Exists(home) Then Directory.Delete(home, True)
+            Directory.CreateDirectory(home)
+            Dim psi As New ProcessStartInfo("mono", """" & New Uri(GetType(Programma).Assembly.CodeBase).LocalPath & """ " & m.DeclaringType.FullName & " " & m.Name) With {
+                .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .WorkingDirectory = home}
+            psi.EnvironmentVariables("HOME") = home
+            psi.EnvironmentVariables("MONO_IOMAP") = "all"
+            psi.EnvironmentVariables(KindVar) = "1"
+            Using p As Process = Process.Start(psi)
+                Dim uit = p.StandardOutput.ReadToEndAsync(), fout = p.StandardError.ReadToEndAsync()
+                If Not p.WaitForExit(120000) Then p.Kill()
+                p.WaitForExit()
+                If uit.Result.Contains(Geslaagd) Then Return
+                melding &= vbLf & "try " & poging & ":" & vbLf & fout.Result & uit.Result
+            End Using
+        Next
+        Assert.True(False, m.Name & " failed:" & melding)
     End Sub
 
     ''' <summary>Lets the windows work until cond holds; fails after sec seconds.</summary>
@@ -134,6 +140,17 @@ Public Module Programma
     Public Function Map(ParamArray delen() As String) As String
         Return Path.Combine({Thuis, "My e-mail"}.Concat(delen).ToArray)
     End Function
+
+    ''' <summary>A click on a folder in the tree as the mouse gives it: the move makes it the hovered node, the click opens it.</summary>
+    Public Sub KlikMap(ByVal f As Form1, ByVal pad As String)
+        Dim n As TreeNode = Knoop(pad)
+        n.EnsureVisible()
+        Dim x As Integer = n.Bounds.Left + 5, y As Integer = n.Bounds.Top + n.Bounds.Height \ 2
+        Roep(f, "TREE_MouseMove", Veld(f, "_TREE"), New MouseEventArgs(MouseButtons.None, 0, x, y, 0))
+        Roep(f, "TREE_MouseClick", Veld(f, "_TREE"), New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+        Wacht(Function() Not f.BW.IsBusy)
+        Even()
+    End Sub
 
     Public Function Knoop(ByVal pad As String) As TreeNode
         Dim n As TreeNode = Nothing

@@ -28,7 +28,8 @@ Namespace Microsoft.Web.WebView2.Core
 
         ''' <summary>Loads the page in a file, given as a path or a file:/// address.</summary>
         Public Sub Navigate(uri As String)
-            venster.Navigeer(uri)
+            ' As the control itself, the page loads after the call has returned.
+            If venster.IsHandleCreated Then venster.BeginInvoke(New MethodInvoker(Sub() venster.Navigeer(uri))) Else venster.Navigeer(uri)
         End Sub
 
         Public Function ExecuteScriptAsync(javaScript As String) As Task(Of String)
