@@ -166,6 +166,15 @@ XXX:
         End If
     End Sub
 
+    Private Sub Tb_DragEnter(sender As Object, e As DragEventArgs) Handles ToTb.DragEnter, CcTb.DragEnter, BccTb.DragEnter
+        ' een adres uit het adresboek (ADRESgrid sleept alleen als Move)
+        e.Effect = If(e.Data.GetDataPresent(DataFormats.Text), DragDropEffects.Move, DragDropEffects.None)
+    End Sub
+
+    Private Sub Tb_DragDrop(sender As Object, e As DragEventArgs) Handles ToTb.DragDrop, CcTb.DragDrop, BccTb.DragDrop
+        AdressenNaarTb(e.Data.GetData(DataFormats.Text).ToString, DirectCast(sender, Control), "")
+    End Sub
+
     Private Sub AdressenVanEditTbNaarTb()
         Dim tmp As String = ""
         ' EditTb gets the value tmp holds after AdressenNaarTb returns.

@@ -150,4 +150,27 @@ Public Class AddressTests
                   Assert.Equal({"example.com", "Spam <spam@bad.example>"}, Lijst("BlackList.lst"))
               End Sub)
     End Sub
+    <Fact>
+    Public Sub AnAddressDroppedOnToOfTheComposeWindowGoesThere()
+        Apart(Sub()
+                  TestAccountZetten(1, "Werk")
+                  Dim f As Form1 = StartHoofdvenster()
+                  KlikMap(f, "My e-mail\E-mail accounts\Werk\IN new")
+                  Wacht(Function() f.NewButton.Visible)
+                  f.NewButton.PerformClick()
+                  Dim c As Form1 = Nothing
+                  Wacht(Function()
+                            c = Application.OpenForms.OfType(Of Form1).FirstOrDefault(Function(x) x.Name.StartsWith("ComposeForm") AndAlso x.Visible)
+                            Return c IsNot Nothing
+                        End Function)
+                  Even()
+                  Dim naar As Control = DirectCast(Veld(c, "_ToTb"), Control)
+                  ' the text ADRESgrid drags, as a Move
+                  Dim sleep As New DragEventArgs(New DataObject("jan@example.org"), 0, 0, 0, DragDropEffects.Move, DragDropEffects.None)
+                  Roep(c, "Tb_DragEnter", naar, sleep)
+                  Assert.Equal(DragDropEffects.Move, sleep.Effect)
+                  Roep(c, "Tb_DragDrop", naar, sleep)
+                  Assert.Equal("jan@example.org;", naar.Text)
+              End Sub)
+    End Sub
 End Class
