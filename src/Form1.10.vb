@@ -500,6 +500,16 @@ NietalssmailEnOfLeeg:
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 trHitInf = Nothing
                 GridContextMaken()
+                ' Mono's grid selects only the right-clicked row after this handler; Windows' keeps
+                ' the selection, so a selection that holds the row is put back once Mono is done.
+                If GRID.Rows(grHitInf.RowIndex).Selected Then
+                    Dim selectie() As DataGridViewRow = GRID.SelectedRows.Cast(Of DataGridViewRow).ToArray
+                    gridAutoSel = True
+                    BeginInvoke(Sub()
+                                    For Each rij As DataGridViewRow In selectie : rij.Selected = True : Next
+                                    gridAutoSel = False
+                                End Sub)
+                End If
             Else
                 dragDropBetreft = 1
                 SelectieKlaarzetten()

@@ -10,6 +10,9 @@ Partial Public Class Form1
     ''' second time.
     ''' </summary>
     Private Sub OpenVanuitGrid(sender As Object, e As System.EventArgs) Handles GRID.SelectionChanged
+        ' Mono's grid raises this while the closing form is disposed; opening then would let
+        ' ResetPbar's DoEvents take the quit messages off the queue, and the program would not end.
+        If Disposing Then Exit Sub
         'toevoegen laatst geklikt om in selectieRange alleen de laatste te kunnen selecteren
         Dim gridTeCheC As DataGridView = GRIDsys
         If gridAutoSel Then GoTo klaar

@@ -65,6 +65,8 @@ Partial Public Class Form1
                                             .ForeColor = Color.DarkSlateGray
                                         End With
                                     End With
+                                    ' Mono's grid does not repaint a cell whose Style changes.
+                                    .InvalidateCell(vorCel)
                                     ' Step past the hit before leaving, so the next Enter does not
                                     ' find the same cell again.
                                     lCel = lCel + 1
@@ -105,6 +107,7 @@ ZoekEinde:
         If vorCelStyle IsNot Nothing Then
             Try
                 vorCel.Style = vorCelStyle
+                vorCel.DataGridView.InvalidateCell(vorCel)
                 vorCelStyle = Nothing
             Catch ex As Exception
             End Try

@@ -38,7 +38,7 @@ Public Class OrderTests
         Even(500)
     End Sub
 
-    ' Right-clicks the tree node pad or the grid row rij, then clicks the menu item tekst.
+    ' Right-clicks the tree node pad or the grid row rij (through the grid's own mouse handling), then clicks the menu item tekst.
     Private Shared Sub Menu(ByVal f As Form1, ByVal tekst As String, Optional ByVal pad As String = Nothing, Optional ByVal rij As Integer = -1)
         If pad IsNot Nothing Then
             Boven(f, pad)
@@ -46,7 +46,7 @@ Public Class OrderTests
         Else
             Dim c As Drawing.Rectangle = f.GRID.GetCellDisplayRectangle(1, rij, False)
             Dim e As New MouseEventArgs(MouseButtons.Right, 1, c.X + 3, c.Y + 3, 0)
-            For Each h As String In {"GRID_MouseMove", "GRID_MouseDown", "GRID_MouseUp"} : Roep(f, h, f.GRID, e) : Next
+            For Each h As String In {"OnMouseMove", "OnMouseDown", "OnMouseUp"} : Roep(f.GRID, h, e) : Next
         End If
         f.ContextMenuStrip1.Show(Cursor.Position)
         Dim item As ToolStripItem = f.ContextMenuStrip1.Items.Cast(Of ToolStripItem).First(Function(i) i.Available AndAlso i.Text = tekst)
