@@ -572,7 +572,8 @@ XXX:
                 BWmailVernieuwen() : netGeweest = bezigeMailIndex
             End If
         Else
-            BWmail.RunWorkerAsync()
+            ' Set here, on the UI thread that reads it above, before the worker starts.
+            mailBeziG = True : BWmail.RunWorkerAsync()
         End If
 
         GC.Collect()
@@ -584,12 +585,12 @@ XXX:
     End Function
 
     Private Sub BWmail_DoWork(sender As Object, e As DoWorkEventArgs) Handles BWmail.DoWork
+        ' The status label belongs to the UI thread, so the worker hands its text there.
         If IsOffline() Then
-            StatusLblExtra.Text = "OFFLINE !" : Exit Sub
-        ElseIf StatusLblExtra.Text = "OFFLINE !" OrElse StatusLblExtra.Text = "" Then
-            StatusLblExtra.Text = "ONLINE ! Checking mail...  "
+            BeginInvoke(Sub() StatusLblExtra.Text = "OFFLINE !") : Exit Sub
+        Else
+            BeginInvoke(Sub() If StatusLblExtra.Text = "OFFLINE !" OrElse StatusLblExtra.Text = "" Then StatusLblExtra.Text = "ONLINE ! Checking mail...  ")
         End If
-        mailBeziG = True
         ' With the marker in laatsteHeader, account netGeweest is processed once first. Setting
         ' voorrangsMailIndex makes MailPerAccount bypass its enabled and interval checks. The
         ' number before the first ChrW(&H1D) goes in as naVirusOp.

@@ -57,8 +57,10 @@ BegOpnieuw:
                     ' by one per empty result, up to two.
                     If alleenJuistVerzBrt AndAlso msg.MailID < MailNaarInlezen.Statistics()(0) - bjjj Then GoTo Over2
                     zwarT = False : reedS = False
-                    If BWmail.CancellationPending Then Exit Sub
-                    Dim tekst As String = ""
+                    ' A cancelled check ends the session, so the deletions and the IDs of what was
+                    ' saved are kept.
+                    If BWmail.CancellationPending Then MailNaarInlezen.Disconnect() : GoTo POPuit
+                    Dim tekst As String = "", idTel As Integer = oIdVar.Count
                     ' Exceptions from retrieval leave tekst empty, so the message is neither saved
                     ' nor counted.
                     laatsteHeader = "" : Try : tekst = OphalenPop3(MailNaarInlezen, msg, TijdelijkeVR, rwPad1, t, naVirusOp, alleenJuistVerzBrt, oIDva) : Catch ex As Exception : End Try : laatsteHeader = ""
@@ -86,9 +88,7 @@ BegOpnieuw:
                                 ' The summary line is written in front of the raw message in the
                                 ' same file.
                                 Dim HoofD As String = PaleInfoString(inFO2) & vbCrLf
-                                Try
-                                    Dim wrMail1 As New StreamWriter(bPad, False, System.Text.Encoding.UTF8) : wrMail1.Write(HoofD & tekst) : wrMail1.Close() : wrMail1.Dispose()
-                                Catch ex As Exception : End Try
+                                Using wrMail1 As New StreamWriter(bPad, False, System.Text.Encoding.UTF8) : wrMail1.Write(HoofD & tekst) : End Using
                                 If alleenJuistVerzBrt Then NodeAanpassenNwMail(t)
                                 ' A row is added only when the open folder is the one just written
                                 ' to.
@@ -106,7 +106,13 @@ BegOpnieuw:
                                 ' binnenGehaald = -1 stops the repeat of the listing below.
                                 If alleenJuistVerzBrt Then binnenGehaald = -1 : If msg.Retrieved Then MailNaarInlezen.Delete(msg)
                                 If alleenJuistVerzBrt Then Exit For
-                            Catch : End Try
+                            Catch ex As Exception
+                                ' Not saved: the message stays on the server, unrecorded and uncounted,
+                                ' for a later check.
+                                mailMsg &= ex.Message & "   " : msg.Retrieved = False : If Not isUitgBrt Then mailTel -= 1
+                                If oIdVar.Count > idTel Then oIdVar.RemoveAt(idTel)
+                                If alleenJuistVerzBrt Then GoTo POPuit
+                            End Try
                             GoTo http4
                         Else
                             If alleenJuistVerzBrt Then
@@ -155,7 +161,9 @@ http5:
                     System.Windows.Forms.Application.DoEvents()
                 End While
             End If
-            ' The ID file is rewritten whole from the list, not appended.
+            ' The ID file is rewritten whole from the list, not appended; a file that is there but
+            ' could not be read is left as it is, since the list lacks its IDs.
+            If oIDva AndAlso My.Computer.FileSystem.FileExists(rwPad1 & "PaleMsgIds.lst") Then GoTo IDfileGelaten
             Try : wrID = New StreamWriter(rwPad1 & "PaleMsgIds.lst", False) : Catch : End Try
 
             ' Distinct removes the duplicates that repeated reads of the file add.
@@ -186,6 +194,7 @@ PppKop:
             Catch : End Try
             SluitWrID()
         End If
+IDfileGelaten:
         wrIDnw.Clear()
         oIdVar.Clear()
 http6:
@@ -289,7 +298,6 @@ http6:
                 ' If the ID file could not be read, already saved mail cannot be recognised, so
                 ' nothing is retrieved.
                 If oIDvarMislukt Then Return ""
-                oIdVar.Add(pMsgId)
             End If
         End If
         If BWmail.CancellationPending Then Return ""
@@ -301,6 +309,8 @@ http6:
         ' In just-sent mode only the message whose header contains paleMsgId is accepted.
         If alleenJuistVerzBrt AndAlso paleMsgId <> "" AndAlso Not laatsteHeaderSB.ToString.Contains(paleMsgId) Then Return ""
         If BWmail.CancellationPending Then Return ""
+        ' Only the message that is retrieved now is recorded; one skipped above is read later.
+        If checkEerder AndAlso pMsgId <> "" Then oIdVar.Add(pMsgId)
 
         Dim bwwr As New System.Text.StringBuilder
         Try

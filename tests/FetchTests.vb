@@ -144,4 +144,76 @@ Public Class FetchTests
                   Assert.Contains("refused", f.StatusLblExtra.Text)
               End Sub)
     End Sub
+
+    ' A mail that cannot be written (its folder takes no new files) is reported and left at the server,
+    ' and the next check, once the folder takes files again, saves it.
+    <Fact>
+    Public Sub AMailThatCannotBeSavedStaysAtTheServerForTheNextCheck()
+        Apart(Sub()
+                  Dim f As Form1 = Starten()
+                  Dim vast = Sub(aan As Boolean) Process.Start("chattr", If(aan, "+i ", "-i ") & """" & Map("E-mail accounts", "Werk", "IN new") & """").WaitForExit()
+                  Sturen("vriend@example.org", "Hoi")
+                  vast(True)
+                  Try
+                      NuOphalen(f)
+                  Finally
+                      vast(False)
+                  End Try
+                  Assert.Contains("no new mail in  « Werk »", f.StatusLblExtra.Text)
+                  Assert.Single(MailFiles())
+                  NuOphalen(f)
+                  Assert.Contains("Subject: Hoi", File.ReadAllText(Assert.Single(Opgehaald())))
+                  Assert.Empty(MailFiles())
+              End Sub)
+    End Sub
+
+    ' A check cancelled while it saves (as a tree rebuild does) ends the session: what was saved is
+    ' deleted at the server and known, so the next check fetches only the rest.
+    <Fact>
+    Public Sub ACancelledCheckKeepsWhatItSavedAndTheNextFetchesTheRest()
+        Apart(Sub()
+                  Dim f As Form1 = Starten()
+                  autoOpenNwMail = True
+                  Sturen("anna@example.org", "Een") : Sturen("bob@example.org", "Twee")
+                  Dim bw = CType(Veld(f, "_BWmail"), ComponentModel.BackgroundWorker)
+                  AddHandler bw.ProgressChanged, Sub(s, e) If e.ProgressPercentage Mod 1000 = 997 Then bw.CancelAsync()
+                  NuOphalen(f)
+                  Assert.Single(Opgehaald())
+                  Assert.Single(MailFiles())
+                  NuOphalen(f)
+                  Assert.Equal(2, Opgehaald().Length)
+                  Assert.Empty(MailFiles())
+              End Sub)
+    End Sub
+
+    ' A mail that arrives just before a sent one is passed over by the check for the sent copy, and
+    ' fetched by the next check.
+    <Fact>
+    Public Sub TheCheckForTheSentCopyLeavesANewMailForTheNextCheck()
+        Apart(Sub()
+                  Dim f As Form1 = Starten()
+                  KlikMap(f, "My e-mail\E-mail accounts\Werk\IN new")
+                  Wacht(Function() f.NewButton.Visible)
+                  ' The new mail reaches the server right after the sent copy (which a session there has
+                  ' numbered), so it is the newest there.
+                  Task.Run(Sub()
+                               Do Until MailFiles().Length = 1 : Threading.Thread.Sleep(10) : Loop
+                               Dim p As New POP3
+                               p.Connect("127.0.0.1", Gebruiker, Wachtwoord, PopPoort, False) : p.Disconnect() : p.Close()
+                               MailZetten("nieuw", "From: vriend@example.org" & vbCrLf & "Subject: Hoi" & vbCrLf & "Date: " & Nu & vbCrLf & vbCrLf & "Tekst" & vbCrLf)
+                           End Sub)
+                  f.NewButton.PerformClick()
+                  Dim c As Form1 = Nothing
+                  Wacht(Function()
+                            c = Application.OpenForms.OfType(Of Form1).FirstOrDefault(Function(x) x.Name <> "SysForm" AndAlso x.Visible AndAlso x.StatusLbl1.Text.StartsWith("Compose mail"))
+                            Return c IsNot Nothing
+                        End Function)
+                  CType(Veld(c, "_ToTb"), TextBox).Text = "anna@example.org" : CType(Veld(c, "_SubjTb"), TextBox).Text = "Verstuurd"
+                  c.SendButton.PerformClick()
+                  Wacht(Function() c.IsDisposed, 60)
+                  Assert.Single(Directory.GetFiles(Map("E-mail accounts", "Werk", "OUT new", "sent"), "*.eml"))
+                  NuOphalen(f)
+                  Assert.Contains("Subject: Hoi", File.ReadAllText(Assert.Single(Opgehaald())))
+              End Sub)
+    End Sub
 End Class
