@@ -271,7 +271,7 @@ Partial Public Class Form1
                 lAct = Strings.Right(linkStr, 4)
             End If
         End If
-        Return splStr(1)
+        Return If(splStr.Count > 1, splStr(1), "")
 
     End Function
     Public Sub WB_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -24,6 +24,8 @@ Partial Public Class Form1
         If ZoekTb.Text = "" OrElse ActiefGRID.RowCount = 0 Then Exit Sub
         Const maxKol As Integer = 8
         With ActiefGRID
+            ' Rows may be gone since the last call (another folder, a mail removed): upward, start at the last row.
+            If laagNaarHoog AndAlso lRij > .RowCount - 1 Then lRij = .RowCount - 1 : BeginKolom()
             ' The search is resumable: lRij and lCel keep their values between calls, so each call
             ' continues from the cell after the previous hit. When laagNaarHoog is set, rows are
             ' walked from the last row up to row 0.
@@ -159,7 +161,7 @@ ZoekEinde:
         Else
             lRij = 0
         End If
-        lCel = 1
+        BeginKolom()
     End Sub
 
     Private Sub ZoekFunctieUit()

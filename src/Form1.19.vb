@@ -50,8 +50,8 @@ Partial Public Class Form1
             If frm IsNot uitgangspuntForm AndAlso Not frm.Modal Then
                 schermDezeForm = HoofdScherm(frm, j)
                 If (schermDezeForm Is uitgangspuntScherm) AndAlso (i > 0.8) AndAlso (j > 0.8) Then
-                    huidigesizeDezeForm = frm.DisplayRectangle
-                    If huidigesizeDezeForm.IntersectsWith(uitgangspuntForm.DisplayRectangle) Then
+                    huidigesizeDezeForm = frm.Bounds
+                    If huidigesizeDezeForm.IntersectsWith(uitgangspuntForm.Bounds) Then
                         Return True
                     End If
                 End If
@@ -87,14 +87,14 @@ Partial Public Class Form1
         WB.CoreWebView2.Settings.AreDefaultContextMenusEnabled = Not Me.Name.StartsWith("ComposeForm")
         WB.CoreWebView2.Settings.AreDefaultScriptDialogsEnabled = Not Me.Name.StartsWith("ComposeForm")
         WB.CoreWebView2.Settings.AreDevToolsEnabled = True
-        WB.CoreWebView2.Settings.AreHostObjectsAllowed = True
+        WB.CoreWebView2.Settings.AreHostObjectsAllowed = False   'geen host objects of web messages: de pagina (ook een e-mail) hoeft de host niet te bereiken
         WB.CoreWebView2.Settings.IsBuiltInErrorPageEnabled = True
         WB.CoreWebView2.Settings.IsGeneralAutofillEnabled = True
         WB.CoreWebView2.Settings.IsPinchZoomEnabled = True
         WB.CoreWebView2.Settings.IsScriptEnabled = True
         WB.CoreWebView2.Settings.IsStatusBarEnabled = True
         WB.CoreWebView2.Settings.IsSwipeNavigationEnabled = False
-        WB.CoreWebView2.Settings.IsWebMessageEnabled = True
+        WB.CoreWebView2.Settings.IsWebMessageEnabled = False
         WB.CoreWebView2.Settings.IsZoomControlEnabled = True
 
         Call WachtCursorUit(Me)

@@ -70,6 +70,7 @@ Partial Public Class Form1
                         ' lets other queued events run in the middle of loading.
                         Application.DoEvents()
                     Loop
+                    FReader.Close()
                 Catch
                 End Try
                 Try
@@ -82,6 +83,7 @@ Partial Public Class Form1
                         End If
                         Application.DoEvents()
                     Loop
+                    FReader.Close()
                 Catch
                 End Try
                 Try
@@ -484,7 +486,7 @@ Partial Public Class Form1
                         Navigeerwb(Application.CommonAppDataPath & "\inFO1HtmlStrMetKop.html")
                     Catch ex As Exception
                     End Try
-                    ResumeLayout()
+                    WB.ResumeLayout()
                     RTB.Clear()
                     RTB.Rtf = "" : RTB.Visible = True
                     If Not IsNothing(inFO1) Then

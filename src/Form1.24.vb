@@ -13,7 +13,7 @@ Partial Public Class Form1
         ' The earlier state is kept so that leaving the web view fires the mouse-out only on the
         ' transition.
         Dim vorMuisBinnen = muisBinnenWB
-        muisDown = Not mouseDwn
+        muisUp = Not mouseDwn
         muisBinnenWB = MuisBinnen(WB.RectangleToScreen(New Rectangle(WB.Left, WB.Top, WB.Width, WB.Height)), True)
 
         If vorMuisBinnen = True AndAlso muisBinnenWB = False Then
@@ -196,7 +196,7 @@ Public Class DoubleBufferedTreeView
     Inherits TreeView
 
     Protected Shared WM_PRINTCLIENT As Integer = &H318
-    Private Shared PRF_CLIENT As IntPtr = Runtime.InteropServices.Marshal.AllocHGlobal(4)
+    Private Shared PRF_CLIENT As IntPtr = New IntPtr(&H4)
 
 
     Public Sub New()
@@ -239,12 +239,13 @@ Public Class DoubleBufferedTreeViewMetScrollEvent
     End Property
 
     Protected Shared WM_PRINTCLIENT As Integer = &H318
-    Private Shared PRF_CLIENT As IntPtr = Runtime.InteropServices.Marshal.AllocHGlobal(4)
+    Private Shared PRF_CLIENT As IntPtr = New IntPtr(&H4)
 
 
     Public Sub New()
         Me.SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.UserPaint, True)
         Me.UpdateStyles()
+        sourceTV = Me
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)

@@ -118,11 +118,11 @@ Partial Public Class Form1
                 Dim teLLstXtra As Integer = 1
                 ' Scanning ahead skips stored rows whose file is no longer listed. A match further
                 ' on means the list changed, so a redraw is flagged.
-                While gridList.Count - 1 > teLLst + teLLstXtra
+                While gridList.Count - 1 >= teLLst + teLLstXtra
                     If fileNm.Equals(filePd & "\" & gridList(teLLst + teLLstXtra).FileNmData) Then
                         nwGridList.Add(gridList(teLLst + teLLstXtra))
 
-                        teLLst += teLLstXtra
+                        teLLst += teLLstXtra + 1
 
                         gridListVernieuwen = True
 
@@ -311,14 +311,14 @@ SluitVerder:
 
             ' Only the name in fileNm is checked here, so it has to equal fNm, which the
             ' assignment further up guarantees.
-            If IsNothing(fIOr) OrElse My.Computer.FileSystem.FileExists(fileNm) = False Then
+            If IsNothing(fIOr) Then
                 GoTo EindeVerversingGrid
             Else
                 Dim fIOw As New IO.FileInfo(fileNm)
                 ' The new file gains a header line, so it should never be shorter than the
                 ' original. If it is shorter, the copy was cut off, so the new file is deleted and
-                ' the temporary file gets its original name back.
-                If fIOw.Length >= fIOr.Length Then
+                ' the temporary file gets its original name back; so too when no new file was made.
+                If fIOw.Exists AndAlso fIOw.Length >= fIOr.Length Then
                     Try
                         My.Computer.FileSystem.DeleteFile(fileNmRF & "\" & FileNmTmp)
                     Catch ex As Exception
@@ -468,12 +468,13 @@ EindeVerversingGrid:
 
         ' Everything before 0x1D is the path. If that file is missing, each status letter is tried
         ' as the first character of both fileNm and filePd until the file is found. If none is
-        ' found, the last letter tried stays in place.
+        ' found, both get their own letter back.
         If fileNm.Contains(Chr(&H1D)) = True Then
             Dim pointer As Integer = fileNm.IndexOf(Chr(&H1D))
             If My.Computer.FileSystem.FileExists(fileNm.Substring(0, pointer)) = False Then
                 Dim li As Integer
                 Dim ls As String
+                Dim orgFileNm As String = fileNm, orgFilePd As String = filePd
                 For li = 0 To Len(statltrs) - 1 Step 1
                     ls = statltrs.Substring(li, 1)
                     If ls <> fileNm.Substring(0, 1) Then
@@ -483,6 +484,7 @@ EindeVerversingGrid:
                         If My.Computer.FileSystem.FileExists(fileNm.Substring(0, pointer)) = True Then Exit For
                     End If
                 Next
+                If li = Len(statltrs) Then fileNm = orgFileNm : filePd = orgFilePd
 
             End If
 

@@ -84,9 +84,9 @@ Partial Public Class Form1
         If Not BW.CancellationPending Then
 
             If Len(mM.GrRgl.FromData) <> 0 Then
-                kopRtf += Space(8) + "<b>From: </b>  " + SpecTekensNaarHtml(mM.GrRgl.FromData)
+                kopRtf += Space(8) + "<b>From: </b>  " + System.Net.WebUtility.HtmlEncode(mM.GrRgl.FromData)
                 NaarAdresBron(mM.GrRgl.FromData)
-                If Len(mM.OrgData) <> 0 Then kopRtf += "<br />(" + SpecTekensNaarHtml(mM.OrgData) + ")"
+                If Len(mM.OrgData) <> 0 Then kopRtf += "<br />(" + System.Net.WebUtility.HtmlEncode(mM.OrgData) + ")"
                 kopRtf += "<br />" + vbCrLf
             End If
 
@@ -119,10 +119,10 @@ Partial Public Class Form1
                             Select Case snglChar
                                 Case " sent"
                                     If sentFound Then Continue For
-                                    bKleurA = "#00ff00"
+                                    bKleurA = "#00ff00" : sentFound = True
                                 Case " prep"
                                     If prepFound Then Continue For
-                                    bKleurA = "#cceeff"
+                                    bKleurA = "#cceeff" : prepFound = True
                                 Case Else
                                     If defaultFound Then Continue For
                                     If notifRegels(i) = "" Then
@@ -130,9 +130,9 @@ Partial Public Class Form1
                                     Else
                                         msgA = befTekstSent + " requested " + msgA
                                     End If
-                                    bKleurA = "#ffff00"
+                                    bKleurA = "#ffff00" : defaultFound = True
                             End Select
-                            msg2 += "<font style="" background-color: " + bKleurA + """>" + CType(IIf(i < notifRegels.Length - 1, "&nbsp;", ""), String) + SpecTekensNaarHtml(msgA) + " </font> "
+                            msg2 += "<font style="" background-color: " + bKleurA + """>" + CType(IIf(i < notifRegels.Length - 1, "&nbsp;", ""), String) + System.Net.WebUtility.HtmlEncode(msgA) + " </font> "
                         Catch ex As Exception
                         End Try
                     Next
@@ -144,14 +144,14 @@ Partial Public Class Form1
             If mM.GrRgl.ToData = "" AndAlso mM.CcData = "" Then mM.GrRgl.ToData = "undisclosed recipient(s)"
 
             If Len(mM.GrRgl.ToData) <> 0 Then
-                kopRtf += Space(8) + "<b>To: </b>  " + SpecTekensNaarHtml(mM.GrRgl.ToData) + "<br />" + vbCrLf
+                kopRtf += Space(8) + "<b>To: </b>  " + System.Net.WebUtility.HtmlEncode(mM.GrRgl.ToData) + "<br />" + vbCrLf
                 NaarAdresBron(mM.GrRgl.ToData)
             End If
             If Len(mM.CcData) <> 0 Then
-                kopRtf += Space(8) + "<b>Cc: </b>  " + SpecTekensNaarHtml(mM.CcData) + "<br />" + vbCrLf
+                kopRtf += Space(8) + "<b>Cc: </b>  " + System.Net.WebUtility.HtmlEncode(mM.CcData) + "<br />" + vbCrLf
                 NaarAdresBron(mM.CcData)
             End If
-            If Len(mM.GrRgl.SubjectData) <> 0 Then kopRtf += Space(8) + "<b>Subject: </b>  " + SpecTekensNaarHtml(mM.GrRgl.SubjectData) + "<br />" + vbCrLf
+            If Len(mM.GrRgl.SubjectData) <> 0 Then kopRtf += Space(8) + "<b>Subject: </b>  " + System.Net.WebUtility.HtmlEncode(mM.GrRgl.SubjectData) + "<br />" + vbCrLf
             Dim mI As Integer = 0
             For Each bijlage As EmailItem In bijlagen
                 If bijlage.ContentIsFile Then
@@ -256,7 +256,7 @@ Partial Public Class Form1
                              "</font></p></section></section></body></html>"
                 End If
                 If Not mM.HtmlAan Then
-                    mM.HtmlStrMetKop = TekstNaarHtml(SpecTekensNaarHtml(contentTxt), "Microsoft sans serif", 10.0F, "00000")
+                    mM.HtmlStrMetKop = TekstNaarHtml(System.Net.WebUtility.HtmlEncode(contentTxt), "Microsoft sans serif", 10.0F, "00000")
                     If bXHtml <> "" Then mM.HtmlStrMetKop = bXHtml
                     mM.HtmlStrMetKop = kopRtf + vbCrLf + "<section id=""" + bXid + """>" + mM.HtmlStrMetKop + "</section></section>" + vbCrLf
                     mM.HtmlAan = True

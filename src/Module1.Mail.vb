@@ -266,7 +266,7 @@ Partial Module Module1
     ''' </summary>
     Friend Sub HtmlUitpluizen(ByVal metIds As Boolean, ByVal htmL As String, ByRef koP As String, ByRef bodY As String,
                               ByVal bodyId As String, ByVal heleId As String, ByVal isHtml As Boolean, ByVal alleenTekst As Boolean)
-        If Not isHtml Then htmL = "<body>" & Replace(SpecTekensNaarHtml(htmL), vbLf, "<br />" & vbLf) & "</body>"
+        If Not isHtml Then htmL = "<body>" & Replace(Net.WebUtility.HtmlEncode(htmL), vbLf, "<br />" & vbLf) & "</body>"
         Dim attribs As String = "", resT As String = ""
         Dim binnen As String = BlokUitHtml(htmL, "body", htmL, True, True, attribs, resT)
         Dim hooFd As String = BlokUitHtml(resT, "head", "", True)
@@ -291,7 +291,8 @@ Partial Module Module1
     ''' <summary>
     ''' Makes a text safe inside HTML while leaving its HTML alone: tags, comments and entities
     ''' stay, a stray &lt;, &gt; or &amp; (as in "Jan &lt;jan@x.nl&gt;") becomes an entity, and so does every
-    ''' character outside ASCII (&amp;#233;).
+    ''' character outside ASCII (&amp;#233;). For HTML only: plain text (a header, a text/plain
+    ''' body) takes WebUtility.HtmlEncode, as tags in it would stay markup here.
     ''' </summary>
     Friend Function SpecTekensNaarHtml(ByVal tekst As String) As String
         Dim sB As New Text.StringBuilder, i As Integer = 0

@@ -23,6 +23,10 @@ Public Class ReadTests
         "Zie bijgevoegd." & vbCrLf & "--B" & vbCrLf & "Content-Type: message/rfc822" & vbCrLf & vbCrLf &
         "From: frits@example.org" & vbCrLf & "Subject: Binnenste brief" & vbCrLf & vbCrLf & "Een druif." & vbCrLf & "--B--" & vbCrLf
 
+    ' A subject and a text body that hold markup characters, as plain text.
+    Private Const Opmaak As String = "From: gerda@example.org" & vbCrLf & "To: tester@example.org" & vbCrLf &
+        "Subject: Re: <b>x</b>" & vbCrLf & "Date: Sat, 6 Jan 2024 10:00:00 +0000" & vbCrLf & vbCrLf & "Een <i>kers</i>." & vbCrLf
+
     Private Const InNew As String = "My e-mail\E-mail accounts\Werk\IN new"
 
     ' Writes the mails as m0.eml, m1.eml, ... into "IN new" and starts the program with that folder open.
@@ -110,6 +114,20 @@ Public Class ReadTests
                   Assert.Equal(0, f.GRID.RowCount)
                   KlikMap(f, InNew)
                   Assert.Equal("Uit de lijst", Rij(f, "m0.eml").Cells("odw").Value)
+
+                  ' The first mail of a folder gone: the rows after it still come from the grid list file (o1, the
+                  ' newest, is shown and so read from its file).
+                  Dim uit As String = Map("E-mail accounts", "Werk", "OUT new")
+                  For i As Integer = 0 To 2
+                      File.WriteAllText(Path.Combine(uit, "o" & i & ".eml"), {Plat, Bijlage, Html}(i))
+                  Next
+                  KlikMap(f, "My e-mail\E-mail accounts\Werk\OUT new")
+                  lijst = File.ReadAllLines(Path.Combine(uit, "PaleInfo.lst"))
+                  File.WriteAllLines(Path.Combine(uit, "PaleInfo.lst"), lijst.Select(Function(s) If(s = "Html brief", "Uit de lijst", s)))
+                  File.Delete(Path.Combine(uit, "o0.eml"))
+                  KlikMap(f, InNew)
+                  KlikMap(f, "My e-mail\E-mail accounts\Werk\OUT new")
+                  Assert.Equal("Uit de lijst", Rij(f, "o2.eml").Cells("odw").Value)
                   Opruimen()
               End Sub)
     End Sub
@@ -117,7 +135,7 @@ Public Class ReadTests
     <Fact>
     Public Sub SelectingAMailShowsIt()
         Apart(Sub()
-                  Dim f As Form1 = Starten(Plat, Html, Bijlage)
+                  Dim f As Form1 = Starten(Plat, Html, Bijlage, Opmaak)
                   KlikRij(f, "m0.eml")
                   Assert.StartsWith("Een appel per dag.", f.RTB.Text)
                   Assert.Contains("Subject: Platte brief", Pagina(f))
@@ -131,6 +149,10 @@ Public Class ReadTests
 
                   KlikRij(f, "m1.eml")
                   Assert.Contains("Een peer in html.", Pagina(f))
+                  ' The text of the headers and of a text body is shown as text, markup characters too.
+                  KlikRij(f, "m3.eml")
+                  Assert.Contains("Subject: Re: <b>x</b>", Pagina(f))
+                  Assert.Contains("Een <i>kers</i>.", Pagina(f))
                   Opruimen()
               End Sub)
     End Sub
@@ -182,6 +204,13 @@ Public Class ReadTests
                   Assert.StartsWith("One location is pointed out", melding())
                   f.ZoekTb.Text = ""
                   Assert.False(geel("m2.eml"))
+                  ' Found again, then searched on in a folder with fewer rows (the mail read is in "read" now).
+                  f.ZoekTb.Text = "zürich"
+                  Roep(f, "TextBox1_PreviewKeyDown", f.ZoekTb, New PreviewKeyDownEventArgs(Keys.Enter))
+                  Assert.True(geel("m2.eml"))
+                  KlikMap(f, InNew & "\read")
+                  Roep(f, "TextBox1_PreviewKeyDown", f.ZoekTb, New PreviewKeyDownEventArgs(Keys.Enter))
+                  Assert.True(geel("m2.eml"))
                   Opruimen()
               End Sub)
     End Sub
@@ -223,6 +252,7 @@ Public Class ReadTests
         Apart(Sub()
                   Dim f As Form1 = Starten(Doorgestuurd)
                   Assert.Contains("Binnenste brief.eml", Pagina(f))
+                  Assert.Equal("", Roep(f, "FileNaam", "AttachmentLink"))
                   ' The page script names the link it is released on; LuisterenAsync takes the name so.
                   f.GetType.GetField("flNm", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, Roep(f, "FileNaam", "AttachmentLink:Binnenste brief.eml:upup"))
                   Roep(f, "AttOpenenAsync")
