@@ -87,8 +87,10 @@ Partial Public Class Form1
                 If activNode Is Nothing Then Exit Sub
 
                 ' Only nodes with an empty Name count as folders. DirKanWeg deletes the directory
-                ' on disk before the node goes; if it returns False, the node stays.
-                If activNode.Name = "" AndAlso DirKanWeg() Then
+                ' on disk before the node goes; if it returns False, or throws (Resume Next skips
+                ' the assignment), the node stays.
+                Dim isWeg As Boolean = activNode.Name = "" AndAlso DirKanWeg()
+                If isWeg Then
                     activNode.Remove()
                     leVelS = 0
                     ' nTreeW is reset to a one-element array before LangsNodes walks the tree
@@ -363,11 +365,10 @@ Afronden:
             If file.EndsWith("PaleInfo.lst") Then ttFls -= 1
         Next
 
-        Dim infFls As Integer = fs.GetFiles(dirNm, FileIO.SearchOption.SearchAllSubDirectories, "PaleInfo.lst").Count
-        Dim msgFls As Integer = fs.GetFiles(dirNm, FileIO.SearchOption.SearchAllSubDirectories, "PaleMsgId.lst").Count
         Dim emlFls As Integer = fs.GetFiles(dirNm, FileIO.SearchOption.SearchAllSubDirectories, "*.eml").Count
 
-        Dim rest As Integer = ttFls - infFls - msgFls
+        ' The list files are already left out of ttFls above.
+        Dim rest As Integer = ttFls
         Dim melding As String
         If rest > 0 Then
             melding = emlFls & " e-mail files."
@@ -676,7 +677,10 @@ NietalssmailEnOfLeeg:
             If grHitInf.Type = DataGridViewHitTestType.None OrElse .RowCount = 0 Then
                 .Cursor = Cursors.Default
             ElseIf grHitInf.Type = DataGridViewHitTestType.ColumnHeader Then
-                .Cursor = New Cursor(My.Resources.SorterenWitSchaduw.Handle)
+                ' Made once: My.Resources gives a new icon at each call; the icon is kept for its handle.
+                Static sorteerIcoon As Icon = My.Resources.SorterenWitSchaduw
+                Static sorteerCursor As New Cursor(sorteerIcoon.Handle)
+                .Cursor = sorteerCursor
             Else
                 .Cursor = Cursors.Hand
             End If

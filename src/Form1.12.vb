@@ -93,7 +93,8 @@ Partial Public Class Form1
             AdresboekSluiten()
             '
             Try
-                For Each NF As Form In Application.OpenForms
+                ' A copy: each Close takes its form out of OpenForms.
+                For Each NF As Form In Application.OpenForms.Cast(Of Form).ToList
                     If NF.Name <> "SysForm" Then NF.Close()
                 Next
             Catch ex As Exception
@@ -217,9 +218,9 @@ Partial Public Class Form1
         Dim nCorrectie As Integer = -1
         For Each FF As Form In Application.OpenForms
             On Error Resume Next
-            ' On Error Resume Next skips forms whose names are shorter than seven characters.
+            ' Forms whose names are shorter than seven characters do not match.
             ' nCorrectie starts at -1 because this form matches its own prefix.
-            If FF.Name.Substring(0, 7) = Me.Name.Substring(0, 7) Then nCorrectie += 1
+            If FF.Name.StartsWith(Me.Name.Substring(0, 7)) Then nCorrectie += 1
         Next
         Register(1, nCorrectie)
     End Sub

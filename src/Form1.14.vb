@@ -585,7 +585,7 @@ tIKtip:
         If comPact <> comPactDefault Then
             CompactToggelen()
         End If
-        dgX = Nothing
+        dgX.Dispose()
         ZoMogelijkFocus(GRID)
 
     End Sub
@@ -663,7 +663,9 @@ tIKtip:
         Else
             inV = wD.Tag.ToString
         End If
-        Return wD.DialogResult
+        Dim res As DialogResult = wD.DialogResult
+        wD.Dispose()
+        Return res
 
     End Function
 

@@ -623,7 +623,12 @@ Partial Public Class Form1
             ' An empty name, which is also what a cancelled InputBox returns, restores the old
             ' text.
             If s5.Length > 0 Then 'niet aanbieden lege naam
-                If .DirectoryExists(s1Ctrl) Then
+                If .DirectoryExists(.CombinePath(dataPath, activNode.FullPath)) Then
+                    ' A folder of that name exists (a sibling, or this one unchanged): MoveDirectory
+                    ' would merge the two, so the old name stays.
+                    If s5 <> n1m Then MsgBox("A folder  « " & s5 & " »  exists already.", MsgBoxStyle.Exclamation, "PaleMail  -  foldername")
+                    activNode.Text = n1m
+                ElseIf .DirectoryExists(s1Ctrl) Then
                     .MoveDirectory(s1Ctrl, .CombinePath(dataPath, activNode.FullPath))
                 Else
                     Try

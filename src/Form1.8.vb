@@ -30,6 +30,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub MailOphalenPerAccountOfAlles()
+        ' A Ctrl+click beside the nodes leaves no node to fetch for.
+        If activNode Is Nothing Then Exit Sub
         ' beziG makes InstellenActivNode skip while mail is fetched, since DoEvents can raise
         ' mouse moves in between.
         beziG = True
@@ -66,9 +68,9 @@ Partial Public Class Form1
         If trHit.Location = TreeViewHitTestLocations.Indent Then
             Try
                 Dim n As TreeNode = trHit.Node
-                ' Only nodes below level 2 that have children get a plus box, matching what
-                ' DrawNode paints.
-                If n.Nodes.Count > 0 AndAlso n.Level > 2 Then
+                ' Only nodes below level 2 that have children and no "sys" name get a plus box,
+                ' matching what DrawNode paints.
+                If n.Nodes.Count > 0 AndAlso n.Level > 2 AndAlso Not n.Name.StartsWith("sys") Then
                     If RctPlusje(n.Bounds).Contains(muisPt) Then
                         If expanDcollapsE Then
                             If n.IsExpanded Then n.Collapse() Else n.Expand()

@@ -332,7 +332,8 @@ Partial Public Class Form1
             If drslt = Windows.Forms.DialogResult.OK Then
                 Dim nwTxt As String = antwoord.ToString
                 grHitCell.Value = nwTxt
-                AdrBoekGewijz = nwTxt <> txt
+                ' An unchanged entry keeps the flag that earlier edits and drops set.
+                If nwTxt <> txt Then AdrBoekGewijz = True
             End If
         End If
 
@@ -354,10 +355,10 @@ Partial Public Class Form1
             grHitCell.ReadOnly = True
             ADRESgrid.Refresh()
             AdrBoekGewijz = True
-            If cel.ColumnIndex = 2 Then
+            If cel.ColumnIndex = 2 AndAlso RijpAdres(txt) IsNot Nothing Then
                 ' The host is taken from the dropped text parsed as a mail address and offered as
-                ' a "@host" entry that blocks the whole domain.
-                Dim adrs As New Net.Mail.MailAddress(txt)
+                ' a "@host" entry that blocks the whole domain. Text that is no address gets no offer.
+                Dim adrs As Net.Mail.MailAddress = RijpAdres(txt)
                 Dim mailHost As String = "@" & adrs.Host
 
                 Dim aPBNieuw1 As MsgBoxResult = _

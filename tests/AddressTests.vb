@@ -139,6 +139,8 @@ Public Class AddressTests
                   Assert.Equal({"wit@example.org"}, Kolom(f, 0))
                   Assert.Equal({"Spam <spam@bad.example>", "example.com"}, Kolom(f, 2))
                   Assert.Equal(2, Grid(f).RowCount)
+                  ' An entry opened and left as it was after the drop: the drop is still applied on leaving.
+                  Bewerken(f, "wit@example.org", "wit@example.org", "OK")
                   KlikMap(f, "My e-mail\E-mail attachments")
                   Assert.True(StaatOpZwarteLijst("Iemand <iemand@shop.example.com>", True))
                   Assert.False(StaatOpZwarteLijst("iemand@shop.example.com"))

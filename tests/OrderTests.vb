@@ -182,15 +182,23 @@ Public Class OrderTests
                   Assert.Null(Knoop(Archief & "\Projecten"))
                   Naam("Jaar")
                   Menu(f, "add subfolder (directory)", Archief)
+                  ' The name of a sibling: the folder keeps its own, on disk and in the tree.
+                  Dim meldingen = Berichten("OK")
+                  Naam("Jaar")
+                  Menu(f, "change name", Archief & "\Klanten")
+                  Assert.Single(meldingen)
+                  Assert.True(Directory.Exists(Map("E-mail archive", "Klanten")))
+                  Assert.NotNull(Knoop(Archief & "\Klanten"))
                   Sleep(f, Archief & "\Jaar", map:=Archief & "\Klanten")
                   Assert.True(Directory.Exists(Map("E-mail archive", "Jaar", "Klanten")))
                   Assert.Null(Knoop(Archief & "\Klanten"))
                   Dim klanten As String = Archief & "\Jaar\Klanten"
                   Assert.NotNull(Knoop(klanten))
 
-                  ' A folder that holds mail stays, with a message; an empty one goes.
+                  ' A folder that holds mail (and its list) stays, with a message; one with only its list goes.
                   File.WriteAllText(Map("E-mail archive", "Jaar", "Klanten", "x.eml"), "x")
-                  Dim meldingen = Berichten("OK")
+                  File.WriteAllText(Map("E-mail archive", "Jaar", "Klanten", "PaleInfo.lst"), "")
+                  meldingen = Berichten("OK")
                   Menu(f, "delete folder", klanten)
                   Assert.Contains("because it contains 1 e-mail file.", Assert.Single(meldingen))
                   Assert.NotNull(Knoop(klanten))
@@ -212,6 +220,39 @@ Public Class OrderTests
                   Assert.Contains("too long", meldingen(0))
                   Assert.Empty(Directory.GetDirectories(Map("E-mail archive")))
                   Assert.Equal("# new ", Knoop(Archief).LastNode.Text)
+              End Sub)
+    End Sub
+
+    ' Runs xdotool on the key in the focused window, as the keyboard gives it.
+    Private Shared Sub Toets(ByVal args As String)
+        Using x As Process = Process.Start("xdotool", args)
+            x.WaitForExit()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CtrlClickBelowTheFoldersLeavesTheTreeWorking()
+        Apart(Sub()
+                  Dim f As Form1 = MailsZetten()
+                  Dim n As TreeNode = TREEsys.TopNode
+                  Do While n.NextVisibleNode IsNot Nothing : n = n.NextVisibleNode : Loop
+                  Dim p As New Drawing.Point(5, n.Bounds.Bottom + 5)
+                  Assert.Null(TREEsys.HitTest(p).Node)
+                  f.Activate()
+                  Even()
+                  Toets("keydown ctrl")
+                  Try
+                      Wacht(Function() Control.ModifierKeys = Keys.Control, 10)
+                      Dim e As New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)
+                      Roep(f, "TREE_MouseMove", TREEsys, e)
+                      Assert.Null(activNode)
+                      Roep(f, "TREE_MouseClick", TREEsys, e)
+                  Finally
+                      Toets("keyup ctrl")
+                  End Try
+                  ' The mouse onto a folder still makes it the active one.
+                  Boven(f, Archief)
+                  Assert.Same(Knoop(Archief), activNode)
               End Sub)
     End Sub
 End Class

@@ -41,4 +41,35 @@ Public Class StartTests
             End Try
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ClosingTheMainWindowFirstClosesTwoMailWindows()
+        Apart(Sub()
+                  Directory.CreateDirectory(Map("E-mail accounts", "Werk", "IN new"))
+                  For Each n As String In {"a", "b"}
+                      File.WriteAllText(Map("E-mail accounts", "Werk", "IN new", n & ".eml"), "From: a@example.org" & vbCrLf & "Subject: Brief " & n & vbCrLf & vbCrLf & "Tekst" & vbCrLf)
+                  Next
+                  TestAccountZetten(1, "Werk")
+                  Dim f As Form1 = StartHoofdvenster()
+                  KlikMap(f, "My e-mail\E-mail accounts\Werk\IN new")
+                  ' Each mail opened in a window of its own by a double-click on its row.
+                  For Each i As Integer In {0, 1}
+                      Dim aantal As Integer = i + 1
+                      f.GRID.CurrentCell = f.GRID.Rows(i).Cells("afz")
+                      Wacht(Function() Not f.BW.IsBusy)
+                      Even()
+                      Dim cel As Drawing.Rectangle = f.GRID.GetCellDisplayRectangle(3, i, False)
+                      Roep(f.GRID, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, cel.X + 3, cel.Y + 3, 0))
+                      Roep(f.GRID, "OnDoubleClick", EventArgs.Empty)
+                      Wacht(Function() Application.OpenForms.OfType(Of Form1).Count(Function(x) x.Name = "MailForm" AndAlso x.Visible) = aantal)
+                      Even(1000)
+                  Next
+                  ' Once the main window's closing has run (its files checked), no other window is open.
+                  Dim nogOpen As Integer = -1
+                  AddHandler f.FormClosing, Sub() nogOpen = Application.OpenForms.OfType(Of Form1).Count(Function(x) x IsNot f AndAlso Not x.IsDisposed)
+                  f.Close()
+                  Wacht(Function() f.IsDisposed)
+                  Assert.Equal(0, nogOpen)
+              End Sub)
+    End Sub
 End Class
