@@ -53,10 +53,11 @@ Partial Public Class Dialog1
                     If .DirectoryExists(sourceDir) Then
                         Try
                             ' AllDialogs shows the Windows progress and conflict dialogs.
-                            ' Cancelling throws, and that exception is swallowed like any failed
-                            ' move, so the new name is still recorded below.
+                            ' Cancelling throws like any failed move; the account then keeps its
+                            ' stored folder name below.
                             .MoveDirectory(sourceDir, destDir, Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
                         Catch ex As Exception
+                            dirNaam = accSett(2, indeX - 1) : TextBox2.Text = dirNaam
                         End Try
                     Else
                         Try
@@ -277,6 +278,10 @@ Partial Public Class Dialog1
         ' The loop runs one column past accUB. accSett(2, accUB + 1) then throws, and the Catch
         ' turns that into the new-account entry. With accUB = 1 the list is "account 001",
         ' "account 002" and "account 003:    « new e-mail account »".
+        ' An entry already listed at a position is replaced, so a created or renamed account keeps
+        ' its list position equal to its column. Windows raises SelectedIndexChanged when the
+        ' selected entry is replaced, so the handler is detached meanwhile.
+        RemoveHandler AccBox.SelectedIndexChanged, AddressOf AccBox_SelectedIndexChanged
         For c As Integer = 0 To accUB + 1 Step 1
             rstring = "account " + Format(c + 1, "000") & ":    « "
             Try
@@ -284,8 +289,13 @@ Partial Public Class Dialog1
             Catch ex As Exception
                 rstring &= "new e-mail account »"
             End Try
-            If Not AccBox.Items.Contains(rstring) Then AccBox.Items.Add(rstring)
+            If c < AccBox.Items.Count Then
+                If Not AccBox.Items(c).Equals(rstring) Then AccBox.Items(c) = rstring
+            Else
+                AccBox.Items.Add(rstring)
+            End If
         Next
+        AddHandler AccBox.SelectedIndexChanged, AddressOf AccBox_SelectedIndexChanged
         ' The list position equals the account column, so indeX - 1 selects the current account.
         AccBox.SelectedIndex = indeX - 1
     End Sub

@@ -115,6 +115,7 @@ Partial Public Class Dialog1
            .SurroundColors = {OvaalBox.BackColor}
         }
         e.Graphics.FillEllipse(drawPathBrush, OvaalBox.ClientRectangle)
+        drawPathBrush.Dispose() : drawPath.Dispose()
         '   numbering
         Dim correctioN = e.Graphics.MeasureString(indeX.ToString, drawFont).Width / 2
         Dim offset = 42 - correctioN
@@ -152,7 +153,8 @@ Partial Public Class Dialog1
             TextBox15.DragEnter
         Dim tX As TextBox = DirectCast(sender, TextBox)
         Dim filen() As String = DirectCast(e.Data.GetData(DataFormats.FileDrop, True), String())
-        If filen.Count > 0 Then
+        ' Dragged text or anything else without a file list is refused.
+        If filen IsNot Nothing AndAlso filen.Count > 0 Then
             e.Effect = DragDropEffects.Copy
             ' The dropped file list is kept in Tag so DragOver and DragDrop can reuse it. Only the
             ' first file is used on drop.
@@ -164,9 +166,10 @@ Partial Public Class Dialog1
     End Sub
     Private Sub Textbox_DragOver(sender As Object, e As DragEventArgs) Handles TextBox13.DragOver,
             TextBox15.DragOver
-        ' Relies on the Tag set in DragEnter for the same TextBox.
-        Dim tX As String() = DirectCast(DirectCast(sender, TextBox).Tag, String())
-        If tX.Count > 0 Then
+        ' Relies on the Tag set in DragEnter for the same TextBox; until a file was dragged it holds
+        ' the hint text, and after one it holds that file list, so a drag without files is refused.
+        Dim tX As String() = TryCast(DirectCast(sender, TextBox).Tag, String())
+        If tX IsNot Nothing AndAlso tX.Count > 0 AndAlso e.Data.GetDataPresent(DataFormats.FileDrop) Then
             e.Effect = DragDropEffects.Copy
         Else
             e.Effect = DragDropEffects.None
@@ -335,10 +338,10 @@ Partial Public Class Dialog1
         ' convert with CInt.
         If cbX.DroppedDown Then
             If sender Is ComboBox2 Then
-                itemFont = New Font(itemText, 12)
+                itemFont.Dispose() : itemFont = New Font(itemText, 12)
             ElseIf sender Is ComboBox3 Then
                 ''   fontString instellen
-                itemFont = New Font(Font.FontFamily, CInt(itemText) - 2)
+                itemFont.Dispose() : itemFont = New Font(Font.FontFamily, CInt(itemText) - 2)
             End If
         End If
         Try
@@ -347,6 +350,7 @@ Partial Public Class Dialog1
             e.Graphics.DrawString(itemText, itemFont, itemBrush, New Point(e.Bounds.X, e.Bounds.Y))
         Catch ex As Exception
         End Try
+        itemBrush.Dispose() : itemFont.Dispose()
     End Sub
     Private Sub ComboBox2_MeasureItem(sender As Object, e As MeasureItemEventArgs) Handles ComboBox2.MeasureItem
         Try
@@ -368,13 +372,14 @@ Partial Public Class Dialog1
             CheckBox7.Paint, CheckBox8.Paint, CheckBox9.Paint
         Dim bX = DirectCast(sender, CheckBox)
         If bX.Checked Then
-            Dim bB As New SolidBrush(SystemColors.MenuHighlight)
-            ' The glyph is drawn over the checked box at (-6, -3) and only while Checked.
-            e.Graphics.DrawString(ChrW(&HF061),
-                                  New Font("webdings", 15),
-                                  bB,
-                                  New PointF(-6, -3)
-            )
+            Using bB As New SolidBrush(SystemColors.MenuHighlight), wdFont As New Font("webdings", 15)
+                ' The glyph is drawn over the checked box at (-6, -3) and only while Checked.
+                e.Graphics.DrawString(ChrW(&HF061),
+                                      wdFont,
+                                      bB,
+                                      New PointF(-6, -3)
+                )
+            End Using
         End If
     End Sub
     Private Sub RadioButtons_Paint(sender As Object, e As PaintEventArgs) Handles RadioButton1.Paint,
@@ -383,15 +388,16 @@ Partial Public Class Dialog1
             RadioButton6.Paint, RadioButton7.Paint, RadioButton8.Paint, RadioButton9.Paint
         Dim bX = DirectCast(sender, RadioButton)
         If bX.Checked Then
-            Dim bB As New SolidBrush(SystemColors.MenuHighlight)
             Dim offn As Integer = 2
             ' Buttons inside GroupBox13 get the glyph drawn 2 pixels higher than elsewhere.
             If bX.Parent Is GroupBox13 Then offn = 0
-            e.Graphics.DrawString(ChrW(&HF03D),
-                                  New Font("webdings", 8),
-                                  bB,
-                                  New PointF(-2, offn)
-            )
+            Using bB As New SolidBrush(SystemColors.MenuHighlight), wdFont As New Font("webdings", 8)
+                e.Graphics.DrawString(ChrW(&HF03D),
+                                      wdFont,
+                                      bB,
+                                      New PointF(-2, offn)
+                )
+            End Using
         End If
     End Sub
     Private Sub PreviewRefresh()
@@ -430,7 +436,7 @@ Partial Public Class Dialog1
             ' The image sits on a :before pseudo-element at z-index -1 inside the section with id
             ' UN. The opacity then fades only the image, not the text, and the rule reaches no
             ' other element.
-            achterg = "<style type=text/css> #" + UN + "   { position: relatieve; z-index: 0;}   " + vbNewLine +
+            achterg = "<style type=text/css> #" + UN + "   { position: relative; z-index: 0;}   " + vbNewLine +
                       "   #" + UN + ":before " + AchtergrConfig() + " }  </style>"
         End If
         ' When the signature yields no body content, filler lines are added so the background
@@ -509,10 +515,10 @@ Partial Public Class Dialog1
     End Sub
     Private Sub VerwijderSmtpItem(ByVal nM As String)
         For Each bU As String In gewoneSmtpServer
-            ' Matching is by prefix, so nM also matches a record whose name only begins with nM.
-            ' Only the first match is removed, and the loop is left straight after Remove so
+            ' The record whose name field is nM is matched, name and its ChrW(27) together. Only
+            ' the first match is removed, and the loop is left straight after Remove so
             ' enumeration does not continue over the changed collection.
-            If bU.StartsWith(nM) Then
+            If bU.StartsWith(nM & ChrW(27)) Then
                 gewoneSmtpServer.Remove(bU)
                 Exit For
             End If
@@ -526,9 +532,9 @@ Partial Public Class Dialog1
     End Sub
     Private Sub ComboBox4_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox4.SelectedIndexChanged
         For Each tX As String In gewoneSmtpServer
-            ' Uses the same prefix match as VerwijderSmtpItem, so the first record whose text
-            ' begins with the selected name fills the fields.
-            If tX.StartsWith(ComboBox4.Text) Then
+            ' Uses the same match as VerwijderSmtpItem, so the record named as the selection fills
+            ' the fields.
+            If tX.StartsWith(ComboBox4.Text & ChrW(27)) Then
                 Dim uC As String() = Split(tX, ChrW(27))
                 TextBox20.Text = uC(1)
                 TextBox17.Text = uC(4)

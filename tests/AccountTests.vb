@@ -148,16 +148,21 @@ Public Class AccountTests
         Apart(Sub()
                   TestAccountZetten(1, "Werk") : TestAccountZetten(2, "Prive")
                   Dim f As Form1 = StartHoofdvenster()
-                  Dim vraag As Func(Of String) = Nothing
+                  Dim vraag As Func(Of String) = Nothing, lijst As String = ""
                   BijVenster(Of Dialog1)(Sub(d)
                                              d.TextBox3.Text = "Nieuwe naam"
+                                             Typ(d, d.TextBox2, "Thuis")
                                              vraag = BijMsgBox("OK")
                                              d.AccBox.SelectedIndex = 1
                                              Wacht(Function() vraag() IsNot Nothing)
+                                             ' the renamed account keeps its place in the list
+                                             lijst = String.Join("|", d.AccBox.Items.Cast(Of Object)) & "|" & d.AccBox.SelectedIndex & d.TextBox2.Text
                                              d.Cancel_Button.PerformClick()
                                          End Sub)
                   MenuKlik(f, Knoop("My e-mail\E-mail accounts\Werk"), "edit accountproperties")
                   Assert.NotNull(vraag())
+                  Assert.Equal("account 001:    « Thuis »|account 002:    « Prive »|account 003:    « new e-mail account »|1Prive", lijst)
+                  Assert.Equal("Thuis", Opgeslagen(1, 2))
                   Assert.Equal("Nieuwe naam", Opgeslagen(1, 3))
                   Assert.Equal("Tester", Opgeslagen(2, 3))
               End Sub)
@@ -182,6 +187,39 @@ Public Class AccountTests
               End Sub)
     End Sub
 
+    ' Dropping files on the signature and background boxes, as the mouse does: a file is taken,
+    ' dragged text is refused.
+    <Fact>
+    Public Sub SignatureAndBackgroundBoxesTakeADroppedFileOnly()
+        Apart(Sub()
+                  TestAccountZetten(1, "Werk")
+                  Dim f As Form1 = StartHoofdvenster()
+                  Dim sig = Path.Combine(Thuis, "handtekening.html")
+                  File.WriteAllText(sig, "<p>Jan</p>")
+                  Dim uit As String = ""
+                  BijVenster(Of Dialog1)(Sub(d)
+                                             uit = Slepen(d.TextBox13, New DataObject(DataFormats.FileDrop, {sig})) & "|" & d.TextBox13.Text
+                                             d.TextBox13.Text = ""
+                                             uit &= "|" & Slepen(d.TextBox13, New DataObject(DataFormats.StringFormat, "Jan")) & "|" & d.TextBox13.Text
+                                             uit &= "|" & Slepen(d.TextBox15, New DataObject(DataFormats.StringFormat, "Jan")) & "|" & d.TextBox15.Text
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+                  MenuKlik(f, Knoop("My e-mail\E-mail accounts\Werk"), "edit accountproperties")
+                  Assert.Equal("Copy|" & sig & "|None||None|", uit)
+              End Sub)
+    End Sub
+
+    ' A drag over the box and a drop in it, as the mouse does; gives the effect, or the error.
+    Private Shared Function Slepen(ByVal tb As TextBox, ByVal data As DataObject) As String
+        Dim e As New DragEventArgs(data, 0, 10, 10, DragDropEffects.Copy Or DragDropEffects.Move, DragDropEffects.None)
+        Try
+            Roep(tb, "OnDragEnter", e) : Roep(tb, "OnDragOver", e) : Roep(tb, "OnDragDrop", e)
+        Catch ex As Exception
+            Return If(ex.InnerException, ex).GetType.Name
+        End Try
+        Return e.Effect.ToString
+    End Function
+
     <Fact>
     Public Sub GeneralSettingsAreKeptAndShownAtTheNextStart()
         Apart(Sub()
@@ -195,6 +233,10 @@ Public Class AccountTests
                                              d.CheckBox20.Checked = False
                                              d.TextBox16.Text = "Ontvangen."
                                              d.ComboBox3.Text = "14"
+                                             ' a server whose name begins with the next one's name stays
+                                             d.ComboBox4.Text = "Ziggo West"
+                                             d.TextBox20.Text = "smtp.west.nl"
+                                             d.Button5.PerformClick()
                                              d.ComboBox4.Text = "Ziggo"
                                              d.TextBox20.Text = "smtp.ziggo.nl"
                                              d.TextBox17.Text = "587"
@@ -204,6 +246,7 @@ Public Class AccountTests
                   f.SettingsButton.PerformClick()
                   Assert.True(tab2)
                   Assert.Equal({"Ziggo", "smtp.ziggo.nl", "", "", "587", "0", ""}, Module1.ingestSmtp)
+                  Assert.Equal({"Ziggo West", "Ziggo"}, Module1.gewoneSmtpServer.Select(Function(s) Split(s, ChrW(27))(0)))
                   f.Close()
                   ' the next start: Module1 as a start finds it
                   Module1.emailDataAlleenMetControl = False : Module1.autoOpenNwMail = False : Module1.mailGeluid = True
@@ -214,10 +257,13 @@ Public Class AccountTests
                   BijVenster(Of Dialog1)(Sub(d)
                                              getoond = String.Join("|", d.CheckBox10.Checked, d.CheckBox12.Checked, d.CheckBox15.Checked, d.CheckBox20.Checked,
                                                                    d.TextBox16.Text, d.ComboBox3.Text, d.ComboBox4.Text)
+                                             ' choosing the server whose name begins another's shows its own
+                                             d.ComboBox4.SelectedItem = "Ziggo West" : d.ComboBox4.SelectedItem = "Ziggo"
+                                             getoond &= "|" & d.TextBox20.Text
                                              d.Cancel_Button.PerformClick()
                                          End Sub)
                   f.SettingsButton.PerformClick()
-                  Assert.Equal("True|True|True|False|Ontvangen.|14|Ziggo", getoond)
+                  Assert.Equal("True|True|True|False|Ontvangen.|14|Ziggo|smtp.ziggo.nl", getoond)
                   Assert.Equal("smtp.ziggo.nl", Module1.ingestSmtp(1))
               End Sub)
     End Sub
