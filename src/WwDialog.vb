@@ -214,7 +214,7 @@ Partial Public Class WwDialog
                 keySrt = "d0"
                 Call ResetHierAlles()
             Else
-                ' An existing path becomes a file key (d2); a dropped name that is not an existing
+                ' A readable file becomes a file key (d2); a dropped name that is not a readable
                 ' file is used as plain text (d1).
                 If Not FileIngevuld(drgFls(0)) Then
                     keySrt = "d1"                       'geen file gevonden op de opgegeven plaats dus volledig tekst
@@ -224,9 +224,9 @@ Partial Public Class WwDialog
                 End If
             End If
         End If
-        ' More than one file refuses the drop and empties the box; otherwise the data stays in
-        ' Tb1.Tag for DragOver and DragDrop.
-        If drgFls Is Nothing OrElse drgFls.Count > 1 Then '
+        ' Nothing usable (d0) or more than one file refuses the drop and empties the box; otherwise
+        ' the data stays in Tb1.Tag for DragOver and DragDrop.
+        If drgFls(0) Is Nothing OrElse drgFls.Count > 1 Then '
             e.Effect = DragDropEffects.None
             keySrt = "d0"
             Tb1.Text = ""
@@ -238,26 +238,27 @@ Partial Public Class WwDialog
         End If
     End Sub
     ''' <summary>
-    ''' Returns True whenever the path exists, even when reading fails; keyInh and keyLen then keep
-    ''' their earlier values.
+    ''' Returns True when the path exists and the file was read into keyInh and keyLen. A file that
+    ''' exists but cannot be read (locked, no access) gives False, like a path that does not exist.
     ''' </summary>
     Private Function FileIngevuld(ByVal kStr As String) As Boolean
         If My.Computer.FileSystem.FileExists(kStr) Then
-            If Not keySrt.EndsWith("2") Then keySrt &= "2"
             Try
                 ' With encoding detection on, keyLen counts decoded characters, not bytes: a UTF-8
                 ' file holding only "é" is 2 bytes (5 with BOM) but gives keyLen 1.
-                Dim sR As New StreamReader(kStr, True)
-                Dim keyGrootte As Long = My.Computer.FileSystem.GetFileInfo(kStr).Length
-                Try
-                Catch ex As Exception
-                End Try
-                keyFilePdNm = kStr
-                keyInh = sR.ReadToEnd()
-                keyLen = Len(keyInh)
-                sR.Close()
+                Using sR As New StreamReader(kStr, True)
+                    Dim keyGrootte As Long = My.Computer.FileSystem.GetFileInfo(kStr).Length
+                    Try
+                    Catch ex As Exception
+                    End Try
+                    keyFilePdNm = kStr
+                    keyInh = sR.ReadToEnd()
+                    keyLen = Len(keyInh)
+                End Using
             Catch ex As Exception
+                Return False
             End Try
+            If Not keySrt.EndsWith("2") Then keySrt &= "2"
             FileIngevuld = True
         Else
             FileIngevuld = False
@@ -293,7 +294,7 @@ Partial Public Class WwDialog
             Label8.Text = "  -  No key!  -"
         Else
             ' OrElse matters: a keySrt already ending in 2 skips reading the file again; otherwise
-            ' FileIngevuld tries kStr as a path and, if it exists, loads it and appends "2".
+            ' FileIngevuld tries kStr as a path and, if it can be read, loads it and appends "2".
             If keySrt.EndsWith("2") OrElse FileIngevuld(kStr) Then              'er werd een file gevonden op de aangegeven plaats en we noemen de lengte van dat bestand
                 ' The length shown is the larger of the path length and the file content length.
                 If keyLen > sLn Then sLn = keyLen

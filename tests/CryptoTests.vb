@@ -87,6 +87,15 @@ Public Class CryptoTests
                   Assert.Equal("gesleept é", Sleutel(f, "1", Sub(d, tb) Slepen(tb, New DataObject(DataFormats.StringFormat, "gesleept é"))))
                   Assert.Equal("inhoud van het bestand", Sleutel(f, "1", Sub(d, tb) Slepen(tb, New DataObject(DataFormats.FileDrop, {bestand}))))
                   Assert.Equal("inhoud van het bestand", Sleutel(f, "1", Sub(d, tb) tb.Text = bestand))
+                  ' a file held open by another cannot be read: its name is the key, not the file dropped before it
+                  Dim vast = Path.Combine(Thuis, "vast.jpg")
+                  File.WriteAllText(vast, "vast")
+                  Using bezet As New FileStream(vast, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                      Assert.Equal(vast, Sleutel(f, "1", Sub(d, tb)
+                                                           Slepen(tb, New DataObject(DataFormats.FileDrop, {bestand}))
+                                                           Slepen(tb, New DataObject(DataFormats.FileDrop, {vast}))
+                                                       End Sub))
+                  End Using
               End Sub)
     End Sub
 
