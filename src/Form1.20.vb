@@ -782,7 +782,7 @@ Partial Public Class Form1
                                 HtmlStr = HtmlStr.Replace(TraceenRcpt, "")
                             Else
                                 Dim trcArr() As String = Split(inFO1.GrRgl.NotifData, "  -  ")
-                                trcArr(trcArr.Count - 1) = SpecTekensNaarHtml(trcArr(trcArr.Count - 1)) & " </font> <br />"
+                                trcArr(trcArr.Count - 1) = System.Net.WebUtility.HtmlEncode(trcArr(trcArr.Count - 1)) & " </font> <br />"
                                 HtmlStr = HtmlStr.Replace(TraceenRcpt, "<font style=""background-color: #ffff00""> notification of receipt requested " & trcArr(trcArr.Count - 1))
                             End If
                         End If
