@@ -437,11 +437,12 @@ XXX:
 
     Private Sub AttachOptellingBijwerken()
         With AttachList
-            ' A total row is added only for two or more files. Each size is read again from disk.
+            ' A total row is added only for two or more files. Each size is read again from disk;
+            ' a file gone from disk meanwhile counts for nothing.
             If .Items.Count > 1 Then
                 Dim som As Long = 0
                 For Each item As ListViewItem In .Items
-                    som += My.Computer.FileSystem.GetFileInfo(item.Text).Length
+                    If My.Computer.FileSystem.FileExists(item.Text) Then som += My.Computer.FileSystem.GetFileInfo(item.Text).Length
                 Next
                 Dim totaal As New ListViewItem With {.Text = ""}
                 FileGrootteMetKleurInvullen(totaal, som)

@@ -701,7 +701,7 @@ Partial Public Class Form1
                                     For Each idx In idxs
 
                                         ' laatste takes precedence
-                                        If idx = idxs.Count - 1 Then
+                                        If idx = idxs(idxs.Count - 1) Then
                                             sysIDX = idx
                                         End If
                                         ' With several To or Cc matches the user is asked

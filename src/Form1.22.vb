@@ -73,9 +73,10 @@ Partial Public Class Form1
             Application.DoEvents()
         End While
 
-        ' Strips wrapper tags and non-breaking spaces so a body of markup only counts as empty.
-        ' For example, "<body><span>&nbsp;</span></body>" becomes "" and yields "leeg".
-        rtbTxt = kopRtf.Replace(vbCrLf, "").Replace("<html>", "").Replace("</html>", "").Replace("<head>", "").Replace("</head>", "").Replace("<title>", "").Replace("</title>", "").Replace("<body>", "").Replace("</body>", "").Replace("<span>", "").Replace("</span>", "").Replace("&nbsp;", "").Trim()
+        ' Strips the JSON quotes that Regex.Unescape leaves (kopRtf keeps them), wrapper tags and
+        ' non-breaking spaces so a body of markup only counts as empty.
+        ' For example, "<body><span>&nbsp;</span></body>" with its quotes becomes "" and yields "leeg".
+        rtbTxt = kopRtf.Trim(""""c).Replace(vbCrLf, "").Replace("<html>", "").Replace("</html>", "").Replace("<head>", "").Replace("</head>", "").Replace("<title>", "").Replace("</title>", "").Replace("<body>", "").Replace("</body>", "").Replace("<span>", "").Replace("</span>", "").Replace("&nbsp;", "").Trim()
         If rtbTxt = "" Then
             rtbTxt = "leeg"
         Else
@@ -196,7 +197,8 @@ Partial Public Class Form1
                     End If
 
                     ' Stops after the item at index Count-3+1. With 5 items, indices 0–3 are
-                    ' handled and index 4 never is; with 1 item, index 0 is handled.
+                    ' handled and index 4, the total row that AttachOptellingBijwerken puts under
+                    ' two or more files, never is; with 1 item, index 0 is handled.
                     If alink.Index > AttachList.Items.Count - 3 Then
                         Exit For
                     End If
@@ -261,11 +263,11 @@ Partial Public Class Form1
 
                     ' Only the subject and the first 29 characters of the body go through
                     ' EncryptAsync here; the rest is appended unchanged and the whole block is
-                    ' encrypted again below. A body shorter than 29 characters makes Substring
-                    ' throw.
-                    cryptoStr = Await EncryptAsync(SubjTb.Text & Chr(28) & strBody.Substring(0, 29), pass, 1, 70)
+                    ' encrypted again below. A body shorter than 29 characters goes in whole,
+                    ' with an empty rest.
+                    cryptoStr = Await EncryptAsync(SubjTb.Text & Chr(28) & Mid(strBody, 1, 29), pass, 1, 70)
 
-                    zipgen = New StringBuilder(cryptoStr & Chr(28) & strBody.Substring(29))
+                    zipgen = New StringBuilder(cryptoStr & Chr(28) & Mid(strBody, 30))
 
                     SubjTb.Text = "PaleEncrypted message! "
                     SubjTb.Refresh()
@@ -284,8 +286,8 @@ Partial Public Class Form1
                         kink = Convert.ToBase64String(kink3)
 
                         ' Same 29-character split on the Base64 text. A file of 21 bytes or less
-                        ' encodes to 28 characters or fewer, so Substring(29) throws for it.
-                        zipgen.Append(Chr(29) & Await EncryptAsync(My.Computer.FileSystem.GetName(minibijlageArray(0)) & Chr(27) & minibijlageArray(1) & Chr(28) & kink.Substring(0, 29), pass, 1, 70) & Chr(28) & kink.Substring(29))
+                        ' encodes to 28 characters or fewer and goes in whole, with an empty rest.
+                        zipgen.Append(Chr(29) & Await EncryptAsync(My.Computer.FileSystem.GetName(minibijlageArray(0)) & Chr(27) & minibijlageArray(1) & Chr(28) & Mid(kink, 1, 29), pass, 1, 70) & Chr(28) & Mid(kink, 30))
 
                     Next
 
@@ -299,13 +301,14 @@ Partial Public Class Form1
                     Application.DoEvents()
                     CryptButton.Enabled = False
                     Navigeerwb(Application.CommonAppDataPath & "\Editor.html")
+                    ' The attachments now travel inside the encrypted block.
+                    AttachList.Clear()
                 End If
 
-                ' A cancelled dialog leaves strDisc empty, so the plain body is saved instead.
+                ' A cancelled dialog leaves strDisc empty, so the plain body is saved instead; the
+                ' attachment list stays for a later save or send.
                 If strDisc = "" Then strDisc = strBody
 
-                ' Runs whether or not the dialog was confirmed.
-                AttachList.Clear()
                 strBijlagen = ""
 
                 WachtCursorUit(Me)
@@ -339,7 +342,12 @@ Partial Public Class Form1
             Try
                 strWriter = New StreamWriter(folderCandidate & strAttachments, False, Encoding.UTF8)
             Catch ex As Exception
-
+                ' No draft file (e.g. no account chosen, so no path): nothing is saved.
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "PaleMail  -  save concept")
+                StatusLblExtra.Text = ""
+                Me.UseWaitCursor = False
+                WachtCursorUit(Me)
+                Exit Sub
             End Try
 
             If strDisc = "" Then strDisc = strBody
@@ -394,14 +402,14 @@ Partial Public Class Form1
                 Thread.Sleep(1000)
             End If
 
-            ' Despite the name, this holds the sender's full address. It is added to Bcc with a
+            ' Despite the name, this holds the sender's full address. It is added to Bcc after a
             ' ";" so a copy reaches the sender's mailbox for the fetch below, unless Bcc already
             ' contains it.
             absFromDomain = absFrom.Address.ToString()
             If BccTb.Text.Contains(absFromDomain) Then
                 absFromDomain = ""
             Else
-                absFromDomain &= ";"
+                absFromDomain = ";" & absFromDomain
             End If
 
             trnsprtVnaam = accSett(11, nodeFilter)

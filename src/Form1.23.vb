@@ -133,28 +133,35 @@ Partial Public Class Form1
                         ' The extension is whatever follows the last dot, lowercased, so
                         ' "C:\docs\Report.PDF" gives "pdf" and the type "application/pdf".
                         If mijnExts.Count > 1 Then ext = LCase(mijnExts(mijnExts.Count - 1))
-                        ' A path with no dot gives an empty extension, and that file is left out
-                        ' of the message without any error.
-                        If Len(ext) = 0 Then
+                        ' A path with no dot gives an empty extension and the generic type below;
+                        ' only an empty path is left out.
+                        If Len(mijnatt(0).Trim) = 0 Then
 
                         Else
                             Dim _type As String = "application/octet-stream"
                             Select Case ext
                                 Case "jpg", "png", "jpeg", "ico", "cur", "bmp", "gif", "tiff", "tif"
-                                    _type = "image/" & ext
+                                    _type = MimeKit.MimeTypes.GetMimeType("x." & ext)
                                 Case "pdf", "rtf", "zip", "bz2", _
                                     "ods", "odb", "odp", "odt", "odf", _
                                     "doc", "docx", "xls", "xlsx", "exe"
-                                    _type = "application/" & ext
+                                    _type = MimeKit.MimeTypes.GetMimeType("x." & ext)
                                 Case "html", "htm", "xml", "plain"
-                                    _type = "text/" & ext
+                                    _type = "text/" & If(ext = "htm", "html", ext)
                                 Case "eml", "e-mail"
                                     _type = "message/rfc822"
                                 Case Else
                                     _type = "application/octet-stream"
                             End Select
 
-                            Dim att2 = New Net.Mail.Attachment(mijnatt(0).Trim, _type)
+                            Dim att2 As Net.Mail.Attachment
+                            Try
+                                att2 = New Net.Mail.Attachment(mijnatt(0).Trim, _type)
+                            Catch
+                                ' The attachments opened so far are closed with the message.
+                                mijnMail.Dispose()
+                                Throw
+                            End Try
                             If mijnatt.Count > 1 Then
                                 If Len(mijnatt(1).Trim) = 0 Then
                                 Else

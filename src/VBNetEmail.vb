@@ -100,17 +100,17 @@ Public Class SMTP
                         If aantalpunten.Count > 1 Then
                             extensie = LCase(aantalpunten(aantalpunten.Count - 1))
                         End If
-                        ' A file whose name has no dot gets an empty extension and is not attached
-                        ' at all.
-                        If Len(extensie) Then
+                        ' A file whose name has no dot gets an empty extension and the generic
+                        ' type below.
+                        If Len(str(0).Trim) Then
                             Dim MIMEtype As String = "application/octet-stream" 'onbekend MIME type
                             Select Case extensie
                                 Case "jpg", "png", "jpeg", "ico", "cur", "bmp", "gif", "tiff", "tif"
-                                    MimeType = "image/" & extensie
+                                    MimeType = MimeKit.MimeTypes.GetMimeType("x." & extensie)
                                 Case "pdf", "rtf", "zip", "bz2", "ods", "odb", "odp", "odt", "odf", "doc", "docx", "xls", "xlsx", "exe"
-                                    MimeType = "application/" & extensie
+                                    MimeType = MimeKit.MimeTypes.GetMimeType("x." & extensie)
                                 Case "html", "htm", "xml", "plain"
-                                    MimeType = "text/" & extensie
+                                    MimeType = "text/" & If(extensie = "htm", "html", extensie)
                                 Case "eml", "e-mail"
                                     MimeType = "message/rfc822"
                                 Case Else
@@ -145,9 +145,10 @@ Public Class SMTP
 
         End With
 
+        Dim client As SmtpClient = Nothing
         Try
             'Send the msg
-            Dim client As New SmtpClient(smtpHost, smtpPort) With {.EnableSsl = usesSSL}
+            client = New SmtpClient(smtpHost, smtpPort) With {.EnableSsl = usesSSL}
             If usesSSL Then
                 ' Credentials are set only with SSL. If both name and password are empty, the
                 ' default Windows credentials are used. If only the name is empty, the from
@@ -166,11 +167,13 @@ Public Class SMTP
             ' 300000 ms is five minutes, which allows for large attachments on slow servers.
             client.Timeout = 300000
             client.Send(msg)
-            ' The message and client are disposed only after a successful send.
             msg.Dispose()
             client.Dispose()
             Return True
         Catch ex As Exception
+            ' A failed send frees the message (and its attachment files) and the client as well.
+            msg.Dispose()
+            If client IsNot Nothing Then client.Dispose()
             Return False
         End Try
     End Function

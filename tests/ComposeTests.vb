@@ -23,6 +23,8 @@ Public Class ComposeTests
                   Vak(c, "EditTb").Text = ""
                   Adres(c, "CcTb", "bob@example.org;")
                   Adres(c, "BccTb", "carla@example.org;")
+                  ' The user takes the ";" off in the box itself.
+                  Vak(c, "BccTb").Text = "carla@example.org"
                   Vak(c, "SubjTb").Text = "Offerte"
                   Typ(c, "<p>Hierbij de offerte.</p>")
                   Bijvoegen(c, bijlage)
@@ -138,6 +140,14 @@ Public Class ComposeTests
                   Assert.Contains("""to"" and ""cc"" and ""bcc"" are all empty...   ", meldingen)
                   Assert.True(c.SendButton.Enabled)
 
+                  ' No subject and an emptied editor.
+                  Vak(c, "SubjTb").Text = "" : Tekst(c).Text = ""
+                  meldingen.Clear()
+                  c.SendButton.PerformClick()
+                  Wacht(Function() c.StatusLbl1.Text = "Compose mail...")
+                  Assert.Contains("message is empty (no text, no subject)...   ", meldingen)
+                  Vak(c, "SubjTb").Text = "Leeg"
+
                   Dim van As String = c.FromList.Text
                   c.FromList.Text = ""
                   Adres(c, "ToTb", "anna@example.org;")
@@ -145,6 +155,16 @@ Public Class ComposeTests
                   c.SendButton.PerformClick()
                   Wacht(Function() c.StatusLbl1.Text = "Compose mail...")
                   Assert.Contains("""from"" is empty...   ", meldingen)
+
+                  ' A From of no account (typed, which on Windows leaves no item selected) has no concept
+                  ' folder: saving says so and the mail stays.
+                  c.FromList.SelectedIndex = -1 : c.FromList.Text = "ander@example.org"
+                  Dim melding As Func(Of String) = BijMsgBox("OK")
+                  c.SaveButton.PerformClick()
+                  Wacht(Function() melding() IsNot Nothing)
+                  Even()
+                  Assert.False(c.IsDisposed)
+                  Assert.NotEqual("concept saved", c.StatusLbl1.Text)
 
                   ' The account's SMTP server does not answer: the server's message, and the mail stays.
                   c.FromList.Text = van
