@@ -11,7 +11,7 @@ Partial Public Class Form1
         ' Errors in any branch are ignored, so the menu is still hidden and teLLer reset at the
         ' end.
         On Error Resume Next
-        Dim form2 As New Dialog1
+        Dim instellingenDlg As New Dialog1
         Select Case itm.Text
 
             Case "select / open"
@@ -34,7 +34,7 @@ Partial Public Class Form1
                 End If
 
             Case "add an e-mail account"
-                With form2
+                With instellingenDlg
                     .Text = "PaleMail  -  settings  -  new e-mailaccount"
                     .TabControl1.SelectedTab = .TabPage1
                     ' Same 1-based numbering as the edit case, which passes node index + 1, one
@@ -66,7 +66,7 @@ Partial Public Class Form1
 
             Case "edit accountproperties"
 
-                With form2
+                With instellingenDlg
                     .Text = "PaleMail  -  settings  -  edit account  « " + activNode.Text + " »"
                     .TabControl1.SelectedTab = .TabPage1
                     .Tag = activNode.Index + 1
@@ -134,7 +134,7 @@ Partial Public Class Form1
 
         End Select
 
-        form2 = Nothing
+        instellingenDlg = Nothing
         ContextMenuStrip1.Hide()
         teLLer = 0
 
@@ -228,13 +228,13 @@ Partial Public Class Form1
             recycL = FileIO.RecycleOption.DeletePermanently
         End If
 
-        Dim mySubject As String = ""
+        Dim mailNm As String = ""
         Dim myMapPdNm As String = filePd + "\" + r.Cells(0).Value.ToString
-        Dim myAttFfN As String = EchteFilePdNm(
+        Dim echtPdNm As String = EchteFilePdNm(
                                                myMapPdNm, 'invoer
                                                False,
                                                "", False, 'nu nog uitvoer
-                                               mySubject, False,
+                                               mailNm, False,
                                                "", False,
                                                ""
                                                )
@@ -244,15 +244,15 @@ Partial Public Class Form1
             ' The waste bin and the dialogs of these calls are the Windows shell's; elsewhere
             ' MailWeggooien does the same.
             If Environment.OSVersion.Platform <> PlatformID.Win32NT Then
-                MailWeggooien(myAttFfN, opT, recycL)
+                MailWeggooien(echtPdNm, opT, recycL)
                 ' Concept mails are stored as a directory, so they are removed with DeleteDirectory.
-            ElseIf mySubject.EndsWith("_paleconcept.eml") Then
+            ElseIf mailNm.EndsWith("_paleconcept.eml") Then
                 ' ThrowException makes a cancel in the shell dialog land in the Catch like any
                 ' failure.
-                My.Computer.FileSystem.DeleteDirectory(myAttFfN, opT, recycL, FileIO.UICancelOption.ThrowException)
+                My.Computer.FileSystem.DeleteDirectory(echtPdNm, opT, recycL, FileIO.UICancelOption.ThrowException)
 
             Else
-                My.Computer.FileSystem.DeleteFile(myAttFfN, opT, recycL, FileIO.UICancelOption.ThrowException)
+                My.Computer.FileSystem.DeleteFile(echtPdNm, opT, recycL, FileIO.UICancelOption.ThrowException)
 
             End If
             ' The second argument is True only for the last row of flSi.
@@ -556,7 +556,7 @@ NietalssmailEnOfLeeg:
     Private Sub GRID_RowPostPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles GRID.RowPostPaint
         ' Brush slots 1 to 3 are used, slot 0 never; n counts the overlays, at most 3.
         Dim myBrush(3) As SolidBrush, n As Integer = 0
-        Dim rHillos, subRcT, subRcT2, subRct3 As Rectangle
+        Dim rijRcT, subRcT, subRcT2, subRct3 As Rectangle
 
         With GRID.Rows(e.RowIndex)
 
@@ -595,17 +595,17 @@ NietalssmailEnOfLeeg:
 
             If n Then
                 e.ClipBounds = e.RowBounds
-                rHillos = e.ClipBounds
+                rijRcT = e.ClipBounds
                 subRct2 = e.ClipBounds
                 ' During a search the found cell (row lRij, column lCelNm) is left unpainted. Left
                 ' and right parts are filled separately, with a 5 px overlap on the right.
                 If zoek Then
                     If e.RowIndex.Equals(lRij) Then
                         With GRID.Columns(lCelNm)
-                            subRct2 = New Rectangle(Xcel() - 2, rHillos.Y, .Width, rHillos.Height)
+                            subRct2 = New Rectangle(Xcel() - 2, rijRcT.Y, .Width, rijRcT.Height)
                         End With
-                        subRcT = New Rectangle(rHillos.X, rHillos.Y, subRct2.X - rHillos.X, rHillos.Height)
-                        subRct3 = New Rectangle(subRct2.X + subRct2.Width - 5, rHillos.Y, rHillos.Width - subRct2.Width - subRct2.X + 5, rHillos.Height)
+                        subRcT = New Rectangle(rijRcT.X, rijRcT.Y, subRct2.X - rijRcT.X, rijRcT.Height)
+                        subRct3 = New Rectangle(subRct2.X + subRct2.Width - 5, rijRcT.Y, rijRcT.Width - subRct2.Width - subRct2.X + 5, rijRcT.Height)
                         VulDeRij(subRcT, myBrush, n, e)
                         e.PaintCellsContent(subRcT)
                         VulDeRij(subRct3, myBrush, n, e)
@@ -613,8 +613,8 @@ NietalssmailEnOfLeeg:
                         Exit Sub
                     End If
                 End If
-                VulDeRij(rHillos, myBrush, n, e)
-                e.PaintCellsContent(rHillos)
+                VulDeRij(rijRcT, myBrush, n, e)
+                e.PaintCellsContent(rijRcT)
             End If
 
         End With
@@ -651,7 +651,7 @@ NietalssmailEnOfLeeg:
         flSi.Clear()
         flSe.Clear()
         ' The 4-byte value is written as the shell's "Preferred DropEffect" format.
-        Dim dataFlItemsFormat() As Byte = {5, 0, 0, 0}
+        Dim voorkeurDropEffect() As Byte = {5, 0, 0, 0}
         Dim dragOpmaak As Stream
         For Each rij As DataGridViewRow In GRID.SelectedRows
             If Not inTern Then flSe.Add(filePd + "\" + rij.Cells(0).Value.ToString)
@@ -661,7 +661,7 @@ NietalssmailEnOfLeeg:
         flSi.Reverse()
         If inTern Then Exit Sub
         dragOpmaak = New MemoryStream(4)
-        dragOpmaak.Write(dataFlItemsFormat, 0, dataFlItemsFormat.Length)
+        dragOpmaak.Write(voorkeurDropEffect, 0, voorkeurDropEffect.Length)
         dObj = New DataObject
         dObj.SetData("FileDrop", True, flSe.ToArray)
         dObj.SetData("Preferred DropEffect", dragOpmaak)

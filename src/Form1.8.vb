@@ -272,25 +272,25 @@ Partial Public Class Form1
         ' And flash or drag highlight).
         If e.Node.Equals(activNode) AndAlso ContextMenuStrip1.Visible Or e.Node.Equals(activNode) AndAlso geelOfActiv Then
 
-            Dim bkl As Color = tekstKl
+            Dim activTekstKl As Color = tekstKl
             ' Even skins and skin 3 use a dark outline colour.
-            If (skiN Mod 2 = 0) Or skiN = 3 Then bkl = Color.DarkSlateGray
+            If (skiN Mod 2 = 0) Or skiN = 3 Then activTekstKl = Color.DarkSlateGray
             If (Not IsNothing(teopNode) AndAlso e.Node.Equals(teopNode)) OrElse e.Node.Name.StartsWith("sysaccount") Then
                 rTxT = New Rectangle(rTxT.X + 1, rTxT.Y + 1, rTxT.Width - 2, rTxT.Height - 2)
                 'Tekst B/W
                 If Not IsNothing(teopNode) AndAlso e.Node.Equals(teopNode) Then
-                    bkl = selBkl
+                    activTekstKl = selBkl
                 ElseIf Not e.Node.IsExpanded AndAlso Not IsNothing(teopNode) AndAlso teopNode.FullPath.Contains(e.Node.FullPath) Then
-                    bkl = selBkl
+                    activTekstKl = selBkl
                 Else
-                    bkl = accKl
+                    activTekstKl = accKl
                 End If
 
             Else
                 e.Graphics.FillRectangle(bcBr, e.Bounds)
             End If
             e.Graphics.FillRectangle(activBr, rTxT)
-            TextRenderer.DrawText(e.Graphics, e.Node.Text, fNT, IIf(e.Node.Name.StartsWith("sysaccount"), rTxT, e.Bounds), bkl, Color.Empty, IIf(e.Node.Name.StartsWith("sysaccount"), TextFormatFlags.Default, TextFormatFlags.VerticalCenter))
+            TextRenderer.DrawText(e.Graphics, e.Node.Text, fNT, IIf(e.Node.Name.StartsWith("sysaccount"), rTxT, e.Bounds), activTekstKl, Color.Empty, IIf(e.Node.Name.StartsWith("sysaccount"), TextFormatFlags.Default, TextFormatFlags.VerticalCenter))
         ElseIf Not e.Node.Equals(teopNode) AndAlso Not e.Node.Name.StartsWith("sysaccount") Then
             TextRenderer.DrawText(e.Graphics, e.Node.Text, fNT, e.Bounds, tekstKl, Color.Empty, TextFormatFlags.VerticalCenter)
         End If
@@ -367,13 +367,13 @@ Partial Public Class Form1
         If TREE.Cursor Is Cursors.WaitCursor OrElse beziG Then Exit Sub
 
         beziG = True
-        Dim acTiefselect As Boolean = False
+        Dim zelfdeNode As Boolean = False
         With TREE
             trHitInf = .HitTest(htLoc)
             If trHitInf.Location = TreeViewHitTestLocations.Label Or trHitInf.Location = TreeViewHitTestLocations.RightOfLabel Then
-                ' acTiefselect is True when the mouse is still on the same node as before. The
+                ' zelfdeNode is True when the mouse is still on the same node as before. The
                 ' menu is then kept, and a new node hides it.
-                If Not draG AndAlso Not IsNothing(activNode) Then acTiefselect = trHitInf.Node.Equals(activNode)
+                If Not draG AndAlso Not IsNothing(activNode) Then zelfdeNode = trHitInf.Node.Equals(activNode)
                 activNode = trHitInf.Node
             Else
                 activNode = Nothing
@@ -392,7 +392,7 @@ Partial Public Class Form1
 
             Else
                 .Cursor = Cursors.Hand
-                If Not acTiefselect Then
+                If Not zelfdeNode Then
                     teLLer = 1 : Me.ContextMenuStrip1.Hide()
                 ElseIf Me.ContextMenuStrip1.Visible Then
                     teLLer = 0
@@ -408,7 +408,7 @@ Partial Public Class Form1
     Private Sub TREE_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles TREE.DragOver
         ' KeyState 9 is the left button (1) plus Ctrl (8) and nothing else, so only a Ctrl-drag
         ' asks for a copy.
-        Dim splitsTsToets As Boolean = e.KeyState = 9
+        Dim kopieren As Boolean = e.KeyState = 9
         Dim ptr As Point = TREE.PointToScreen(New Point(0, 0))
 
         InstellenActivNode(New Point(MousePosition.X - ptr.X, MousePosition.Y - ptr.Y), True)
@@ -421,39 +421,39 @@ Partial Public Class Form1
                     ' Files from the grid need a FileDrop. They are refused on the root, account
                     ' and special nodes, which hold no mail folder of their own.
                     If Not e.Data.GetDataPresent(DataFormats.FileDrop) OrElse activNode.Name = "sysmyemail" OrElse activNode.Name = "sysemailaccountsgeensub" OrElse Strings.Left(activNode.Name, 10) = "sysaccount" OrElse activNode.Name = "sysemailattachmentsgeensub" OrElse activNode.Name = "sysemailrecyclergeensub" OrElse activNode.Name = "sysemailaddressbookgeensub" Then
-                        GoTo L_nWTekstBestEListE
+                        GoTo GeenDrop
                     End If
 
                     ' When the source offers only Copy, the drop is a copy even without Ctrl.
-                    If dragDropBetreft = 4 AndAlso e.AllowedEffect = DragDropEffects.Copy AndAlso Not e.AllowedEffect = DragDropEffects.Move Then splitsTsToets = True
+                    If dragDropBetreft = 4 AndAlso e.AllowedEffect = DragDropEffects.Copy AndAlso Not e.AllowedEffect = DragDropEffects.Move Then kopieren = True
                     'Tree -> Tree   ###############################################################################################################################################################
                 Case 2
                     ' A folder may not be dropped on its current parent, since that would not move
                     ' it. It may not be dropped on a node whose name ends in "geensub", because
                     ' those take no subfolders.
                     If Not e.Data.GetDataPresent(DataFormats.StringFormat) OrElse activNode Is dragNode.Parent OrElse Strings.Right(activNode.Name, 7) = "geensub" Then
-                        GoTo L_nWTekstBestEListE
+                        GoTo GeenDrop
                     End If
-                    splitsTsToets = False
+                    kopieren = False
 
                 Case 3
                     ' An account may only be dropped on another account. The drag string contains
                     ' its own path, which rules out dropping it onto itself.
                     If Not e.Data.GetDataPresent(DataFormats.StringFormat) Or e.Data.GetData(DataFormats.StringFormat).ToString.Contains(activNode.FullPath) Or Strings.Left(activNode.Name, 10) <> "sysaccount" Then
-                        GoTo L_nWTekstBestEListE
+                        GoTo GeenDrop
                     End If
-                    splitsTsToets = False
+                    kopieren = False
             End Select
             If Not actiV Then actiV = True : TREE.Refresh()
 
-            If splitsTsToets Then
+            If kopieren Then
                 e.Effect = DragDropEffects.Copy
             Else
                 e.Effect = DragDropEffects.Move
             End If
             Exit Sub
         End If
-L_nWTekstBestEListE:
+GeenDrop:
         If actiV Then actiV = False : TREE.Refresh()
 
         e.Effect = DragDropEffects.None
@@ -484,8 +484,8 @@ L_nWTekstBestEListE:
                 Case 1
                     'Attachments verplaatsen van Grid naar Tree
                     Dim flSl As New List(Of DataGridViewRow)()
-                    For Each grdVrij As DataGridViewRow In flSi
-                        MoveCopyEmail(e, "", grdVrij, flSl, pAth)
+                    For Each rij As DataGridViewRow In flSi
+                        MoveCopyEmail(e, "", rij, flSl, pAth)
                     Next
                     VerwijderGridRegels(flSl)
 
@@ -493,8 +493,8 @@ L_nWTekstBestEListE:
                     TREEsys.Refresh()
                 Case 2
                     'Node(dochter)(betkap) verplaatsen
-                    Dim fLnAaM As String() = Split(e.Data.GetData(DataFormats.StringFormat).ToString(), Chr(29))
-                    Dim oldPAth As String = dataPath & fLnAaM(0)
+                    Dim dragDelen As String() = Split(e.Data.GetData(DataFormats.StringFormat).ToString(), Chr(29))
+                    Dim oldPAth As String = dataPath & dragDelen(0)
                     Dim oldAAr As String() = Split(oldPAth, "\")
                     ' The target is the drop folder plus the last segment of the old path, so the
                     ' folder keeps its name.
@@ -516,19 +516,19 @@ L_nWTekstBestEListE:
                     Catch : End Try
                 Case 3
                     'Email account verplaatsen in lijst
-                    Dim fLnAaM As String() = Split(e.Data.GetData(DataFormats.StringFormat).ToString(), Chr(29))
+                    Dim dragDelen As String() = Split(e.Data.GetData(DataFormats.StringFormat).ToString(), Chr(29))
                     ' Both slots are Index + 1, so the account slots passed on are 1-based. The
                     ' index is the part after Chr(29) in the drag string.
-                    Dim highE As Integer = CInt(fLnAaM(1)) + 1
-                    Dim loW As Integer = treeDraggedTo.Index + 1
-                    Dim stap As Integer = Math.Sign(highE - loW)
-                    ' Example: dragging the account at index 4 onto index 1 gives highE 5, loW 2
+                    Dim vanPlek As Integer = CInt(dragDelen(1)) + 1
+                    Dim naarPlek As Integer = treeDraggedTo.Index + 1
+                    Dim stap As Integer = Math.Sign(vanPlek - naarPlek)
+                    ' Example: dragging the account at index 4 onto index 1 gives vanPlek 5, naarPlek 2
                     ' and stap 1, so the calls are (5,2), (2,3), (3,4), (4,5). Dragging 1 onto 4
                     ' runs the other way with stap -1. DragOver refuses a drop of an account onto
                     ' itself, so stap is never 0 here.
-                    For i = loW To highE Step stap
-                        If i = loW Then
-                            SchrijfAccountWegAsync(highE, i)
+                    For i = naarPlek To vanPlek Step stap
+                        If i = naarPlek Then
+                            SchrijfAccountWegAsync(vanPlek, i)
                         Else
                             SchrijfAccountWegAsync(i - stap, i)
                         End If
@@ -579,11 +579,11 @@ L_nWTekstBestEListE:
             ReplyKnoppenAanpassen()
         Else
             gridAutoSel = True
-            For Each rWv As DataGridViewRow In flSl
+            For Each rij As DataGridViewRow In flSl
                 ' gridAutoSel stays True until the last row, so only the last removal runs the
                 ' normal selection handling.
-                If flSl.IndexOf(rWv) = flSl.Count - 1 Then gridAutoSel = False
-                VerwijderRow(rWv, flSl.IndexOf(rWv) = flSl.Count - 1)
+                If flSl.IndexOf(rij) = flSl.Count - 1 Then gridAutoSel = False
+                VerwijderRow(rij, flSl.IndexOf(rij) = flSl.Count - 1)
             Next
 
         End If

@@ -75,26 +75,26 @@ Partial Public Class Form1
 
         ' Any effect other than Move is treated as a copy.
         Dim verplaats As Boolean = e.Effect = DragDropEffects.Move
-        Dim filtr As String = ""
+        Dim mailNm As String = ""
 
         ' With a row and no path, the real file is resolved from filePd and the name in cell 0.
-        ' With a path, its file name is the filter.
+        ' With a path, its own file name is taken.
         If Not r Is Nothing AndAlso f = "" Then
             Dim gekozen As String = filePd & "\" & r.Cells(0).Value.ToString
-            f = EchteFilePdNm(gekozen, False, "", False, filtr, False, "", False, "")
+            f = EchteFilePdNm(gekozen, False, "", False, mailNm, False, "", False, "")
         Else
-            filtr = My.Computer.FileSystem.GetFileInfo(f).Name
+            mailNm = My.Computer.FileSystem.GetFileInfo(f).Name
         End If
 
         ' The file name is appended to the target without a separator, so nwPdNm must already end
         ' in "\". For example, "D:\Mail\Inbox\" becomes "D:\Mail\Inbox\a.eml".
-        nwPdNm &= filtr
+        nwPdNm &= mailNm
 
         If verplaats Then
             Try
                 ' Concept mails ending in "_paleconcept.eml" are stored as folders, so they are
                 ' moved and copied as directories.
-                If filtr.EndsWith("_paleconcept.eml") Then
+                If mailNm.EndsWith("_paleconcept.eml") Then
                     ' With ThrowException, a user cancel in the system dialog raises an exception
                     ' and ends the method silently.
                     My.Computer.FileSystem.MoveDirectory(f, nwPdNm, UIOption.AllDialogs, UICancelOption.ThrowException)
@@ -123,7 +123,7 @@ Partial Public Class Form1
             End If
         Else
             Try
-                If filtr.EndsWith("_paleconcept.eml") Then
+                If mailNm.EndsWith("_paleconcept.eml") Then
                     My.Computer.FileSystem.CopyDirectory(f, nwPdNm, UIOption.AllDialogs, UICancelOption.ThrowException)
                 Else
                     ' FileIO.FileSystem itself: Mono's My.Computer.FileSystem.CopyFile with dialogs
