@@ -40,16 +40,13 @@ Partial Public Class Form1
                     ' Same 1-based numbering as the edit case, which passes node index + 1, one
                     ' step further: with accUB = 2 the new account gets Tag 4.
                     .Tag = accUB + 2
-                    Dim s = .ShowDialog
 
-                    If s = DialogResult.OK Then
+                    If .ShowDialog = DialogResult.OK Then
                         NieuwOfGewijzAccount()
                     End If
                 End With
             Case "add subfolder (directory)"
-                Dim tJar As Integer
                 DoubleBuffered = True
-                Dim siNody As DoubleBufferedTreeViewMetScrollEvent = TREE
                 actiV = True
                 activNode.Nodes.Add("# new ")
                 activNode.Expand()
@@ -57,11 +54,9 @@ Partial Public Class Form1
 
                 ' Height fits every node, counting subtrees, plus 50 px. For example, 20 nodes of
                 ' 16 px give 370.
-                tJar = siNody.GetNodeCount(True) * siNody.ItemHeight + 50
-                siNody.Height = tJar
-                siNody.Refresh()
+                TREE.Height = TREE.GetNodeCount(True) * TREE.ItemHeight + 50
+                TREE.Refresh()
                 GeefNodeNaam()
-                siNody = Nothing
 
 
             Case "edit accountproperties"
@@ -71,9 +66,8 @@ Partial Public Class Form1
                     .TabControl1.SelectedTab = .TabPage1
                     .Tag = activNode.Index + 1
                     'Tag 1 <> TagWaarde (opstarten) actieve node index + 1
-                    Dim s = .ShowDialog
 
-                    If s = DialogResult.OK Then NieuwOfGewijzAccount()
+                    If .ShowDialog = DialogResult.OK Then NieuwOfGewijzAccount()
                 End With
 
 
@@ -623,10 +617,9 @@ NietalssmailEnOfLeeg:
     End Sub
 
     Private Sub VulDeRij(ByVal rcT As Rectangle, ByVal cBr() As SolidBrush, ByVal klrN As Integer, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs)
-        Dim m As Integer = klrN
         ' Each brush is drawn 2 px further in on every side. For example, a 22 px row gives
         ' heights 22, 18 and 14, like nested frames.
-        For w As Integer = 1 To m
+        For w As Integer = 1 To klrN
             e.Graphics.FillRectangle(cBr(w), rcT)
             rcT = New Rectangle(rcT.X + 2, rcT.Y + 2, rcT.Width - 4, rcT.Height - 4)
         Next

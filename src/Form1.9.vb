@@ -330,10 +330,9 @@ Partial Public Class Form1
                 Exit Sub
             End If
             If drslt = Windows.Forms.DialogResult.OK Then
-                Dim nwTxt As String = antwoord.ToString
-                grHitCell.Value = nwTxt
+                grHitCell.Value = antwoord
                 ' An unchanged entry keeps the flag that earlier edits and drops set.
-                If nwTxt <> txt Then AdrBoekGewijz = True
+                If antwoord <> txt Then AdrBoekGewijz = True
             End If
         End If
 
@@ -361,15 +360,13 @@ Partial Public Class Form1
                 Dim adrs As Net.Mail.MailAddress = RijpAdres(txt)
                 Dim mailHost As String = "@" & adrs.Host
 
-                Dim aPBNieuw1 As MsgBoxResult = _
-                MsgBox("Mail from the mailaddress that you put into the black list will be filtered out." _
+                If MsgBox("Mail from the mailaddress that you put into the black list will be filtered out." _
                 & vbNewLine _
                 & vbNewLine _
                 & "The hostname in the mailaddress is  « " & mailHost & " »" _
                 & vbNewLine _
                 & vbNewLine _
-                & "Click  « YES »  if you want all the mail from this host to be filtered out...", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "PaleMail  -  black list")
-                If aPBNieuw1 = MsgBoxResult.Yes Then
+                & "Click  « YES »  if you want all the mail from this host to be filtered out...", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "PaleMail  -  black list") = MsgBoxResult.Yes Then
                     txt = mailHost
                     cel.Value = txt
                     ADRESgrid.Refresh()
@@ -383,24 +380,21 @@ Partial Public Class Form1
                     If aantal > 2 Then
                         Dim eind2delen As String = delen(aantal - 2) & "." & delen(aantal - 1)
                         If Len(delen(0)) > 2 Then
-                            Dim aPBNieuw2 As MsgBoxResult = _
-                            MsgBox("The hostname consists of several parts. The first part is  « " & delen(0) & " »" _
+                            ' The final-part offer appears only when the first-part offer is
+                            ' declined, so at most one of the two shortenings is chosen.
+                            If MsgBox("The hostname consists of several parts. The first part is  « " & delen(0) & " »" _
                                 & vbNewLine _
                                 & vbNewLine _
                                 & "Spammers often use different names after the first part of the hostname." _
                                 & vbNewLine _
                                 & vbNewLine _
-                                & "Click  « YES »  if you want all the mail from this first part to be filtered out...", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "PaleMail  -  black list")
-                            ' The final-part offer appears only when the first-part offer is
-                            ' declined, so at most one of the two shortenings is chosen.
-                            If aPBNieuw2 = MsgBoxResult.Yes Then
+                                & "Click  « YES »  if you want all the mail from this first part to be filtered out...", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "PaleMail  -  black list") = MsgBoxResult.Yes Then
                                 txt = delen(0)
                             ElseIf Len(eind2delen) > 2 Then
-                                Dim aPBNieuw3 As MsgBoxResult = MsgBox("The final part of the hostname is  « " & eind2delen & " »" _
+                                If MsgBox("The final part of the hostname is  « " & eind2delen & " »" _
                                     & vbNewLine _
                                     & vbNewLine _
-                                    & "Click  « YES »  if you want all the mail from this final part to be filtered out...", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "PaleMail  -  black list")
-                                If aPBNieuw3 = MsgBoxResult.Yes Then
+                                    & "Click  « YES »  if you want all the mail from this final part to be filtered out...", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "PaleMail  -  black list") = MsgBoxResult.Yes Then
                                     txt = eind2delen
                                 End If
                             End If
