@@ -299,13 +299,11 @@ Partial Public Class Form1
             End If
 
             If vrageN AndAlso aantLeft > 1 Then
-                ' OkCancel (1) Or AbortRetryIgnore (2) gives 3, the YesNoCancel style, which is
-                ' why Yes and Cancel are tested.
                 Select Case MsgBox("There are " & aantLeft & " more selected files." + vbCrLf + vbCrLf + _
                                    "Yes to all?" + vbCrLf + vbCrLf + _
                                    "Or no to check the rest?" + vbCrLf + vbCrLf + _
                                    "Or cancel to stop the delete-action now?", _
-                                   MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question Or vbMsgBoxSetForeground, "PaleMail  -  delete e-mailselection")
+                                   MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question Or vbMsgBoxSetForeground, "PaleMail  -  delete e-mailselection")
 
                     Case MsgBoxResult.Yes
                         ' The ByRef option makes all remaining rows delete without confirm
@@ -483,7 +481,7 @@ NietalssmailEnOfLeeg:
     End Sub
 
     Private Sub Form1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
-        If e.KeyCode.ToString = "Delete" AndAlso GRID.SelectedRows.Count > 0 Then
+        If e.KeyCode = Keys.Delete AndAlso GRID.SelectedRows.Count > 0 Then
             delCurPos = MousePosition
             VerwijderSelectie()
         End If
