@@ -585,7 +585,7 @@ NietalssmailEnOfLeeg:
                 End If
             End If
 
-            If n Then
+            If n > 0 Then
                 e.ClipBounds = e.RowBounds
                 rijRcT = e.ClipBounds
                 subRct2 = e.ClipBounds

@@ -111,7 +111,6 @@ Partial Public Class Form1
                     WachtCursorUit(Me)
                 End If
             Catch ex As Exception
-                nwPdNm = ""
                 Exit Sub
             End Try
             ' The caller's list collects only rows that were actually moved, and only when a row
@@ -410,7 +409,7 @@ Partial Public Class Form1
 
             End If
             If cel.ColumnIndex = 2 Then
-                Dim aPBNieuw As MsgBoxResult = MsgBox("You can still edit every blacklist-entry bij doubleclicking it. " _
+                MsgBox("You can still edit every blacklist-entry bij doubleclicking it. " _
                         & vbNewLine _
                         & vbNewLine _
                         & "You can also delete it by dragging it onto the red list.", MsgBoxStyle.Information, "PaleMail  -  black list")
@@ -464,10 +463,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ADRESgrid_DragLeave(sender As Object, e As EventArgs) Handles ADRESgrid.DragLeave
-        Try  ' Nothing is not allowed as argument....
-            dObj = Nothing
-        Catch ex As Exception
-        End Try
+        dObj = Nothing
     End Sub
 
     Private Sub AdresboekSluiten()
