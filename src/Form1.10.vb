@@ -97,7 +97,7 @@ Partial Public Class Form1
                 Activate()
 
             Case "delete selected item(s)"
-                VerwijderSelectie() ' delcurpos is reeds standaard op mouse positie
+                VerwijderSelectie() ' delCurPos wordt alleen bij de Delete-toets gezet
 
             Case "delete this item"
                 VerwijderSelectie(GRID.Rows.Item(grHitInf.RowIndex))
@@ -385,7 +385,7 @@ Afronden:
         Return True
     End Function 'Dirkanweg
 
-    Private Sub GridScrollInstellen() ' nettere nu
+    Private Sub GridScrollInstellen()
 
         Dim xGRID As DataGridView = GRIDsys
 
