@@ -294,26 +294,26 @@ klaar:
             ' forward when setting 19 is off, and into any kind when setting 20 is off.
             If soorT = "NewButton" OrElse (soorT = "ForwardButton" AndAlso
                     Not CBool(accSett(19, accIndex)) OrElse Not CBool(accSett(20, accIndex))) Then
-                Dim Sett As String = ""
+                Dim handtekeningHtml As String = ""
                 Try
-                    Dim handTeKst As New IO.StreamReader(accSett(17, accIndex), True)
-                    Sett = handTeKst.ReadToEnd
-                    handTeKst.Close()
-                    If Not Sett = "" Then
+                    Dim handtekeningLezer As New IO.StreamReader(accSett(17, accIndex), True)
+                    handtekeningHtml = handtekeningLezer.ReadToEnd
+                    handtekeningLezer.Close()
+                    If Not handtekeningHtml = "" Then
                         ' The unique id scopes the body attributes, which become CSS, to this
                         ' section alone. If UniekNummer returned 42, the rule would be
                         ' "#palehtek42 { ... }".
-                        Dim ulN As String = "palehtek" & UniekNummer()
+                        Dim sectieId As String = "palehtek" & UniekNummer()
                         Dim restHtml As String = ""
                         Dim allHtml As String = ""
-                        Dim hT As String = BlokUitHtml(Sett, "body", "", True, True, allHtml, restHtml)
-                        If hT <> "" Then hT = "<section id=""" & ulN & """" & allHtml & ">" & hT & "</section>"
+                        Dim hT As String = BlokUitHtml(handtekeningHtml, "body", "", True, True, allHtml, restHtml)
+                        If hT <> "" Then hT = "<section id=""" & sectieId & """" & allHtml & ">" & hT & "</section>"
                         ' Head content and style are added to aanvHead through ByRef, even when
                         ' the body block is empty. An unreadable file returns "".
                         aanvHead &= BlokUitHtml(restHtml, "head", "", True)
                         allHtml = PreStrOmgezet(allHtml)
                         If Not allHtml = "" Then
-                            allHtml = "<style> #" & ulN & "   {  " & allHtml & "  }   </style>"
+                            allHtml = "<style> #" & sectieId & "   {  " & allHtml & "  }   </style>"
                             aanvHead &= vbCrLf & allHtml & vbCrLf
                         End If
                         Return hT
@@ -406,29 +406,28 @@ klaar:
     ''' </summary>
     Private Function GeenMatchMetFromOfTo(zoekString As String) As String
         Dim strArray() As String = zoekString.Split(CChar(vbTab), ","c, ";"c)
-        Dim bAckstrList As String = ""
+        Dim terugAdressen As String = ""
         For Each sT As String In strArray
             Dim mZoekString As String = sT & ";"
             mZoekString = mZoekString.Replace(".", "")
-            Dim onLY As String = sT
-            Dim eokeRrst As MailAddress
+            Dim mailAdres As MailAddress
 
-            If Not onLY = "" AndAlso Not LCase(onLY).Contains("noreply") _
-                    AndAlso Not LCase(onLY).Contains("no-reply") _
-                    AndAlso Not LCase(onLY).Contains("no.reply") _
-                    AndAlso Not LCase(onLY).Contains("undisclosed") Then
+            If Not sT = "" AndAlso Not LCase(sT).Contains("noreply") _
+                    AndAlso Not LCase(sT).Contains("no-reply") _
+                    AndAlso Not LCase(sT).Contains("no.reply") _
+                    AndAlso Not LCase(sT).Contains("undisclosed") Then
                 Try
-                    eokeRrst = New MailAddress(onLY.Trim) 'An exception is thrown on invalid string
-                    Dim mTestAdres As String = eokeRrst.User.Replace(".", "") & "@" & eokeRrst.Host
-                    If Not ToTb.Text.Contains(eokeRrst.Address) AndAlso Not ToTb.Text.Contains(mTestAdres) AndAlso
-                        Not FromList.Text.Contains(eokeRrst.Address) AndAlso Not FromList.Text.Contains(mTestAdres) Then
-                        bAckstrList &= (onLY & ";")
+                    mailAdres = New MailAddress(sT.Trim) 'An exception is thrown on invalid string
+                    Dim mTestAdres As String = mailAdres.User.Replace(".", "") & "@" & mailAdres.Host
+                    If Not ToTb.Text.Contains(mailAdres.Address) AndAlso Not ToTb.Text.Contains(mTestAdres) AndAlso
+                        Not FromList.Text.Contains(mailAdres.Address) AndAlso Not FromList.Text.Contains(mTestAdres) Then
+                        terugAdressen &= (sT & ";")
                     End If
                 Catch ex As Exception
                 End Try
             End If
         Next
-        Return bAckstrList
+        Return terugAdressen
     End Function
 
     ''' <summary>
@@ -524,12 +523,12 @@ klaar:
     End Sub
 
     Private Sub MaakDirErbij(n As TreeNode)
-        Dim fileArray As String
+        Dim mapPad As String
         With My.Computer.FileSystem
             Try
                 ' CreateDirectory leaves an existing folder in place. Failures are ignored.
-                fileArray = .CombinePath(dataPath, n.FullPath)
-                .CreateDirectory(fileArray)
+                mapPad = .CombinePath(dataPath, n.FullPath)
+                .CreateDirectory(mapPad)
             Catch ex As Exception
                 '(onschuldig)
             End Try
@@ -542,14 +541,14 @@ klaar:
 
         'alle subdirs van myDir in collection:
         For Each d As System.IO.DirectoryInfo In myDir.GetDirectories
-            Dim mOgluKNod As Boolean = False 'standard: nood bestaat nog niet
+            Dim nodeBestaat As Boolean = False 'standard: nood bestaat nog niet
             For Each o As TreeNode In n.Nodes
                 ' Text is compared case-sensitively. An existing node is searched further down
                 ' even when it ends in "geensub".
-                If o.Text.Equals(d.Name) Then mOgluKNod = True : MaakNodesBijSubDirs(o) : Exit For
+                If o.Text.Equals(d.Name) Then nodeBestaat = True : MaakNodesBijSubDirs(o) : Exit For
             Next
 
-            If Not mOgluKNod Then 'nieuw nood:
+            If Not nodeBestaat Then 'nieuw nood:
                 ' New folders become nodes only under nodes that do not end in "geensub".
                 If Not n.Name.EndsWith("geensub") Then
                     n.Nodes.Add(d.Name) : laatsteNode = n.LastNode : MaakNodesBijSubDirs(n.LastNode)
