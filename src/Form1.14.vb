@@ -45,10 +45,10 @@ Partial Public Class Form1
 
 
             ' Clamped so getoondLevel never indexes past the end of nTreeW.
-            Dim nSw = Math.Min(getoondLevel, UBound(nTreeW))
+            Dim levelIdx = Math.Min(getoondLevel, UBound(nTreeW))
             'begin op minimum breedte veren controleer of widening nodig is
 
-            SplitTREE.SplitterDistance = Math.Max(nTreeNmW + nScrBr + 3, nTreeW(nSw) + nAantW + nScrBr + 10)
+            SplitTREE.SplitterDistance = Math.Max(nTreeNmW + nScrBr + 3, nTreeW(levelIdx) + nAantW + nScrBr + 10)
 
 
             TREE.Width = SplitTREE.SplitterDistance - 1
@@ -77,7 +77,7 @@ Partial Public Class Form1
     ''' The title label cursor doubles as the window state flag: Default means maximized and SizeAll
     ''' means normal. Controls with a Hand cursor keep it, and the max glyph follows the flag.
     ''' </summary>
-    Private Sub NormOfMaxCursor(ByVal ssender As System.Object, ByVal e As System.EventArgs) Handles TitelLbl.CursorChanged
+    Private Sub NormOfMaxCursor(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TitelLbl.CursorChanged
         If Not inTro Then
             For Each cntrL As Control In PanelMetAlleKnoppen.Controls
                 If Not cntrL.Cursor Is Cursors.Hand Then
@@ -176,13 +176,13 @@ Partial Public Class Form1
     Private Sub Skin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkinLbl2.Click, SkinLbl3.Click, SkinLbl4.Click, SkinLbl5.Click, SkinLbl6.Click, SkinLbl1.Click
         ' Saved before skiN changes, so grid rows are recolored only when the new skin's send
         ' color differs.
-        Dim skNw = verzKlSkin(skiN)
+        Dim vorigVerzKl = verzKlSkin(skiN)
         ' The skin number is the last character of the label name, so SkinLbl1..6 give 1..6.
         skiN = CInt(Microsoft.VisualBasic.Strings.Right(CType(sender, Label).Name, 1))
         SkinInstellen(Me, bKl, fKl, skiN)
         TitelBalkKleuren(True)
         SkinLbl1.ForeColor = fKlSkin(1)
-        If Not verzKlSkin(skiN).Equals(skNw) Then
+        If Not verzKlSkin(skiN).Equals(vorigVerzKl) Then
             For Each rw As DataGridViewRow In GRID.Rows
                 GridRegelVerzendKleur(rw)
             Next
@@ -207,17 +207,17 @@ Partial Public Class Form1
         ToggleSkinLabels(True)
     End Sub
 
-    Private Sub Me_MouseDown(ByVal studaW As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown, IcoonPbox.MouseDown, TitelLbl.MouseDown, OpvulLabelBack.MouseDown, OpvulLabelPrint.MouseDown, OpvulLabelPrintPreview.MouseDown, OpvulLabelReplyAll.MouseDown, OpvulLabelReplySender.MouseDown, OpvulLabelForwardMail.MouseDown, OpvulLabelNewMail.MouseDown, OpvulLabelSaveConcept.MouseDown, OpvulLabelCrypt.MouseDown, OpvulLabelSkin.MouseDown, VulLabelVariabel.MouseDown
+    Private Sub Me_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown, IcoonPbox.MouseDown, TitelLbl.MouseDown, OpvulLabelBack.MouseDown, OpvulLabelPrint.MouseDown, OpvulLabelPrintPreview.MouseDown, OpvulLabelReplyAll.MouseDown, OpvulLabelReplySender.MouseDown, OpvulLabelForwardMail.MouseDown, OpvulLabelNewMail.MouseDown, OpvulLabelSaveConcept.MouseDown, OpvulLabelCrypt.MouseDown, OpvulLabelSkin.MouseDown, VulLabelVariabel.MouseDown
         ' A right click, or any click on the icon, opens the system menu at the pointer; other
         ' buttons start dragging until MouseUp stops SizeTimer.
-        If MouseButtons = Windows.Forms.MouseButtons.Right OrElse studaW Is IcoonPbox Then
+        If MouseButtons = Windows.Forms.MouseButtons.Right OrElse sender Is IcoonPbox Then
             SendMessage(Me.Handle, WM_GETSYSMENU, 0, DWord(MousePosition.X, MousePosition.Y))
         Else
             MeMouseDown(Me)
             SizeTimer.Enabled = True
         End If
     End Sub
-    Private Sub Me_MouseUp(ByVal studaW As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp, IcoonPbox.MouseUp, TitelLbl.MouseUp, OpvulLabelBack.MouseUp, OpvulLabelPrint.MouseUp, OpvulLabelPrintPreview.MouseUp, OpvulLabelReplyAll.MouseUp, OpvulLabelReplySender.MouseUp, OpvulLabelForwardMail.MouseUp, OpvulLabelNewMail.MouseUp, OpvulLabelSaveConcept.MouseUp, OpvulLabelCrypt.MouseUp, OpvulLabelSkin.MouseUp, VulLabelVariabel.MouseUp
+    Private Sub Me_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp, IcoonPbox.MouseUp, TitelLbl.MouseUp, OpvulLabelBack.MouseUp, OpvulLabelPrint.MouseUp, OpvulLabelPrintPreview.MouseUp, OpvulLabelReplyAll.MouseUp, OpvulLabelReplySender.MouseUp, OpvulLabelForwardMail.MouseUp, OpvulLabelNewMail.MouseUp, OpvulLabelSaveConcept.MouseUp, OpvulLabelCrypt.MouseUp, OpvulLabelSkin.MouseUp, VulLabelVariabel.MouseUp
         SizeTimer.Enabled = False
     End Sub
 #End Region 'titelbalkbuttons
@@ -517,19 +517,19 @@ Partial Public Class Form1
     ''' </summary>
     Private Function BuForm() As Boolean
 
-        Dim uNDParent As IntPtr, frM = Me.Handle, pArnt = GetParent(frM), mOUSEwIN As IntPtr = WindowFromPoint(MousePosition)
+        Dim vorigeWin As IntPtr, frM = Me.Handle, pArnt = GetParent(frM), mOUSEwIN As IntPtr = WindowFromPoint(MousePosition)
 
-        On Error GoTo tIKtip
-        While Not mOUSEwIN = pArnt AndAlso Not mOUSEwIN = uNDParent
+        On Error GoTo bijFout
+        While Not mOUSEwIN = pArnt AndAlso Not mOUSEwIN = vorigeWin
             If mOUSEwIN = frM Then
                 Return False
             Else
-                uNDParent = mOUSEwIN
+                vorigeWin = mOUSEwIN
             End If
             mOUSEwIN = GetParent(mOUSEwIN)
         End While
         Return True
-tIKtip:
+bijFout:
         Return True
     End Function
 
