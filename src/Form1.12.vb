@@ -25,8 +25,8 @@ Partial Public Class Form1
             If metInvullen Then
                 ' Drafts are folders named *_paleconcept.eml, so the count is the top-level .eml
                 ' files plus those folders. For example, 5 files and 2 drafts give "7".
-                Dim nn As Integer = My.Computer.FileSystem.GetDirectories(mDir, FileIO.SearchOption.SearchTopLevelOnly, "*_paleconcept.eml").Count
-                tN.Tag = (My.Computer.FileSystem.GetFiles(mDir, FileIO.SearchOption.SearchTopLevelOnly, "*.eml").Count + nn).ToString
+                Dim aantalConcepten As Integer = My.Computer.FileSystem.GetDirectories(mDir, FileIO.SearchOption.SearchTopLevelOnly, "*_paleconcept.eml").Count
+                tN.Tag = (My.Computer.FileSystem.GetFiles(mDir, FileIO.SearchOption.SearchTopLevelOnly, "*.eml").Count + aantalConcepten).ToString
             End If
             If metMeten Then
                 wW = TextRenderer.MeasureText(tN.Tag.ToString, TREEsys.Font).Width
