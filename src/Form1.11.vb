@@ -41,8 +41,6 @@ Partial Public Class Form1
                     GoTo klaar
                 Else
 
-                    If oRow Is Nothing Then GoTo deelKlaar
-
                     ' Picks the selected row nearest to oRow and stops once distances grow again.
                     ' Example: oRow at index 5 and selected rows met as 8, 7, 6 (count 3) give
                     ' distances 3, 2, 1, so row 6 is opened.
@@ -51,9 +49,7 @@ Partial Public Class Form1
                     For Each sRij As DataGridViewRow In gridTeCheC.SelectedRows
                         Dim verSchiLo As Integer = Math.Abs(sRij.Index - oRow.Index)
                         verSchiL = Math.Min(verSchiL, verSchiLo)
-                        If verSchiL >= nuSelectieCount Then
-                        ElseIf verSchiLo <= verSchiL Then
-                        Else
+                        If verSchiL < nuSelectieCount AndAlso verSchiLo > verSchiL Then
                             Exit For
                         End If
                         saveRow = sRij
@@ -174,8 +170,6 @@ klaar:
         If Not PMheeftFocus() Then Return False
         If IsNothing(actieveForm) Then Return True
         If Me.WindowState = FormWindowState.Maximized AndAlso Not maxNeutraal Then Return False
-        'met maximized kan vorige form ook actief zijn(momentane niet)
-        If Not IsNothing(actieveForm) Then Return True
         Return True
     End Function
     Private Function PMheeftFocus() As Boolean
@@ -408,8 +402,6 @@ klaar:
         Dim strArray() As String = zoekString.Split(CChar(vbTab), ","c, ";"c)
         Dim terugAdressen As String = ""
         For Each sT As String In strArray
-            Dim mZoekString As String = sT & ";"
-            mZoekString = mZoekString.Replace(".", "")
             Dim mailAdres As MailAddress
 
             If Not sT = "" AndAlso Not LCase(sT).Contains("noreply") _
