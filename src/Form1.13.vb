@@ -312,7 +312,6 @@ Partial Public Class Form1
                     fS.Close()
                 Catch ex As Exception
                 End Try
-                Exit Sub
         End Select
     End Sub
 

@@ -34,7 +34,6 @@ Partial Public Class Form1
         If Me.Name = "SysForm" AndAlso Not inTro Then
 
             'controleer of zichtbaar en zet met code value nScrBr
-            GetWindowLong(TREE.Handle, GWL_STYLE)
             ' WS_VSCROLL in the window style tells whether the tree shows a vertical scrollbar, so
             ' its width is added only then.
             If (GetWindowLong(TREE.Handle, GWL_STYLE) And WS_VSCROLL) <> 0 Then
@@ -352,8 +351,10 @@ Partial Public Class Form1
                 If slZb < 1 Then ToggleSkinLabels(False)
             End If
             Try
-                If BuForm() Then : PlusLbl1.Hide() : PlusLbl2.Hide()
-                ElseIf biTree AndAlso Not PlusLbl1.Visible Then : PlusLbl1.Show() : PlusLbl2.Show() : biTree = False
+                If BuForm() Then
+                    PlusLbl1.Hide() : PlusLbl2.Hide()
+                ElseIf biTree AndAlso Not PlusLbl1.Visible Then
+                    PlusLbl1.Show() : PlusLbl2.Show() : biTree = False
                 End If
             Catch ex As Exception
             End Try
