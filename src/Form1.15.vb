@@ -56,21 +56,21 @@ Partial Public Class Form1
         End If
         If IsNumeric(killSplit(0)) Then
             Dim nTv1 As TreeNode = accNode.Nodes(CInt(killSplit(0)))
-            Dim aanT1, aanT2 As Integer
-            BijwerkenOutNewOfAndereNode(CInt(killSplit(0)), aanT1, aanT2)
+            Dim oudAantal, nieuwAantal As Integer
+            BijwerkenOutNewOfAndereNode(CInt(killSplit(0)), oudAantal, nieuwAantal)
             Dim geopNd As TreeNode = Nothing
             If geopNode IsNot Nothing Then
                 geopNd = geopNode
                 ' Old count is taken from the node Tag before the recount, so this is the change
                 ' in items. Example: Tag was 5 and the folder now holds 7, so 7 - 5 = 2 and the
                 ' node is reopened with True.
-                aanT2 = aanT2 - aanT1
+                Dim verschil As Integer = nieuwAantal - oudAantal
                 If geopNd.Equals(nTv1.Nodes(1)) Then
-                    If aanT2 < 0 Then
+                    If verschil < 0 Then
                         geopNode = Nothing
                         teopNode = nTv1.Nodes(1)
                         NaTREE_AfterSelect(teopNode, False)
-                    ElseIf aanT2 > 0 Then
+                    ElseIf verschil > 0 Then
                         geopNode = Nothing
                         teopNode = nTv1.Nodes(1)
                         NaTREE_AfterSelect(teopNode, True)
@@ -89,7 +89,7 @@ Partial Public Class Form1
             End If
             ' A second recount for the node that was open, because the first call always counts
             ' the account's second child node.
-            If geopNd IsNot Nothing Then BijwerkenOutNewOfAndereNode(CInt(killSplit(0)), aanT1, aanT2, geopNd)
+            If geopNd IsNot Nothing Then BijwerkenOutNewOfAndereNode(CInt(killSplit(0)), oudAantal, nieuwAantal, geopNd)
             nTv1 = Nothing
         End If
 
@@ -108,7 +108,7 @@ Partial Public Class Form1
         End Try
 
     End Sub
-    Private Sub BijwerkenOutNewOfAndereNode(ByVal i As Integer, ByRef aanT1 As Integer, ByRef aanT2 As Integer, Optional ByVal xNode As TreeNode = Nothing)
+    Private Sub BijwerkenOutNewOfAndereNode(ByVal i As Integer, ByRef oudAantal As Integer, ByRef nieuwAantal As Integer, Optional ByVal xNode As TreeNode = Nothing)
 
         If IsNothing(xNode) Then xNode = accNode.Nodes(i).Nodes(1)
 
@@ -118,14 +118,14 @@ Partial Public Class Form1
                     ' lege prullenbak wordt niet bijgewerkt maar gesprocessed
                     PrullenbakMails()
                 Else
-                    ' Tag must already hold a number. The old count goes out through aanT1 before
-                    ' Tag is overwritten with the new one.
-                    aanT1 = .Tag.ToString
+                    ' Tag must already hold a number. The old count goes out through oudAantal
+                    ' before Tag is overwritten with the new one.
+                    oudAantal = .Tag.ToString
                     ' Counts both .eml files and directories named *.eml, because drafts are
                     ' stored as directories ending in .eml.
-                    aanT2 = My.Computer.FileSystem.GetFiles(dataPath & .FullPath, FileIO.SearchOption.SearchTopLevelOnly, "*.eml").Count
-                    aanT2 = aanT2 + My.Computer.FileSystem.GetDirectories(dataPath & .FullPath, FileIO.SearchOption.SearchTopLevelOnly, "*.eml").Count
-                    .Tag = aanT2
+                    nieuwAantal = My.Computer.FileSystem.GetFiles(dataPath & .FullPath, FileIO.SearchOption.SearchTopLevelOnly, "*.eml").Count
+                    nieuwAantal = nieuwAantal + My.Computer.FileSystem.GetDirectories(dataPath & .FullPath, FileIO.SearchOption.SearchTopLevelOnly, "*.eml").Count
+                    .Tag = nieuwAantal
                 End If
 
                 ' aanpassen breedte treeview
@@ -352,23 +352,23 @@ Partial Public Class Form1
     '-------------------------------------------------------------- OPENEN COMPOSE
     Private Sub NewButton_Click(sender As Object, e As EventArgs) Handles ReplyAllButton.Click, ReplySenderButton.Click, ForwardButton.Click, NewButton.Click
 
-        Dim ttB1 As Button = DirectCast(sender, Button)
+        Dim knop As Button = DirectCast(sender, Button)
         Dim fneind As String = ""
 
-        If sender Is ForwardButton OrElse (ttB1.Name.StartsWith("Reply") AndAlso ttB1.Text.StartsWith("followup")) Then
+        If sender Is ForwardButton OrElse (knop.Name.StartsWith("Reply") AndAlso knop.Text.StartsWith("followup")) Then
             ' ModifierKeys must be exactly Control, so Ctrl+Shift adds no suffix.
             If ModifierKeys = Keys.Control Then
                 fneind = "-"
             End If
         End If
-        If ttB1.Name.StartsWith("Reply") AndAlso ttB1.Text.StartsWith("reply") AndAlso ModifierKeys = Keys.Shift Then
+        If knop.Name.StartsWith("Reply") AndAlso knop.Text.StartsWith("reply") AndAlso ModifierKeys = Keys.Shift Then
             fneind = "*"
         End If
         newForm = New Form1
         With newForm
             ' The suffix "-" or "*" travels in the new form's Name, together with the name of the
             ' button that opened it.
-            .Name = "ComposeForm " & ttB1.Name & fneind
+            .Name = "ComposeForm " & knop.Name & fneind
 
             Try
                 .Tag = inFO1
@@ -537,13 +537,13 @@ Partial Public Class Form1
         End If
     End Sub
     Private Sub HeaderItemHoogteAanpassen(sender As Object, e As EventArgs) Handles ToTb.TextChanged, CcTb.TextChanged, BccTb.TextChanged, SubjTb.TextChanged, ToTb.ControlAdded, ToTb.ControlRemoved, CcTb.ControlAdded, CcTb.ControlRemoved, BccTb.ControlAdded, BccTb.ControlRemoved
-        Dim rll As TextBox = DirectCast(sender, TextBox)
+        Dim tb As TextBox = DirectCast(sender, TextBox)
         ' VbLabel measures the wrapped text. A maximum height of 0 lets it grow to any height at
         ' the textbox width.
-        VbLabel.MaximumSize = New Size(rll.Width, 0) : VbLabel.Text = rll.Text
+        VbLabel.MaximumSize = New Size(tb.Width, 0) : VbLabel.Text = tb.Text
         Dim vHg As Integer = Math.Max(VbLabel.Height, 17)
-        If EditTb.Parent Is rll Then
-            If rll.Text = "" Then
+        If EditTb.Parent Is tb Then
+            If tb.Text = "" Then
                 EditTb.Dock = DockStyle.Fill
             Else
                 EditTb.Dock = DockStyle.Bottom
@@ -554,7 +554,7 @@ Partial Public Class Form1
         ' Textbox, label and panel are nested, so this sets the panel. Example: text 30 high plus
         ' EditTb gives 43, the panel becomes 47, and its SizeChanged sizes the textbox back to 47
         ' - 4 = 43.
-        rll.Parent.Parent.Height = vHg + 4
+        tb.Parent.Parent.Height = vHg + 4
     End Sub
 
     '---------------------------------------------------------------------------------------------------------

@@ -23,7 +23,7 @@ Partial Public Class Form1
                     If Not EditTb.Text = "" Then
                         ' Non-empty text on Enter jumps into the separator case below, so Enter
                         ' commits addresses exactly like ';' or ','.
-                        GoTo XXX
+                        GoTo AdressenOvernemen
                     Else
                         ' Enter on an empty edit box parks EditTb on NepTb and moves on.
                         ' IsInputKey False lets the key keep its normal dialog handling.
@@ -36,7 +36,7 @@ Partial Public Class Form1
                     If Not EditTb.Text = "" Then
                         ' Tab with text commits the addresses like a separator. Tab on empty text
                         ' returns to the address box and releases the key.
-                        GoTo XXX
+                        GoTo AdressenOvernemen
                     Else
                         aTb.SelectionLength = 0
                         NaarAtb()
@@ -50,7 +50,7 @@ Partial Public Class Form1
                     NaarAtb()
                 Case Keys.OemSemicolon, Keys.Oemcomma 'ook met '.' ipv Continue
                     If Not EditTb.Text = "" Then
-XXX:
+AdressenOvernemen:
                         AdressenVanEditTbNaarTb()
                         EditTb.Focus()
                     End If
@@ -143,7 +143,7 @@ XXX:
         End If
     End Sub
 
-    Private Sub Rest_GotFocus(sender As Object, e As EventArgs) Handles FromList.GotFocus
+    Private Sub FromList_GotFocus(sender As Object, e As EventArgs) Handles FromList.GotFocus
         If Me.PinTimer.Enabled = True Then
             Dim cmb As ComboBox = FromList
             enterTab = True
@@ -156,7 +156,7 @@ XXX:
         End If
     End Sub
 
-    Private Sub Rest_LostFocus(sender As Object, e As EventArgs) Handles FromList.LostFocus
+    Private Sub FromList_LostFocus(sender As Object, e As EventArgs) Handles FromList.LostFocus
         If Me.PinTimer.Enabled = True Then
             Dim cmb As ComboBox = FromList
             cmb.BackColor = System.Drawing.Color.PaleTurquoise
@@ -176,14 +176,14 @@ XXX:
     End Sub
 
     Private Sub AdressenVanEditTbNaarTb()
-        Dim tmp As String = ""
-        ' EditTb gets the value tmp holds after AdressenNaarTb returns.
-        AdressenNaarTb(EditTb.Text, EditTb.Parent, tmp)
+        Dim resT As String = ""
+        ' EditTb gets the value resT holds after AdressenNaarTb returns.
+        AdressenNaarTb(EditTb.Text, EditTb.Parent, resT)
         With EditTb
             ' AutoComplete is off while Text is set, so the assignment triggers no suggestion; it
             ' is restored afterwards.
             .AutoCompleteMode = AutoCompleteMode.None
-            .Text = tmp
+            .Text = resT
             .AutoCompleteMode = AutoCompleteMode.SuggestAppend
         End With
     End Sub
@@ -456,7 +456,7 @@ XXX:
         End With
     End Sub
 
-    Private Sub FileGrootteMetKleurInvullen(ByRef i As ListViewItem, siZe As Long)
+    Private Sub FileGrootteMetKleurInvullen(ByRef item As ListViewItem, siZe As Long)
         Dim tekst As String = FileGrootte(siZe, True)
         Dim kleur As Drawing.Color
         kleur = AttachList.ForeColor
@@ -467,8 +467,8 @@ XXX:
                 kleur = System.Drawing.Color.OrangeRed
             End If
         End If
-        i.SubItems.Add(tekst, kleur, AttachList.BackColor, AttachList.Font)
-        i.ForeColor = kleur
+        item.SubItems.Add(tekst, kleur, AttachList.BackColor, AttachList.Font)
+        item.ForeColor = kleur
     End Sub
 
     Private Sub HoogteAttachListInstellen()

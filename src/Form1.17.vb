@@ -12,20 +12,20 @@ Partial Public Class Form1
     Private Sub HaalBerichtenOpPop3(ByVal t As Int32, Optional ByVal alleenJuistVerzBrt As Boolean = False, Optional ByVal naVirusOp As Int32 = -1)
         ' Cancellation jumps past the ID file rewrite, so the file stays as it was.
         If BWmail.CancellationPending Then GoTo http6
-        Dim TijdelijkeVR As Boolean = True
+        Dim idFileBijhouden As Boolean = True
         gridAanvullen = False
 
         Dim rwPad1 As String = dataPath & "My e-mail\E-mail accounts\" & accSett(2, t) & "\",
             rwMap1 As String = "IN new", rwMap2 As String = "OUT new\sent",
             rwStuk1 As String = "\" & Format(Now, "yyyyMMdd HHmmss fff ")
-        Dim oIDva As Boolean = True, PaleMsgIdWijz As Boolean = False, wrIDnw As List(Of String) = New List(Of String)()
-        If TijdelijkeVR Then
+        Dim oIDvarMislukt As Boolean = True, gridListGewijzigd As Boolean = False, wrIDnw As List(Of String) = New List(Of String)()
+        If idFileBijhouden Then
             Dim i As Int32 = 0
-            ' oIDva starts True, so the ID file is read at least once. It is read up to five times
-            ' while reading fails.
-            While oIDva AndAlso i < 5
+            ' oIDvarMislukt starts True, so the ID file is read at least once. It is read up to five
+            ' times while reading fails.
+            While oIDvarMislukt AndAlso i < 5
                 i += 1
-                IDfileUitlezen(rwPad1, oIdVar, oIDva)
+                IDfileUitlezen(rwPad1, oIdVar, oIDvarMislukt)
                 System.Windows.Forms.Application.DoEvents()
             End While
         End If
@@ -34,7 +34,7 @@ Partial Public Class Form1
         If IsOffline() Then
             mailMsg = "No internetconnection! Mailcheck cancelled...  "
             ' Goes to the shared end, which still rewrites the ID file.
-            bleekOffline = True : bwmailReedsVernieuwd = False : BWmail.CancelAsync() : GoTo http
+            bleekOffline = True : bwmailReedsVernieuwd = False : BWmail.CancelAsync() : GoTo IDfileBijwerken
         End If
         Dim MailNaarInlezen As New POP3
 
@@ -44,7 +44,7 @@ Partial Public Class Form1
             If Not alleenJuistVerzBrt Then bwMailMagVernieuwdWordenNa = DateAdd(DateInterval.Second, 90, Now)
             ' An empty mailbox skips straight to closing the connection.
             If MailNaarInlezen.Statistics()(0) = 0 Then GoTo POPuit
-            Dim bjjj As Int32 = 0
+            Dim extraNieuwste As Int32 = 0
 BegOpnieuw:
             For Each msg As POP3Message In MailNaarInlezen.List
                 If msg.ByteCount > 0 Then
@@ -55,7 +55,7 @@ BegOpnieuw:
                     If naVirusOp > -1 AndAlso msg.MailID < naVirusOp Then GoTo Over2
                     ' In just-sent mode only the newest messages are examined. The window widens
                     ' by one per empty result, up to two.
-                    If alleenJuistVerzBrt AndAlso msg.MailID < MailNaarInlezen.Statistics()(0) - bjjj Then GoTo Over2
+                    If alleenJuistVerzBrt AndAlso msg.MailID < MailNaarInlezen.Statistics()(0) - extraNieuwste Then GoTo Over2
                     zwarT = False : reedS = False
                     ' A cancelled check ends the session, so the deletions and the IDs of what was
                     ' saved are kept.
@@ -63,7 +63,7 @@ BegOpnieuw:
                     Dim tekst As String = "", idTel As Integer = oIdVar.Count
                     ' Exceptions from retrieval leave tekst empty, so the message is neither saved
                     ' nor counted.
-                    laatsteHeader = "" : Try : tekst = OphalenPop3(MailNaarInlezen, msg, TijdelijkeVR, rwPad1, t, naVirusOp, alleenJuistVerzBrt, oIDva) : Catch ex As Exception : End Try : laatsteHeader = ""
+                    laatsteHeader = "" : Try : tekst = OphalenPop3(MailNaarInlezen, msg, idFileBijhouden, rwPad1, t, naVirusOp, alleenJuistVerzBrt, oIDvarMislukt) : Catch ex As Exception : End Try : laatsteHeader = ""
                     Try
                         If tekst <> "" Then
                             If Not isUitgBrt Then mailTel += 1
@@ -77,11 +77,11 @@ BegOpnieuw:
                                         ' by \ 1000 and Mod 1000: account 2 with code 997 gives
                                         ' 2997.
                                         BWmail.ReportProgress(t * 1000 + 997)
-                                        Dim brbr2 As Integer = 0
+                                        Dim wachtTel As Integer = 0
                                         ' Handshake with the UI thread: the handler turns mailTel
                                         ' n into -n-1 (3 becomes -4). This waits up to 100 × 20 ms
                                         ' = 2 s for that, then turns it back (-4 becomes 3).
-                                        Do Until mailTel <= -1 OrElse brbr2 >= 100 : brbr2 += 1 : System.Threading.Thread.Sleep(20) : System.Windows.Forms.Application.DoEvents() : Loop
+                                        Do Until mailTel <= -1 OrElse wachtTel >= 100 : wachtTel += 1 : System.Threading.Thread.Sleep(20) : System.Windows.Forms.Application.DoEvents() : Loop
                                         mailTel = -mailTel - 1
                                     End If
                                 End If
@@ -93,14 +93,14 @@ BegOpnieuw:
                                 ' A row is added only when the open folder is the one just written
                                 ' to.
                                 If Not geopNode Is Nothing AndAlso filePd <> "" AndAlso filePd.Equals(rwPad1 & rwMAP) Then
-                                    nwGridList.Add(inFO2.GrRgl) : PaleMsgIdWijz = True : gridAanvullen = True
+                                    nwGridList.Add(inFO2.GrRgl) : gridListGewijzigd = True : gridAanvullen = True
                                     If alleenJuistVerzBrt Then GridAanvullenMetNwRow() : gridAanvullen = False
                                     If Not alleenJuistVerzBrt Then
                                         BWmail.ReportProgress(t * 1000 + 998)
-                                        Dim brbr As Integer = 0
+                                        Dim wachtTel As Integer = 0
                                         ' Waits up to 2 s for the UI thread to add the row and
                                         ' clear gridAanvullen.
-                                        Do Until gridAanvullen = False OrElse brbr >= 100 : brbr += 1 : System.Threading.Thread.Sleep(20) : System.Windows.Forms.Application.DoEvents() : Loop
+                                        Do Until gridAanvullen = False OrElse wachtTel >= 100 : wachtTel += 1 : System.Threading.Thread.Sleep(20) : System.Windows.Forms.Application.DoEvents() : Loop
                                     End If
                                 End If
                                 ' binnenGehaald = -1 stops the repeat of the listing below.
@@ -116,8 +116,8 @@ BegOpnieuw:
                             GoTo http4
                         Else
                             If alleenJuistVerzBrt Then
-                                If bjjj < 2 Then
-                                    bjjj += 1
+                                If extraNieuwste < 2 Then
+                                    extraNieuwste += 1
                                     GoTo Over2
                                 Else
                                     GoTo POPuit
@@ -146,24 +146,24 @@ Over2:
         End Try
 POPuit:
         MailNaarInlezen.Close()
-        If PaleMsgIdWijz Then GridListVastleggen()
+        If gridListGewijzigd Then GridListVastleggen()
         GoTo http5
-http:
+IDfileBijwerken:
 http5:
         ' The last slot of accSett holds the time of the last full check.
         If Not alleenJuistVerzBrt Then accSett(UBound(accSett), t) = Now.ToString
-        If TijdelijkeVR Then
-            If oIDva AndAlso oIdVar.Count > 0 Then ' TIJDELIJKE OPLOS TOT OPAFVANG MISLUKT
+        If idFileBijhouden Then
+            If oIDvarMislukt AndAlso oIdVar.Count > 0 Then ' TIJDELIJKE OPLOS TOT OPAFVANG MISLUKT
                 Dim i As Int32 = 0
-                While oIDva AndAlso i < 5
+                While oIDvarMislukt AndAlso i < 5
                     i += 1
-                    IDfileUitlezen(rwPad1, oIdVar, oIDva)
+                    IDfileUitlezen(rwPad1, oIdVar, oIDvarMislukt)
                     System.Windows.Forms.Application.DoEvents()
                 End While
             End If
             ' The ID file is rewritten whole from the list, not appended; a file that is there but
             ' could not be read is left as it is, since the list lacks its IDs.
-            If oIDva AndAlso My.Computer.FileSystem.FileExists(rwPad1 & "PaleMsgIds.lst") Then GoTo IDfileGelaten
+            If oIDvarMislukt AndAlso My.Computer.FileSystem.FileExists(rwPad1 & "PaleMsgIds.lst") Then GoTo IDfileGelaten
             Try : wrID = New StreamWriter(rwPad1 & "PaleMsgIds.lst", False) : Catch : End Try
 
             ' Distinct removes the duplicates that repeated reads of the file add.
@@ -176,7 +176,7 @@ http5:
                     If Not id.StartsWith(Chr(27)) AndAlso element2.Count > 1 Then
                         id = element2(0) : MDatum = DTnaarLocal(element2(1).Replace("*", ""), True)
                         ' Entries over twelve months old are dropped from the rewritten file.
-                        If MDatum < DateAdd(DateInterval.Month, -12, Now) Then GoTo PppKop
+                        If MDatum < DateAdd(DateInterval.Month, -12, Now) Then GoTo VolgendeId
                         ' Starred entries skip the two-month check, so they are kept up to twelve
                         ' months.
                         If element2(1).EndsWith("*") Then GoTo VerderGaan
@@ -189,7 +189,7 @@ VerderGaan:
                         id = id.Replace(" ", "").Replace(vbTab, "").Replace(vbLf, "").Replace(vbCr, "") : id &= Chr(27) & element2(1)
                         wrID.WriteLine(id)
                     End If
-PppKop:
+VolgendeId:
                 Next
             Catch : End Try
             SluitWrID()
@@ -233,7 +233,7 @@ http6:
     Private Function OphalenPop3(ByVal inMail As POP3, ByVal msg As POP3Message, ByVal checkEerder As Boolean, ByVal pN1 As String, ByVal accIndex As Int32, naVirusOp As Int32, Optional ByVal alleenJuistVerzBrt As Boolean = False, Optional ByVal oIDvarMislukt As Boolean = False) As String
         Dim laatsteHeaderSB As New System.Text.StringBuilder
         If BWmail.CancellationPending Then Return ""
-        Dim vndr, fromAdr, subjectHs, datumHs, msgId2, varmalAdres As String
+        Dim vndr, fromAdr, subjectHs, datumHs, msgId2, afzAdres As String
         Try
             If Not alleenJuistVerzBrt Then bwMailMagVernieuwdWordenNa = DateAdd(DateInterval.Second, 90, Now)
             laatsteHeaderSB.Append(inMail.GetHeader(msg, 0))
@@ -259,13 +259,13 @@ http6:
         ' Substring(11) drops the first 11 characters, the length of "Message-ID:", so
         ' "message-id:<a@b>" becomes "Message-ID:<a@b>".
         If msgId2 <> "" AndAlso Not msgId2.StartsWith("Message-ID:") Then msgId2 = "Message-ID:" & msgId2.Substring(11, Len(msgId2) - 11)
-        varmalAdres = EvtHeaderDecode(vndr, Nothing, 0, Nothing, "", Nothing, "", False, True)
-        If varmalAdres <> "" Then varmalAdres = LCase(IsGoedMailAdres(varmalAdres))
-        If varmalAdres = "" Then ' from
+        afzAdres = EvtHeaderDecode(vndr, Nothing, 0, Nothing, "", Nothing, "", False, True)
+        If afzAdres <> "" Then afzAdres = LCase(IsGoedMailAdres(afzAdres))
+        If afzAdres = "" Then ' from
             vndr = BlokUitStr(laatsteHeaderSB.ToString, vbCrLf & "from: ", vbCrLf, True, False, "", True, False)
-            varmalAdres = EvtHeaderDecode(vndr, Nothing, 0, Nothing, "", Nothing, "", False, True)
-            If varmalAdres <> "" Then varmalAdres = LCase(IsGoedMailAdres(varmalAdres))
-            If varmalAdres = "" Then varmalAdres = LCase(vndr)
+            afzAdres = EvtHeaderDecode(vndr, Nothing, 0, Nothing, "", Nothing, "", False, True)
+            If afzAdres <> "" Then afzAdres = LCase(IsGoedMailAdres(afzAdres))
+            If afzAdres = "" Then afzAdres = LCase(vndr)
         End If
         Dim MsgId3 As String = msgId2.Replace(" ", "").Replace(vbTab, "").Replace(vbLf, "").Replace(vbCr, "")
         If msgId2 = "" Then MsgId3 = ""
@@ -275,7 +275,7 @@ http6:
         Dim pMsgId As String = "" : If MsgId3 <> "" Then pMsgId = MsgId3 & Chr(27) & datumHs Else If msgInfoIn <> "" Then pMsgId = msgInfoIn & Chr(27) & datumHs Else pMsgId = ""
         ' The blocklist is checked before the duplicate test. zwarT makes the caller delete the
         ' message from the server.
-        If StaatOpZwarteLijst(varmalAdres, True) = True Then zwarT = True : Return ""
+        If StaatOpZwarteLijst(afzAdres, True) = True Then zwarT = True : Return ""
         If checkEerder AndAlso pMsgId <> "" Then
             ' Both forms are checked because older entries carry a trailing "*".
             If oIdVar.Contains(pMsgId) OrElse oIdVar.Contains(pMsgId & "*") Then
@@ -304,7 +304,7 @@ http6:
         If reedS Then Return ""
 
         ' Mail whose sender contains the account's own address is saved as sent mail.
-        isUitgBrt = varmalAdres.Contains(accSett(1, accIndex))
+        isUitgBrt = afzAdres.Contains(accSett(1, accIndex))
         If alleenJuistVerzBrt Then If Not isUitgBrt Then Return ""
         ' In just-sent mode only the message whose header contains paleMsgId is accepted.
         If alleenJuistVerzBrt AndAlso paleMsgId <> "" AndAlso Not laatsteHeaderSB.ToString.Contains(paleMsgId) Then Return ""
@@ -312,15 +312,15 @@ http6:
         ' Only the message that is retrieved now is recorded; one skipped above is read later.
         If checkEerder AndAlso pMsgId <> "" Then oIdVar.Add(pMsgId)
 
-        Dim bwwr As New System.Text.StringBuilder
+        Dim berichtSB As New System.Text.StringBuilder
         Try
             bwMailMagVernieuwdWordenNa = DateAdd(DateInterval.Second, 90, Now)
-            bwwr.Append(inMail.Retrieve(msg)) : GoTo http3
+            berichtSB.Append(inMail.Retrieve(msg)) : GoTo http3
         Catch ex As Exception : mailMsg &= "VIRUS?  " & ex.Message & "   " : Return laatsteHeaderSB.ToString : End Try
 http3:
         ' An empty body counts as a possible virus. It is deleted from the server but still saved
         ' as its header plus a warning line.
-        If bwwr.Length = 0 Then
+        If berichtSB.Length = 0 Then
             If Not mailMsg.Contains("VIRUS?  ") Then mailMsg &= "VIRUS?   "
             inMail.Delete(msg)
             Return laatsteHeaderSB.ToString & vbCrLf & "VIRUS   VIRUS   VIRUS   ???"
@@ -328,7 +328,7 @@ http3:
 
         laatsteHeader = msg.MailID & Chr(29) & laatsteHeaderSB.ToString
 
-        Return bwwr.ToString
+        Return berichtSB.ToString
     End Function
 
 #Region "BACKGROUND-WORKER-BWMAIL-EVENTS"
@@ -352,7 +352,7 @@ http3:
     End Sub
 
     Private Sub NodeAanpassenNwMail(ByVal t As Int32)
-        Dim rwNode As TreeNode = accNode.Nodes(t), gebr As Int32 = 0, teL As Int32 = 0 : BijwerkenOutNewOfAndereNode(t, gebr, teL, rwNode.FirstNode) : teL = 0 : gebr = 0 : BijwerkenOutNewOfAndereNode(t, teL, gebr, rwNode.Nodes(1).FirstNode) : rwNode = Nothing
+        Dim rwNode As TreeNode = accNode.Nodes(t), oudAantal As Int32 = 0, nieuwAantal As Int32 = 0 : BijwerkenOutNewOfAndereNode(t, oudAantal, nieuwAantal, rwNode.FirstNode) : nieuwAantal = 0 : oudAantal = 0 : BijwerkenOutNewOfAndereNode(t, nieuwAantal, oudAantal, rwNode.Nodes(1).FirstNode) : rwNode = Nothing
     End Sub
 
     Private Sub NwMailMessage(ByVal accIndex As Int32, Optional ByVal wachtTijd As Integer = 0, Optional ByVal metGeluid As Boolean = False)
