@@ -23,8 +23,7 @@ Partial Public Class Form1
 
         ' Only these exact lowercase tags are removed. Tags with attributes stay and make the
         ' result count as "vol".
-        Dim gzb As String = kopRtf.Replace(vbCrLf, "").Replace("<html>", "").Replace("</html>", "").Replace("<head>", "").Replace("</head>", "").Replace("<title>", "").Replace("</title>", "").Replace("<body>", "").Replace("</body>", "").Replace("<span>", "").Replace("</span>", "").Replace("&nbsp;", "").Trim
-        rtbTxt = gzb
+        rtbTxt = kopRtf.Replace(vbCrLf, "").Replace("<html>", "").Replace("</html>", "").Replace("<head>", "").Replace("</head>", "").Replace("<title>", "").Replace("</title>", "").Replace("<body>", "").Replace("</body>", "").Replace("<span>", "").Replace("</span>", "").Replace("&nbsp;", "").Trim
         ' rtbTxt keeps only a marker: "leeg" when nothing but markup and spaces remains, otherwise
         ' "vol".
         If rtbTxt = "" Then
@@ -585,7 +584,7 @@ Partial Public Class Form1
     End Function
     Private Function FromListIndexIs(ByVal tAdr As MailAddress) As Integer
 
-        Dim adr As String = tAdr.Address.ToString
+        Dim adr As String = tAdr.Address
         With FromList
             For Each xS As String In .Items
                 If xS.Contains(adr) Then

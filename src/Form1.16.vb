@@ -475,8 +475,7 @@ AdressenOvernemen:
         inTro = False
         ' The list is always at least two rows of 17 pixels high. inTro is cleared so SizeChanged
         ' does its layout.
-        Dim nieuweHoogte = Math.Max(2, AttachList.Items.Count)
-        AttachList.Height = nieuweHoogte * 17
+        AttachList.Height = Math.Max(2, AttachList.Items.Count) * 17
     End Sub
 
     Private Sub AttachList_SizeChanged(sender As Object, e As EventArgs) Handles AttachList.SizeChanged
