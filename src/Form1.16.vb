@@ -327,7 +327,7 @@ AdressenOvernemen:
     End Sub
 
     Private Sub ToonFile(pdNm As String)
-        ShellExecute(Me.Handle.ToInt32, "open", Chr(34) & pdNm & Chr(34), vbNullString, vbNullString, &H1)
+        ShellExecute(Me.Handle.ToInt32, "open", Chr(34) & pdNm & Chr(34), vbNullString, vbNullString, ShowWindowCommands.Normal)
     End Sub
 
     Private Sub AttachList_MouseDown(sender As Object, e As MouseEventArgs) Handles AttachList.MouseDown
