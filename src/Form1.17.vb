@@ -10,8 +10,8 @@ Partial Public Class Form1
 #Region "INCOMING MAIL POP3-HIELP-PROC'S"
 
     Private Sub HaalBerichtenOpPop3(ByVal t As Int32, Optional ByVal alleenJuistVerzBrt As Boolean = False, Optional ByVal naVirusOp As Int32 = -1)
-        ' Cancellation jumps past the ID file rewrite, so the file stays as it was.
-        If BWmail.CancellationPending Then GoTo http6
+        ' Cancellation leaves before the ID file rewrite, so the file stays as it was.
+        If BWmail.CancellationPending Then Exit Sub
         Dim idFileBijhouden As Boolean = True
         gridAanvullen = False
 
@@ -38,7 +38,7 @@ Partial Public Class Form1
         End If
         Dim MailNaarInlezen As New POP3
 
-        If BWmail.CancellationPending Then GoTo http6
+        If BWmail.CancellationPending Then Exit Sub
         Try
             MailNaarInlezen.Connect(accSett(5, t), accSett(6, t), accSett(7, t), accSett(8, t), accSett(9, t))
             If Not alleenJuistVerzBrt Then bwMailMagVernieuwdWordenNa = DateAdd(DateInterval.Second, 90, Now)
@@ -113,7 +113,6 @@ BegOpnieuw:
                                 If oIdVar.Count > idTel Then oIdVar.RemoveAt(idTel)
                                 If alleenJuistVerzBrt Then GoTo POPuit
                             End Try
-                            GoTo http4
                         Else
                             If alleenJuistVerzBrt Then
                                 If extraNieuwste < 2 Then
@@ -124,7 +123,6 @@ BegOpnieuw:
                                 End If
                             End If
                         End If
-http4:
                         ' Blocklisted mail is always deleted. Known or retrieved mail is deleted
                         ' only when accSett(22, t) is False.
                         If zwarT OrElse (Not verwijderen AndAlso reedS) OrElse (Not verwijderen AndAlso msg.Retrieved) Then
@@ -147,9 +145,7 @@ Over2:
 POPuit:
         MailNaarInlezen.Close()
         If gridListGewijzigd Then GridListVastleggen()
-        GoTo http5
 IDfileBijwerken:
-http5:
         ' The last slot of accSett holds the time of the last full check.
         If Not alleenJuistVerzBrt Then accSett(UBound(accSett), t) = Now.ToString
         If idFileBijhouden Then
@@ -197,7 +193,6 @@ VolgendeId:
 IDfileGelaten:
         wrIDnw.Clear()
         oIdVar.Clear()
-http6:
     End Sub
 
     Private Sub IDfileUitlezen(ByVal pN1 As String, ByRef oIdVar As List(Of String), ByRef oIDvarMislukt As Boolean, Optional ByVal alleenCheckElem As Boolean = False)
@@ -315,9 +310,8 @@ http6:
         Dim berichtSB As New System.Text.StringBuilder
         Try
             bwMailMagVernieuwdWordenNa = DateAdd(DateInterval.Second, 90, Now)
-            berichtSB.Append(inMail.Retrieve(msg)) : GoTo http3
+            berichtSB.Append(inMail.Retrieve(msg))
         Catch ex As Exception : mailMsg &= "VIRUS?  " & ex.Message & "   " : Return laatsteHeaderSB.ToString : End Try
-http3:
         ' An empty body counts as a possible virus. It is deleted from the server but still saved
         ' as its header plus a warning line.
         If berichtSB.Length = 0 Then
