@@ -258,7 +258,7 @@ Partial Public Class Form1
 
         If linkStr = "" Then Return ""
         Dim splStr() As String = Split(linkStr, ":")
-        If splStr Is Nothing = False AndAlso splStr.Count > 1 Then
+        If splStr.Count > 1 Then
             Dim ptPd As String = AttachPad(inFO1.GrRgl)
             ' Falls back to the second message's attachment path when the first gives none.
             If ptPd = "" Then
@@ -300,11 +300,7 @@ Partial Public Class Form1
                 dropStream.Write(dropEffect, 0, dropEffect.Length)
                 ddF.SetData("Preferred DropEffect", dropStream)
 
-                If ddF Is Nothing Then
-                    dropNm = ""
-                Else
-                    dropNm = atchPdNm
-                End If
+                dropNm = atchPdNm
                 Try
                     WB.DoDragDrop(ddF, DragDropEffects.Copy)
                 Catch ex As Exception

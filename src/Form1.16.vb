@@ -44,9 +44,7 @@ Partial Public Class Form1
                         e.IsInputKey = False
                         Exit Sub
                     End If
-                Case Keys.Escape
-                    NaarAtb()
-                Case Keys.Up, Keys.Left
+                Case Keys.Escape, Keys.Up, Keys.Left
                     NaarAtb()
                 Case Keys.OemSemicolon, Keys.Oemcomma 'ook met '.' ipv Continue
                     If Not EditTb.Text = "" Then

@@ -263,11 +263,10 @@ IDfileGelaten:
             If afzAdres = "" Then afzAdres = LCase(vndr)
         End If
         Dim MsgId3 As String = msgId2.Replace(" ", "").Replace(vbTab, "").Replace(vbLf, "").Replace(vbCr, "")
-        If msgId2 = "" Then MsgId3 = ""
         Dim msgInfoIn As String = (fromAdr & "  " & subjectHs & "  " & datumHs).Replace(" ", "").Replace(vbLf, "").Replace(vbCr, "")
         ' The duplicate key is the Message-ID, or else sender, subject and date without spaces,
         ' plus ESC and the date. It matches the format kept in PaleMsgIds.lst.
-        Dim pMsgId As String = "" : If MsgId3 <> "" Then pMsgId = MsgId3 & Chr(27) & datumHs Else If msgInfoIn <> "" Then pMsgId = msgInfoIn & Chr(27) & datumHs Else pMsgId = ""
+        Dim pMsgId As String = "" : If MsgId3 <> "" Then pMsgId = MsgId3 & Chr(27) & datumHs Else If msgInfoIn <> "" Then pMsgId = msgInfoIn & Chr(27) & datumHs
         ' The blocklist is checked before the duplicate test. zwarT makes the caller delete the
         ' message from the server.
         If StaatOpZwarteLijst(afzAdres, True) = True Then zwarT = True : Return ""
