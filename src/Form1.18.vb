@@ -1,7 +1,7 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub TextBox1_GotFocus(sender As Object, e As EventArgs) Handles ZoekTb.GotFocus
+    Private Sub ZoekTb_GotFocus(sender As Object, e As EventArgs) Handles ZoekTb.GotFocus
         ZoekTb.Tag = DateAdd(DateInterval.Second, 5, Now())
         ZoekTb.SelectionLength = 0
         ZoekTb.SelectionStart = ZoekTb.TextLength
@@ -36,15 +36,15 @@ Partial Public Class Form1
                     ' DoEvents below lets the user clear the box (Escape or typing) mid-scan. Stop
                     ' without showing the result message then.
                     If ZoekTb.Text = "" Then GoTo ZoekEinde
-                    Dim SForm As String
+                    Dim celTekst As String
                     If Not IsNothing(.Rows(lRij).Cells(lCel).Value) Then
                         Try
-                            SForm = .Rows(lRij).Cells(lCel).Value.ToString
-                            If SForm <> "" Then
+                            celTekst = .Rows(lRij).Cells(lCel).Value.ToString
+                            If celTekst <> "" Then
                                 If hoofdLetterGevoelig Then
-                                    Zoek = SForm.Contains(ZoekTb.Text)
+                                    Zoek = celTekst.Contains(ZoekTb.Text)
                                 Else
-                                    Zoek = LCase(SForm).Contains(LCase(ZoekTb.Text))
+                                    Zoek = LCase(celTekst).Contains(LCase(ZoekTb.Text))
                                 End If
                                 If Zoek Then
                                     zoekAant += 1
@@ -120,9 +120,9 @@ ZoekEinde:
         If zoekAant = 0 Then
             MsgBox("Searchtext not found...", MsgBoxStyle.Information, "PaleMail  -  search mail")
         Else
-            Dim vb As String = zoekAant & " Locations are "
-            If zoekAant = 1 Then vb = "One location is "
-            MsgBox(vb & "pointed out. More hits were not found...", MsgBoxStyle.Information, "PaleMail  -  search mail")
+            Dim meldingBegin As String = zoekAant & " Locations are "
+            If zoekAant = 1 Then meldingBegin = "One location is "
+            MsgBox(meldingBegin & "pointed out. More hits were not found...", MsgBoxStyle.Information, "PaleMail  -  search mail")
         End If
         zoek = False
         zoekAant = 0
@@ -132,12 +132,12 @@ ZoekEinde:
         BeginKolom()
     End Sub
 
-    Private Sub TextBox1_SizeChanged(sender As Object, e As EventArgs) Handles ZoekTb.SizeChanged
+    Private Sub ZoekTb_SizeChanged(sender As Object, e As EventArgs) Handles ZoekTb.SizeChanged
         ZoekPb.Left = ZoekTb.Width - ZoekPb.Width - 2
     End Sub
 
 
-    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles ZoekTb.TextChanged
+    Private Sub ZoekTb_TextChanged(sender As Object, e As EventArgs) Handles ZoekTb.TextChanged
         If ZoekTb.Text = "" Then
             ZoekFunctieUit()
             ZoekTb.Tag = DateAdd(DateInterval.Second, 2, Now())
@@ -175,19 +175,19 @@ ZoekEinde:
         ZoekTb.Focus()
     End Sub
 
-    Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles ZoekPb.Click
+    Private Sub ZoekPb_Click(sender As Object, e As EventArgs) Handles ZoekPb.Click
         ZoekTb.Focus()
         If ZoekTb.TextLength > 0 Then Zoeken()
     End Sub
-    Private Sub GRID_RowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs) Handles ActiefGRID.RowsRemoved
-        SearchZb()
+    Private Sub ActiefGRID_RowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs) Handles ActiefGRID.RowsRemoved
+        ZoekTbZichtbaarheid()
     End Sub
 
-    Private Sub GRID_RowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs) Handles ActiefGRID.RowsAdded
-        SearchZb()
+    Private Sub ActiefGRID_RowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs) Handles ActiefGRID.RowsAdded
+        ZoekTbZichtbaarheid()
     End Sub
 
-    Private Sub SearchZb()
+    Private Sub ZoekTbZichtbaarheid()
         ' The search box is shown only while the grid has rows.
         ZoekTb.Visible = (ActiefGRID.RowCount > 0)
     End Sub
