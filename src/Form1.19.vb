@@ -37,19 +37,19 @@ Partial Public Class Form1
     '----------------------------------------------------------------------------
     Private Async Function ErIsEenAndereFormOpZelfdeSchermAsync(uitgangspuntForm As Form) As Task(Of Boolean)
 
-        Dim i, j As Double
+        Dim deelUitgangspunt, deelDezeForm As Double
         Dim uitgangspuntScherm, schermDezeForm As Screen
         Dim huidigesizeDezeForm As Rectangle
         Dim frm As Form
 
-        i = 0
-        j = 0
-        uitgangspuntScherm = HoofdScherm(uitgangspuntForm, i)
+        deelUitgangspunt = 0
+        deelDezeForm = 0
+        uitgangspuntScherm = HoofdScherm(uitgangspuntForm, deelUitgangspunt)
 
         For Each frm In Application.OpenForms
             If frm IsNot uitgangspuntForm AndAlso Not frm.Modal Then
-                schermDezeForm = HoofdScherm(frm, j)
-                If (schermDezeForm Is uitgangspuntScherm) AndAlso (i > 0.8) AndAlso (j > 0.8) Then
+                schermDezeForm = HoofdScherm(frm, deelDezeForm)
+                If (schermDezeForm Is uitgangspuntScherm) AndAlso (deelUitgangspunt > 0.8) AndAlso (deelDezeForm > 0.8) Then
                     huidigesizeDezeForm = frm.Bounds
                     If huidigesizeDezeForm.IntersectsWith(uitgangspuntForm.Bounds) Then
                         Return True
@@ -219,11 +219,11 @@ Partial Public Class Form1
 
                         If .NotifData <> "" AndAlso leesBevAan AndAlso curAccIdx > -1 Then
                             Dim eigadres As New MailAddress(accSett(1, curAccIdx))
-                            Dim Adres = .ToData.Contains(eigadres.Address) OrElse inFO1.CcData.Contains(eigadres.Address)
+                            Dim eigenAdresAanwezig = .ToData.Contains(eigadres.Address) OrElse inFO1.CcData.Contains(eigadres.Address)
                             'True zodra eigen adres in to- of cc-veld van mail staat
                             Dim eigenDataAanwezig As Boolean = .EigenData <> "" AndAlso .EigenData <> "nnn"
 
-                            If Not Adres OrElse eigenDataAanwezig Then
+                            If Not eigenAdresAanwezig OrElse eigenDataAanwezig Then
                                 'eigenData staat in gridregel wkmee eigen outbox->'kifsent'.omgekeerd als staat waar in mailfile(op elke nonComposeForm) 
                                 'wordt in OpenWachtOpReactieMail verifieerd tegen .EigenData in ->ow als juist gevonden true, en het kan nog ok zijn
                                 ' want notif, gesent
