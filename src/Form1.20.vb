@@ -51,10 +51,10 @@ Partial Public Class Form1
                 '===========================
                 Dim FSI As FileStream = Nothing
                 Dim FReader As StreamReader = Nothing
-                Dim i As Integer
+                Dim navigeerFouten As Integer
                 '
                 ' toevoegen aan whitelist etc
-                Dim xstr As String
+                Dim regel As String
                 ' A missing or unreadable list file lands in the empty Catch and that list is
                 ' simply left unchanged. Empty lines are skipped. White-list entries go to
                 ' NaarAdresBron instead of a list.
@@ -62,9 +62,9 @@ Partial Public Class Form1
                     FSI = New FileStream(dataPath & "My e-mail\E-mail addressbook\WhiteList.lst", FileMode.Open, FileAccess.Read)
                     FReader = New StreamReader(FSI, True)
                     Do Until FReader.EndOfStream
-                        xstr = FReader.ReadLine
-                        If xstr <> "" Then
-                            NaarAdresBron(xstr)
+                        regel = FReader.ReadLine
+                        If regel <> "" Then
+                            NaarAdresBron(regel)
                         End If
                         ' DoEvents lets the splash repaint during long list files. It also
                         ' lets other queued events run in the middle of loading.
@@ -77,9 +77,9 @@ Partial Public Class Form1
                     FSI = New FileStream(dataPath & "My e-mail\E-mail addressbook\GrayList.lst", FileMode.Open, FileAccess.Read)
                     FReader = New StreamReader(FSI, True)
                     Do Until FReader.EndOfStream
-                        xstr = FReader.ReadLine
-                        If xstr <> "" Then
-                            grijzeLijst.Add(xstr)
+                        regel = FReader.ReadLine
+                        If regel <> "" Then
+                            grijzeLijst.Add(regel)
                         End If
                         Application.DoEvents()
                     Loop
@@ -90,9 +90,9 @@ Partial Public Class Form1
                     FSI = New FileStream(dataPath & "My e-mail\E-mail addressbook\BlackList.lst", FileMode.Open, FileAccess.Read)
                     FReader = New StreamReader(FSI, True)
                     Do Until FReader.EndOfStream
-                        xstr = FReader.ReadLine
-                        If xstr <> "" Then
-                            zwarteLijst.Add(xstr)
+                        regel = FReader.ReadLine
+                        If regel <> "" Then
+                            zwarteLijst.Add(regel)
                         End If
                         Application.DoEvents()
                     Loop
@@ -164,7 +164,7 @@ Partial Public Class Form1
                     CompactToggelen()
                 End If
                 '
-                i = 0
+                navigeerFouten = 0
                 ' An exception from NavigateToString is taken to mean the browser core is not
                 ' ready. Only then, and only if initWBklaar is still False, is initialization
                 ' awaited.
@@ -172,10 +172,10 @@ Partial Public Class Form1
                     Me.WB.NavigateToString("<html><head><title>PaleMail print</title></head><body></body></html>")
                 Catch ex As Exception
                     ' NOTE !  - webbrowser GESTART - ==================
-                    i += 1
+                    navigeerFouten += 1
                 End Try
                 '
-                If i > 0 Then
+                If navigeerFouten > 0 Then
                     If Not Me.initWBklaar Then
                         Await CoreWebView2Initialiseren(Nothing)
                     End If
@@ -317,30 +317,30 @@ Partial Public Class Form1
                             If inFO1.PlainText = "" Then
                                 inFO1.PlainText = inFO1.MessageBody.ContentBody
                             End If
-                            sleutel = inFO1.PlainText  ' bewaart óók nog niet ontsleuteld tekstbericht
-                            HtmlUitpluizen(False, sleutel, "", sleutel, "", "", True, False)  ' maakt alléén Plaintext
+                            Dim berichtTekst As String = inFO1.PlainText  ' bewaart óók nog niet ontsleuteld tekstbericht
+                            HtmlUitpluizen(False, berichtTekst, "", berichtTekst, "", "", True, False)  ' maakt alléén Plaintext
                             Application.DoEvents()
                             ' netjes ontsleutelen
-                            Dim ontsleuteld = Await DecryptAsync(sleutel, pass, 2, False, 0)
-                            sleutel = ontsleuteld
+                            Dim ontsleuteld = Await DecryptAsync(berichtTekst, pass, 2, False, 0)
+                            berichtTekst = ontsleuteld
                             Application.DoEvents()
                             Dim decoded = True
                             ' kijken of de juiste string voor vervolgverwerking  is?
-                            If Not (sleutel.StartsWith("PaleMailEncryptedBlok: ")) OrElse InStr(sleutel, ChrW(&H1C)) = 0 Then
+                            If Not (berichtTekst.StartsWith("PaleMailEncryptedBlok: ")) OrElse InStr(berichtTekst, ChrW(&H1C)) = 0 Then
                                 MsgBox("Wrong key!" & vbCr & vbCr & _
                                 "PaleMail cannot decrypt the message...", MsgBoxStyle.Critical, "PaleMail  -  decoding")
                             Else
                                 ' ja, dus interpreteren afvoer CRLF -eerste- CRLF -rest (htmlbody-CRLF-attachlijst)
-                                Dim agelezen() As String = Split(sleutel.Substring(23), ChrW(&H1D))
+                                Dim blokken() As String = Split(berichtTekst.Substring(23), ChrW(&H1D))
                                 ' The decrypted text is split on ChrW(&H1D) into blocks. Block
                                 ' 0 holds the body and every later block holds one attachment.
                                 ' Within a block only the first ChrW(&H1C) splits it: the part
                                 ' before it is decrypted and the part after it is appended
                                 ' unchanged to the decrypted result.
-                                If agelezen.Count > 0 Then
+                                If blokken.Count > 0 Then
                                     ' body afhandelen
                                     Dim telBlok As Integer = 0
-                                    For Each blok As String In agelezen
+                                    For Each blok As String In blokken
                                         Dim tekstblok() As String = Split(blok, ChrW(&H1C), 2)
                                         Select Case telBlok
                                             Case 0
@@ -365,11 +365,11 @@ Partial Public Class Form1
                                                     ' the first ChrW(&H1C) and the HTML after it. An
                                                     ' empty subject falls back to the marker text, so
                                                     ' the message is still seen as encrypted.
-                                                    Dim HtmlenBody() As String = Split(ontsleuteldBlok, ChrW(&H1C), 2)
-                                                    If HtmlenBody.Count > 0 Then
+                                                    Dim onderwerpEnHtml() As String = Split(ontsleuteldBlok, ChrW(&H1C), 2)
+                                                    If onderwerpEnHtml.Count > 0 Then
                                                         ' splitsen in Subject/Html-deel
-                                                        inFO1.GrRgl.SubjectData = HtmlenBody(0)
-                                                        If HtmlenBody(0) = "" Then
+                                                        inFO1.GrRgl.SubjectData = onderwerpEnHtml(0)
+                                                        If onderwerpEnHtml(0) = "" Then
                                                             inFO1.GrRgl.SubjectData = "PaleEncrypted message!"
                                                         End If
                                                         Try
@@ -378,7 +378,7 @@ Partial Public Class Form1
                                                             ' Clearing HtmlStrMetKop makes leegbody True further
                                                             ' on, so the display text is rebuilt by
                                                             ' ToonMailInfo.
-                                                            inFO1.HtmlStr = HtmlenBody(1) & tekstblok(1)
+                                                            inFO1.HtmlStr = onderwerpEnHtml(1) & tekstblok(1)
                                                             inFO1.HtmlStrMetKop = ""
                                                             inFO1.HtmlAan = True
                                                         Catch
@@ -395,7 +395,7 @@ Partial Public Class Form1
                                                 End If
                                             Case Else ' bijlagenblok- originele filenaam, base64-encoded, kan meerdere zijn
                                                 ' eerst geheel één bijlage ontsleutelen
-                                                Dim mail As New EmailItem
+                                                Dim bijlage As New EmailItem
                                                 If tekstblok.Count > 0 Then
                                                     ' An attachment block decrypts to file name and
                                                     ' content ID, separated by ChrW(&H1B), then
@@ -404,18 +404,18 @@ Partial Public Class Form1
                                                     ' in tekstblok(1).
                                                     Dim hierontsleuteldeInhoud() As String = Split(Await DecryptAsync(tekstblok(0), pass, 1, False, 70), ChrW(&H1C))
                                                     If hierontsleuteldeInhoud.Count > 0 Then
-                                                        mail.ContentIsFile = True
-                                                        Dim FnmIDnBody() As String = Split(hierontsleuteldeInhoud(0), ChrW(&H1B))
-                                                        If FnmIDnBody.Count > 0 Then
-                                                            mail.ContentFileName = FnmIDnBody(0)
-                                                            Try : mail.ContentID = FnmIDnBody(1) : Catch : End Try
+                                                        bijlage.ContentIsFile = True
+                                                        Dim naamEnID() As String = Split(hierontsleuteldeInhoud(0), ChrW(&H1B))
+                                                        If naamEnID.Count > 0 Then
+                                                            bijlage.ContentFileName = naamEnID(0)
+                                                            Try : bijlage.ContentID = naamEnID(1) : Catch : End Try
                                                             Try
-                                                                mail.ContentBody = hierontsleuteldeInhoud(1) & tekstblok(1)
+                                                                bijlage.ContentBody = hierontsleuteldeInhoud(1) & tekstblok(1)
                                                                 ' Invalid base64 or a missing content part ends up
                                                                 ' in the empty Catch. The attachment is still added
                                                                 ' to Attachments, but no file is written.
-                                                                Dim bytes As Byte() = Convert.FromBase64String(mail.ContentBody)
-                                                                mail.ContentBytes = bytes.Length
+                                                                Dim bytes As Byte() = Convert.FromBase64String(bijlage.ContentBody)
+                                                                bijlage.ContentBytes = bytes.Length
                                                                 ' An empty attachment path means the current
                                                                 ' directory. The file is written only when the
                                                                 ' resolved target is longer than the resolved base
@@ -425,7 +425,7 @@ Partial Public Class Form1
                                                                 ' argument overwrites an existing file.
                                                                 Dim attachBasis As String = AttachPad(inFO1.GrRgl)
                                                                 Dim basisVol As String = Path.GetFullPath(If(attachBasis = "", "." & Path.DirectorySeparatorChar, attachBasis))
-                                                                Dim doelPad As String = Path.GetFullPath(If(attachBasis = "", "." & Path.DirectorySeparatorChar, attachBasis) & mail.ContentFileName)
+                                                                Dim doelPad As String = Path.GetFullPath(If(attachBasis = "", "." & Path.DirectorySeparatorChar, attachBasis) & bijlage.ContentFileName)
                                                                 If doelPad.Length > basisVol.Length AndAlso _
                                                                     doelPad.StartsWith(basisVol, StringComparison.OrdinalIgnoreCase) Then
                                                                     My.Computer.FileSystem.WriteAllBytes( _
@@ -437,8 +437,8 @@ Partial Public Class Form1
                                                     End If
                                                 End If
 
-                                                If Not IsNothing(mail) Then
-                                                    inFO1.Attachments.Add(mail)
+                                                If Not IsNothing(bijlage) Then
+                                                    inFO1.Attachments.Add(bijlage)
                                                     ' atMelding holds the attachment count as text. An
                                                     ' empty value or "0" becomes "1", and any other
                                                     ' value is incremented, for example "2" becomes "3".
@@ -528,8 +528,8 @@ Partial Public Class Form1
                 RegisterMetPositieCorrectie()  ' stel formaat correct in
                 bKl = Color.PaleTurquoise : fKl = Color.DodgerBlue : VerKleuren(Me, bKl, fKl)
                 '
-                Dim HDH = SplitTITELBALK.SplitterDistance
-                SplitTITELBALK.BringToFront() : SplitTITELBALK.Dock = DockStyle.Top : SplitTITELBALK.Height = HDH
+                Dim titelBalkHoogte = SplitTITELBALK.SplitterDistance
+                SplitTITELBALK.BringToFront() : SplitTITELBALK.Dock = DockStyle.Top : SplitTITELBALK.Height = titelBalkHoogte
                 HeaderPanel.Parent = Me : HeaderPanel.BringToFront() : HeaderPanel.Dock = DockStyle.Top
                 '
                 WB.Parent = Me : WB.Visible = True
@@ -659,14 +659,14 @@ Partial Public Class Form1
                     End If
 
                     ' initialiseer (curAccIdx is less current acount als je ff in de tree wat liep te kijken)
-                    Dim sysIDX As Integer = -1, idxToKeep As Boolean = False
-                    Dim notQuiteSure As Boolean = False
+                    Dim vanAccIdx As Integer = -1, afzenderIsEigenAcc As Boolean = False
+                    Dim vervolgMail As Boolean = False
                     ' The account is chosen in this order: the current account first, then the
                     ' first account found in the original From. Next comes a single account
                     ' found in To or Cc, and last the user is asked for each candidate when
                     ' there are several.
                     If curAccIdx > -1 Then
-                        sysIDX = curAccIdx
+                        vanAccIdx = curAccIdx
                     Else
                         ' probeer uitvis te krijgen
                         If Not IsNothing(inFO1) Then
@@ -676,43 +676,43 @@ Partial Public Class Form1
                             For idx As Integer = 0 To FromList.Items.Count - 1
                                 Try
                                     Dim mailIT As New System.Net.Mail.MailAddress(FromList.Items.Item(idx).ToString.Trim)
-                                    Dim FirmaMailpAd = mailIT.User.Replace(".", "") & "@" & mailIT.Host
+                                    Dim adresZonderPunten = mailIT.User.Replace(".", "") & "@" & mailIT.Host
                                     ' first match FROM -> best match 
-                                    If inFO1.GrRgl.FromData.Contains(mailIT.Address) OrElse inFO1.GrRgl.FromData.Contains(FirmaMailpAd) Then
-                                        sysIDX = idx
+                                    If inFO1.GrRgl.FromData.Contains(mailIT.Address) OrElse inFO1.GrRgl.FromData.Contains(adresZonderPunten) Then
+                                        vanAccIdx = idx
                                     End If
-                                    If sysIDX > -1 Then
-                                        idxToKeep = True
+                                    If vanAccIdx > -1 Then
+                                        afzenderIsEigenAcc = True
                                         Exit For
                                     End If
                                     ' desnoods TO of CC silly match
                                     If ToAll.Contains(mailIT.Address) OrElse _
-                                    ToAll.Contains(FirmaMailpAd) Then
+                                    ToAll.Contains(adresZonderPunten) Then
                                         idxs.Add(idx)
                                     End If
                                 Catch ex As Exception
                                 End Try
                             Next
                             ' als er meerdere hits zijn
-                            If sysIDX = -1 AndAlso idxs.Count <> 0 Then
+                            If vanAccIdx = -1 AndAlso idxs.Count <> 0 Then
 
                                 If idxs.Count = 1 Then
-                                    sysIDX = idxs(0)  ' simpel !
+                                    vanAccIdx = idxs(0)  ' simpel !
                                 ElseIf idxs.Count > 1 Then
 
                                     For Each idx In idxs
 
                                         ' laatste takes precedence
                                         If idx = idxs(idxs.Count - 1) Then
-                                            sysIDX = idx
+                                            vanAccIdx = idx
                                         End If
                                         ' With several To or Cc matches the user is asked
-                                        ' account by account, and the loop ends once sysIDX is
+                                        ' account by account, and the loop ends once vanAccIdx is
                                         ' set.
                                         If MsgBox("Respond from « " & FromList.Items(idx).ToString & " » ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "PaleMail  -  from?") = MsgBoxResult.Yes Then
-                                            sysIDX = idx
+                                            vanAccIdx = idx
                                         End If
-                                        If sysIDX > -1 Then
+                                        If vanAccIdx > -1 Then
                                             Exit For
                                         End If
                                     Next
@@ -721,8 +721,8 @@ Partial Public Class Form1
                         End If
                     End If
                     'toepassen van voorkeur
-                    If sysIDX > -1 Then
-                        FromList.SelectedIndex = sysIDX
+                    If vanAccIdx > -1 Then
+                        FromList.SelectedIndex = vanAccIdx
                     End If
                     ' nog kijken vanaf welk adres de mail werd verstuurd:
                     If Not IsNothing(inFO1) Then
@@ -731,12 +731,12 @@ Partial Public Class Form1
                         ' " subject, addressed to the original To.
                         Try
                             Dim mailIT As New System.Net.Mail.MailAddress(FromList.Text.Trim)
-                            Dim FirmaMailpAd = mailIT.User.Replace(".", "") & "@" & mailIT.Host
+                            Dim adresZonderPunten = mailIT.User.Replace(".", "") & "@" & mailIT.Host
                             If inFO1.GrRgl.FromData.Contains(mailIT.Address) _
-                            OrElse inFO1.GrRgl.FromData.Contains(FirmaMailpAd) Then
+                            OrElse inFO1.GrRgl.FromData.Contains(adresZonderPunten) Then
                                 ' ga aan het forwarden
-                                notQuiteSure = True
-                                idxToKeep = True
+                                vervolgMail = True
+                                afzenderIsEigenAcc = True
                             End If
                         Catch ex As Exception
                         End Try
@@ -750,7 +750,7 @@ Partial Public Class Form1
                     Dim body_begin = "b" & UniekNummer(False)
                     Dim body_font = "font-family: " & defaultFontNaam & "; font-size:" & defaultFontGrootte & "px; "
 
-                    Dim achtergrond = AchtergrondRiedel(sysIDX, hele_mailAchtergrond)
+                    Dim achtergrond = AchtergrondRiedel(vanAccIdx, hele_mailAchtergrond)
 
                     ' teksteditor-window-opmaak-editor h.s.provider
                     webHead = webHead & Space(20) & Space(20) & "<style type=text/css>" & vbCrLf
@@ -762,7 +762,7 @@ Partial Public Class Form1
                     webHead = webHead & Space(20) & "</style>" & vbCrLf
 
                     ' handtekening inclusief voetnoot-bijlage
-                    Dim handtekening = HandtekeningInvoegen(sysIDX, button, webHead)
+                    Dim handtekening = HandtekeningInvoegen(vanAccIdx, button, webHead)
                     '
                     If button <> "NewButton" Then
 
@@ -801,8 +801,8 @@ Partial Public Class Form1
                             Dim amatch2 As Match = aregex2.Match(amatch.ToString)
                             If amatch2.ToString <> "" Then
                                 ' gewijzigd 8-1-'13
-                                Dim van = "<span style="" color:#1d90ff""" & amatch2.ToString.Substring(0, amatch2.ToString.Length - 4) & "</span>"
-                                HtmlStr = HtmlStr.Replace(amatch.ToString, van)
+                                Dim vervanging = "<span style="" color:#1d90ff""" & amatch2.ToString.Substring(0, amatch2.ToString.Length - 4) & "</span>"
+                                HtmlStr = HtmlStr.Replace(amatch.ToString, vervanging)
                             End If
                             fromposI += amatch.Index + 5
                             amatch = aregex.Match(HtmlStr.Substring(fromposI))
@@ -881,13 +881,13 @@ Partial Public Class Form1
                                 ' For a read receipt, the recipient is the text after the
                                 ' first " for " in NotifData, used only if it contains both
                                 ' "@" and ".".
-                                Dim arreflb = Split(inFO1.GrRgl.NotifData, " for ")
-                                If arreflb.Count > 1 Then
-                                    If arreflb(1).Contains("@") AndAlso arreflb(1).Contains(".") Then
-                                        ToTb.Text = arreflb(1)
+                                Dim notifDelen = Split(inFO1.GrRgl.NotifData, " for ")
+                                If notifDelen.Count > 1 Then
+                                    If notifDelen(1).Contains("@") AndAlso notifDelen(1).Contains(".") Then
+                                        ToTb.Text = notifDelen(1)
                                     End If
                                 End If
-                            ElseIf idxToKeep Then
+                            ElseIf afzenderIsEigenAcc Then
                                 ' When the account matched the original sender, the reply goes
                                 ' to the original To; otherwise it goes to the original From.
                                 ToTb.Text &= GeenMatchMetFromOfTo(inFO1.GrRgl.ToData)
@@ -895,7 +895,7 @@ Partial Public Class Form1
                                 ToTb.Text &= GeenMatchMetFromOfTo(inFO1.GrRgl.FromData)
                             End If
                             ' forwarden?
-                            If notQuiteSure Then
+                            If vervolgMail Then
                                 If LCase(inFO1.GrRgl.SubjectData).StartsWith("fu: ") Then
                                     SubjTb.Text = inFO1.GrRgl.SubjectData
                                 Else
