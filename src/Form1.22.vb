@@ -18,36 +18,36 @@ Partial Public Class Form1
 
         Dim strDisc As String
         Dim strBody As String
-        Dim strAttachments As String
+        Dim conceptNaam As String
         Dim strInlines As String
         Dim prio As Boolean
         Dim lees As Boolean
         Dim nietGeklaard As Boolean = False
         Dim msg As String = ""
-        Dim arrBijlagen As String()
-        Dim zipgen As StringBuilder
+        Dim tagDelen As String()
+        Dim cryptoBlok As StringBuilder
         Dim pass As String
         Dim cryptoStr As String
         Dim i As Integer
         Dim conceptNode As Integer
 
         Dim folderCandidate As String
-        Dim naamConcept As String
+        Dim conceptMap As String
         Dim absFrom As MailAddress
-        Dim absFromDomain As String
-        Dim trnsprtVnaam As String
-        Dim trnsprtVaddrs As String
+        Dim bccEigenAdres As String
+        Dim smtpServer As String
+        Dim smtpGebruiker As String
 
         Dim strWriter As StreamWriter
-        Dim nodeFilter As Integer
-        Dim triedToSend As Boolean = False
+        Dim vanAccIdx As Integer
+        Dim verzonden As Boolean = False
 
-        Dim megekaapt As Boolean
-        Dim timeout As Integer
-        Dim waarDan As Boolean
+        Dim authNodig As Boolean
+        Dim smtpPoort As Integer
+        Dim gebruiktSsl As Boolean
 
-        Dim kniertje As String
-        Dim kink As String
+        Dim sleutel As String
+        Dim bijlageBase64 As String
 
         StatusLbl1.Text = ""
         WachtCursorAan(Me)
@@ -131,9 +131,9 @@ Partial Public Class Form1
         End If
 
         ' -1 means no account is selected; on an error the value stays -1.
-        nodeFilter = -1
+        vanAccIdx = -1
         Try
-            nodeFilter = FromList.SelectedIndex
+            vanAccIdx = FromList.SelectedIndex
         Catch ex As Exception
         End Try
 
@@ -143,39 +143,39 @@ Partial Public Class Form1
         absFrom = New MailAddress(FromList.Text)
 
         folderCandidate = ""
-        naamConcept = ""
-        If nodeFilter > -1 Then
-            naamConcept = dataPath & accNode.Nodes(nodeFilter).Nodes(1).FullPath & "\"
+        conceptMap = ""
+        If vanAccIdx > -1 Then
+            conceptMap = dataPath & accNode.Nodes(vanAccIdx).Nodes(1).FullPath & "\"
         End If
 
-        strAttachments = ""
+        conceptNaam = ""
         ' Tag has the form "node Chr(27) folder Chr(27) file", written after each save. Reusing it
         ' makes repeated saves overwrite the same draft file. A Tag that fails CInt gets a fresh
         ' name instead.
         If SaveButton.Tag IsNot Nothing Then
             Try
-                arrBijlagen = Split(SaveButton.Tag, Chr(27))
-                If arrBijlagen.Count = 3 Then
-                    conceptNode = CInt(arrBijlagen(0))
-                    folderCandidate = arrBijlagen(1)
-                    strAttachments = arrBijlagen(2)
+                tagDelen = Split(SaveButton.Tag, Chr(27))
+                If tagDelen.Count = 3 Then
+                    conceptNode = CInt(tagDelen(0))
+                    folderCandidate = tagDelen(1)
+                    conceptNaam = tagDelen(2)
                 End If
             Catch ex As Exception
-                folderCandidate = naamConcept
+                folderCandidate = conceptMap
                 ' The millisecond field keeps two saves within the same second from sharing a
                 ' name. The draft also gets its own folder named after the file.
-                strAttachments = Format(Now, "yyyyMMdd HHmmss fff ") & "_paleconcept.eml"
-                folderCandidate &= strAttachments & "\"
+                conceptNaam = Format(Now, "yyyyMMdd HHmmss fff ") & "_paleconcept.eml"
+                folderCandidate &= conceptNaam & "\"
             End Try
-        ElseIf naamConcept <> "" Then
-            folderCandidate = naamConcept
-            strAttachments = Format(Now, "yyyyMMdd HHmmss fff ") & "_paleconcept.eml"
-            folderCandidate &= strAttachments & "\"
+        ElseIf conceptMap <> "" Then
+            folderCandidate = conceptMap
+            conceptNaam = Format(Now, "yyyyMMdd HHmmss fff ") & "_paleconcept.eml"
+            folderCandidate &= conceptNaam & "\"
         End If
 
         strInlines = ""
         Dim strBijlagen As String
-        Dim tmpSrc As String
+        Dim bijlageNaam As String
         strBijlagen = ""
 
         If sender Is SaveButton OrElse sender Is CryptButton Then
@@ -211,14 +211,14 @@ Partial Public Class Form1
                     ' Substring check; skips attachments already listed.
                     If Not strBijlagen.Contains(alink.Text) Then
 
-                        tmpSrc = My.Computer.FileSystem.GetName(alink.Text)
+                        bijlageNaam = My.Computer.FileSystem.GetName(alink.Text)
 
                         ' Copies each attachment into the draft folder unless it is already there,
                         ' then points the item at the copy so the next save finds it in place.
-                        If Not alink.Text.Equals(folderCandidate & tmpSrc) Then
+                        If Not alink.Text.Equals(folderCandidate & bijlageNaam) Then
                             Try
-                                My.Computer.FileSystem.CopyFile(alink.Text, folderCandidate & tmpSrc, True)
-                                alink.Text = folderCandidate & tmpSrc
+                                My.Computer.FileSystem.CopyFile(alink.Text, folderCandidate & bijlageNaam, True)
+                                alink.Text = folderCandidate & bijlageNaam
                             Catch ex As Exception
                                 MsgBox(ex.Message, MsgBoxStyle.Critical, "PaleMail  -  copy attachment")
                             End Try
@@ -253,13 +253,13 @@ Partial Public Class Form1
                     Exit Sub
                 End If
 
-                If SleutelDialoog(kniertje, "Pale Mail  -  encryption", "1") = DialogResult.OK Then
+                If SleutelDialoog(sleutel, "Pale Mail  -  encryption", "1") = DialogResult.OK Then
 
                     WachtCursorAan(Me)
                     Me.PBar.Style = ProgressBarStyle.Marquee
                     Me.PBar.Visible = True
 
-                    pass = kniertje.Substring(1)
+                    pass = sleutel.Substring(1)
 
                     ' Only the subject and the first 29 characters of the body go through
                     ' EncryptAsync here; the rest is appended unchanged and the whole block is
@@ -267,7 +267,7 @@ Partial Public Class Form1
                     ' with an empty rest.
                     cryptoStr = Await EncryptAsync(SubjTb.Text & Chr(28) & Mid(strBody, 1, 29), pass, 1, 70)
 
-                    zipgen = New StringBuilder(cryptoStr & Chr(28) & Mid(strBody, 30))
+                    cryptoBlok = New StringBuilder(cryptoStr & Chr(28) & Mid(strBody, 30))
 
                     SubjTb.Text = "PaleEncrypted message! "
                     SubjTb.Refresh()
@@ -283,18 +283,18 @@ Partial Public Class Form1
 
                         Dim minibijlageArray = Split(minibijlage, Chr(27))
                         Dim kink3 As Byte() = My.Computer.FileSystem.ReadAllBytes(minibijlageArray(0))
-                        kink = Convert.ToBase64String(kink3)
+                        bijlageBase64 = Convert.ToBase64String(kink3)
 
                         ' Same 29-character split on the Base64 text. A file of 21 bytes or less
                         ' encodes to 28 characters or fewer and goes in whole, with an empty rest.
-                        zipgen.Append(Chr(29) & Await EncryptAsync(My.Computer.FileSystem.GetName(minibijlageArray(0)) & Chr(27) & minibijlageArray(1) & Chr(28) & Mid(kink, 1, 29), pass, 1, 70) & Chr(28) & Mid(kink, 30))
+                        cryptoBlok.Append(Chr(29) & Await EncryptAsync(My.Computer.FileSystem.GetName(minibijlageArray(0)) & Chr(27) & minibijlageArray(1) & Chr(28) & Mid(bijlageBase64, 1, 29), pass, 1, 70) & Chr(28) & Mid(bijlageBase64, 30))
 
                     Next
 
                     ' Separators inside the block: Chr(28) between the encrypted head and the
                     ' unchanged tail, Chr(29) before each attachment, Chr(27) between name and
                     ' content id.
-                    strDisc = Await EncryptAsync("PaleMailEncryptedBlok: " & zipgen.ToString, pass, 2, 0)
+                    strDisc = Await EncryptAsync("PaleMailEncryptedBlok: " & cryptoBlok.ToString, pass, 2, 0)
 
                     Module1.TekstNaarFile(MaakEditor(strDisc))
 
@@ -340,7 +340,7 @@ Partial Public Class Form1
         If sender Is SaveButton OrElse sender Is CryptButton Then
             strWriter = Nothing
             Try
-                strWriter = New StreamWriter(folderCandidate & strAttachments, False, Encoding.UTF8)
+                strWriter = New StreamWriter(folderCandidate & conceptNaam, False, Encoding.UTF8)
             Catch ex As Exception
                 ' No draft file (e.g. no account chosen, so no path): nothing is saved.
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "PaleMail  -  save concept")
@@ -371,13 +371,13 @@ Partial Public Class Form1
             strWriter.Dispose()
 
             ' Lets a later save of this form reuse the same folder and file.
-            SaveButton.Tag = nodeFilter.ToString & Chr(27) & folderCandidate & Chr(27) & strAttachments
+            SaveButton.Tag = vanAccIdx.ToString & Chr(27) & folderCandidate & Chr(27) & conceptNaam
             StatusLblExtra.Text = ""
 
             StatusLbl1.Text = "concept saved"
 
             ' Folder and file fields are left empty here.
-            Me.updateNodeEnKill = nodeFilter.ToString & Chr(27) & Chr(27)
+            Me.updateNodeEnKill = vanAccIdx.ToString & Chr(27) & Chr(27)
             KillConceptEnOfUpdateNode()
 
             Cursor.Hide()
@@ -388,12 +388,12 @@ Partial Public Class Form1
 
             ' Always -2 or lower for a valid index (0 gives -2, 3 gives -5), so it can never be
             ' mistaken for the reset value -1 or for a real index.
-            voorrangsMailIndex = -nodeFilter - 2
+            voorrangsMailIndex = -vanAccIdx - 2
 
             ' Waits at most 25 × 200 ms = 5 s for the account to stop being busy, plus 1 s more.
-            If bezigeMailIndex = nodeFilter Then
+            If bezigeMailIndex = vanAccIdx Then
                 Dim q As Integer = 0
-                While bezigeMailIndex = nodeFilter AndAlso q < 25
+                While bezigeMailIndex = vanAccIdx AndAlso q < 25
                     q += 1
                     Thread.Sleep(200)
                     Application.DoEvents()
@@ -402,47 +402,47 @@ Partial Public Class Form1
                 Thread.Sleep(1000)
             End If
 
-            ' Despite the name, this holds the sender's full address. It is added to Bcc after a
+            ' The sender's full address is added to Bcc after a
             ' ";" so a copy reaches the sender's mailbox for the fetch below, unless Bcc already
             ' contains it.
-            absFromDomain = absFrom.Address.ToString()
-            If BccTb.Text.Contains(absFromDomain) Then
-                absFromDomain = ""
+            bccEigenAdres = absFrom.Address.ToString()
+            If BccTb.Text.Contains(bccEigenAdres) Then
+                bccEigenAdres = ""
             Else
-                absFromDomain = ";" & absFromDomain
+                bccEigenAdres = ";" & bccEigenAdres
             End If
 
-            trnsprtVnaam = accSett(11, nodeFilter)
-            megekaapt = CBool(accSett(16, nodeFilter))
-            timeout = CInt(accSett(14, nodeFilter))
-            waarDan = CBool(accSett(15, nodeFilter))
-            trnsprtVaddrs = accSett(12, nodeFilter)
+            smtpServer = accSett(11, vanAccIdx)
+            authNodig = CBool(accSett(16, vanAccIdx))
+            smtpPoort = CInt(accSett(14, vanAccIdx))
+            gebruiktSsl = CBool(accSett(15, vanAccIdx))
+            smtpGebruiker = accSett(12, vanAccIdx)
 
             ' CBool("") throws InvalidCastException, so an empty setting is stored as "0" first.
-            If accSett(29, nodeFilter) = "" Then
-                accSett(29, nodeFilter) = "0"
+            If accSett(29, vanAccIdx) = "" Then
+                accSett(29, vanAccIdx) = "0"
             End If
 
-            If CBool(accSett(29, nodeFilter)) AndAlso ingestSmtp IsNot Nothing Then
+            If CBool(accSett(29, vanAccIdx)) AndAlso ingestSmtp IsNot Nothing Then
                 ' Empty fields get defaults so the CInt and CBool calls below cannot fail on "".
                 If ingestSmtp(4) = "" Then ingestSmtp(4) = "25"
                 If ingestSmtp(5) = "" Then ingestSmtp(5) = "0"
                 If ingestSmtp(6) = "" Then ingestSmtp(6) = "0"
 
-                trnsprtVnaam = ingestSmtp(1)
-                timeout = CInt(ingestSmtp(4))
-                waarDan = CBool(ingestSmtp(5))
+                smtpServer = ingestSmtp(1)
+                smtpPoort = CInt(ingestSmtp(4))
+                gebruiktSsl = CBool(ingestSmtp(5))
             End If
 
             ' An empty value falls back to the From address and is stored back into the account
             ' settings.
-            If trnsprtVaddrs = "" Then
-                trnsprtVaddrs = absFrom.Address
-                accSett(12, nodeFilter) = trnsprtVaddrs
+            If smtpGebruiker = "" Then
+                smtpGebruiker = absFrom.Address
+                accSett(12, vanAccIdx) = smtpGebruiker
             End If
 
             Try
-                msg = Await VerzendenAsync(absFrom, ToTb.Text, SubjTb.Text, strBody, trnsprtVnaam, megekaapt, accSett(4, nodeFilter), Nothing, CcTb.Text, BccTb.Text & absFromDomain, strInlines, prio, lees, timeout, waarDan, trnsprtVaddrs, accSett(13, nodeFilter), "")
+                msg = Await VerzendenAsync(absFrom, ToTb.Text, SubjTb.Text, strBody, smtpServer, authNodig, accSett(4, vanAccIdx), Nothing, CcTb.Text, BccTb.Text & bccEigenAdres, strInlines, prio, lees, smtpPoort, gebruiktSsl, smtpGebruiker, accSett(13, vanAccIdx), "")
 
             Catch ex As Exception
                 msg = ex.Message
@@ -452,21 +452,21 @@ Partial Public Class Form1
             StatusLblExtra.Text = ""
             ' VerzendenAsync reports success only as "OK". "" and any other text count as failure.
             If msg = "OK" Then  'transmissie succesvol
-                triedToSend = True
+                verzonden = True
                 StatusLbl1.Text = "message was sent successfully..."
 
                 ' The form's Name selects which original message record gets a note; each new note
                 ' is put in front of earlier ones.
                 If Me.Name = "Leesbevestiging" AndAlso Not IsNothing(inFO1) AndAlso Not IsNothing(inFO1.GrRgl) Then
-                    Dim ugime = inFO1.GrRgl
-                    ugime.NotifData = "sent notif " & Now.ToString & "  -  " & ugime.NotifData
+                    Dim gridRgl = inFO1.GrRgl
+                    gridRgl.NotifData = "sent notif " & Now.ToString & "  -  " & gridRgl.NotifData
 
                     inFO1.PaleInfo = ""
                     PaleInfoVastleggen(inFO1, False)
                     GridPerRegel(inFO1.GrRgl, geopRow.Index)
                     ToonMailInfo(inFO1)
                     HetUiteindelijkeTonenVanDeMail()
-                    ugime = Nothing
+                    gridRgl = Nothing
 
                 ElseIf Me.Name = "CryptoAntwoord" AndAlso Not IsNothing(inFO1) AndAlso Not IsNothing(inFO1.GrRgl) AndAlso inFO1.GrRgl.SubjectData.StartsWith("request") Then
                     inFO1.GrRgl.ReadData = "verzonden crypto activatiecode " & Now & "  -  " & inFO1.GrRgl.ReadData
@@ -478,14 +478,14 @@ Partial Public Class Form1
                     HetUiteindelijkeTonenVanDeMail()
 
                 ElseIf Me.Name = "Reply" AndAlso Not IsNothing(inFO1) AndAlso Not IsNothing(inFO1.GrRgl) Then
-                    Dim ugime = inFO1.GrRgl
-                    ugime.AntwData = "sent reply " & Now.ToString & "  -  " & ugime.AntwData
+                    Dim gridRgl = inFO1.GrRgl
+                    gridRgl.AntwData = "sent reply " & Now.ToString & "  -  " & gridRgl.AntwData
 
                     inFO1.PaleInfo = ""
                     PaleInfoVastleggen(inFO1, False)
 
                     GridPerRegel(nwGridList(geopRow.Index), geopRow.Index)
-                    ugime = Nothing
+                    gridRgl = Nothing
                 End If
 
             ElseIf msg = "" Then
@@ -502,14 +502,14 @@ Partial Public Class Form1
             StatusStrip1.Refresh()
 
             Thread.Sleep(2000)
-            If triedToSend Then
+            If verzonden Then
                 Cursor.Hide()
                 Me.UseWaitCursor = False
                 Cursor.Show()
 
                 Me.Hide()
 
-                binnenGehaald = nodeFilter
+                binnenGehaald = vanAccIdx
 
                 Dim nni As Integer = 0
                 Dim nmi As Integer = 0
@@ -524,18 +524,18 @@ Partial Public Class Form1
                 End While
 
                 ' Polls at most 5 times. After polls 1–4 it sleeps 3 s, about 12 s in total. The
-                ' loop ends as soon as binnenGehaald differs from nodeFilter, and -1 is treated as
+                ' loop ends as soon as binnenGehaald differs from vanAccIdx, and -1 is treated as
                 ' the sent copy having arrived.
                 Do
                     mailTel = 0
-                    If accSett(28, nodeFilter) = "1" Then
-                        HaalBerichtenOpPop3(nodeFilter, True)
-                    ElseIf accSett(28, nodeFilter) = "2" Then
+                    If accSett(28, vanAccIdx) = "1" Then
+                        HaalBerichtenOpPop3(vanAccIdx, True)
+                    ElseIf accSett(28, vanAccIdx) = "2" Then
                         ' A "2" is switched to "1" so the next pass polls POP3.
-                        accSett(28, nodeFilter) = "1"
+                        accSett(28, vanAccIdx) = "1"
                     End If
 
-                    If binnenGehaald = nodeFilter Then
+                    If binnenGehaald = vanAccIdx Then
                         nni += 1
                         If nni >= 5 Then Exit Do
 
