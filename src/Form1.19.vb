@@ -39,7 +39,6 @@ Partial Public Class Form1
 
         Dim deelUitgangspunt, deelDezeForm As Double
         Dim uitgangspuntScherm, schermDezeForm As Screen
-        Dim huidigesizeDezeForm As Rectangle
         Dim frm As Form
 
         deelUitgangspunt = 0
@@ -50,8 +49,7 @@ Partial Public Class Form1
             If frm IsNot uitgangspuntForm AndAlso Not frm.Modal Then
                 schermDezeForm = HoofdScherm(frm, deelDezeForm)
                 If (schermDezeForm Is uitgangspuntScherm) AndAlso (deelUitgangspunt > 0.8) AndAlso (deelDezeForm > 0.8) Then
-                    huidigesizeDezeForm = frm.Bounds
-                    If huidigesizeDezeForm.IntersectsWith(uitgangspuntForm.Bounds) Then
+                    If frm.Bounds.IntersectsWith(uitgangspuntForm.Bounds) Then
                         Return True
                     End If
                 End If

@@ -202,7 +202,7 @@ Partial Public Class Form1
                 ' args(0) is the program path. Only the first real argument is opened, and any
                 ' further arguments are ignored.
                 If args.Length > 1 Then
-                    OpenVanBuitenAf(args(1).ToString)
+                    OpenVanBuitenAf(args(1))
                 End If
                 '
                 Me.MailTimer.Enabled = True  ' voorkom starten op minstens 1 scherm
@@ -321,8 +321,7 @@ Partial Public Class Form1
                             HtmlUitpluizen(False, berichtTekst, "", berichtTekst, "", "", True, False)  ' maakt alléén Plaintext
                             Application.DoEvents()
                             ' netjes ontsleutelen
-                            Dim ontsleuteld = Await DecryptAsync(berichtTekst, pass, 2, False, 0)
-                            berichtTekst = ontsleuteld
+                            berichtTekst = Await DecryptAsync(berichtTekst, pass, 2, False, 0)
                             Application.DoEvents()
                             Dim decoded = True
                             ' kijken of de juiste string voor vervolgverwerking  is?
@@ -550,7 +549,7 @@ Partial Public Class Form1
                 Dim contentTeHerstellen As Boolean = Not (Name.EndsWith("-"))
                 Dim reply As Boolean = Name.EndsWith("*")
                 Dim CryptoRequest As Boolean = Name.EndsWith("#")
-                Dim button = Name.Substring(12).TrimEnd(CType("-", Char)).TrimEnd(CType("*", Char)).TrimEnd(CType("#", Char))
+                Dim button = Name.Substring(12).TrimEnd("-"c).TrimEnd("*"c).TrimEnd("#"c)
                 '
                 ' verkrijg naam
                 If button = "" AndAlso Not inFO1 Is Nothing AndAlso inFO1.GrRgl.FileNmData.EndsWith("_paleconcept.eml") Then

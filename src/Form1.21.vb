@@ -77,7 +77,7 @@ Partial Public Class Form1
                 .Name = "TREE"
                 .SuspendLayout()
                 .AllowDrop = True
-                .Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+                .Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left
                 .BorderStyle = System.Windows.Forms.BorderStyle.None
                 .CausesValidation = False
                 .CheckBoxes = False

@@ -282,8 +282,7 @@ Partial Public Class Form1
                         If minibijlage = "" Then Continue For
 
                         Dim minibijlageArray = Split(minibijlage, Chr(27))
-                        Dim kink3 As Byte() = My.Computer.FileSystem.ReadAllBytes(minibijlageArray(0))
-                        bijlageBase64 = Convert.ToBase64String(kink3)
+                        bijlageBase64 = Convert.ToBase64String(My.Computer.FileSystem.ReadAllBytes(minibijlageArray(0)))
 
                         ' Same 29-character split on the Base64 text. A file of 21 bytes or less
                         ' encodes to 28 characters or fewer and goes in whole, with an empty rest.
@@ -405,7 +404,7 @@ Partial Public Class Form1
             ' The sender's full address is added to Bcc after a
             ' ";" so a copy reaches the sender's mailbox for the fetch below, unless Bcc already
             ' contains it.
-            bccEigenAdres = absFrom.Address.ToString()
+            bccEigenAdres = absFrom.Address
             If BccTb.Text.Contains(bccEigenAdres) Then
                 bccEigenAdres = ""
             Else

@@ -41,24 +41,21 @@ Partial Public Class Form1
                      Optional ByVal SSLDomain As String = Nothing) _
                      As Task(Of String)
 
-        Dim mijnFrom As System.Net.Mail.MailAddress = strFrom
-        Dim mijnTo As String = strTo
         Dim mijnSubject As String = strSubject
         Dim mijnBody As String = strBody
-        Dim mijnSMTPServer As String = smtpHost
         Dim mijnSSL As Boolean = needsAuthentic
 
         ' Int(9 * Rnd()) adds one digit from 0 to 8, and the part after "@" is the sender's
         ' domain. The same value goes into the Message-ID header below.
         paleMsgId = "<" & UniekNummer(True) & Int(9 * Rnd() + 0) & _
-                         ".pm@" & mijnFrom.Host & ">"
+                         ".pm@" & strFrom.Host & ">"
 
         mijnMail = New System.Net.Mail.MailMessage()
 
         With mijnMail
-            .From = mijnFrom
+            .From = strFrom
 
-        Dim mijnTos As String() = Split(mijnTo, ";")
+        Dim mijnTos As String() = Split(strTo, ";")
         For i As Integer = 0 To UBound(mijnTos)
             ' Empty entries, such as the one after a trailing ";", are skipped without notice, and
             ' so are addresses for which RijpAdres returns Nothing.
@@ -200,7 +197,7 @@ Partial Public Class Form1
             .Headers.Add("Message-ID", paleMsgId)
         End With
 
-        clienT = New Net.Mail.SmtpClient(mijnSMTPServer, smtpPort)
+        clienT = New Net.Mail.SmtpClient(smtpHost, smtpPort)
         '' 2 min time-out
         clienT.Timeout = 120000
         clienT.EnableSsl = usesSSL

@@ -108,7 +108,7 @@ Partial Public Class Form1
         muisevt = ""
         Dim i = 0
         Do While muisevt = "" AndAlso i < 5 OrElse muisevt.Contains("null") AndAlso i < 5
-            muisevt = System.Text.RegularExpressions.Regex.Unescape(Await WB.ExecuteScriptAsync("varid")).Trim(CChar(""""))
+            muisevt = System.Text.RegularExpressions.Regex.Unescape(Await WB.ExecuteScriptAsync("varid")).Trim(""""c)
             i += 1
         Loop
         Await Task.Delay(1)
