@@ -194,8 +194,7 @@ Partial Public Class Form1
             End If
 
             'verder nog voorbereiding bij file is open
-            If IsNothing(inFO1) Then
-            Else
+            If inFO1 IsNot Nothing Then
 
                 Me.SuspendLayout()
 
@@ -210,8 +209,7 @@ Partial Public Class Form1
                 Navigeerwb(Application.CommonAppDataPath & "\inFO1HtmlStrMetKop.html")
                 Me.ResumeLayout()
 
-                If inFO1.GrRgl Is Nothing Then
-                Else
+                If inFO1.GrRgl IsNot Nothing Then
 
                     With inFO1.GrRgl
 

@@ -59,12 +59,10 @@ Partial Public Class Form1
         For i As Integer = 0 To UBound(mijnTos)
             ' Empty entries, such as the one after a trailing ";", are skipped without notice, and
             ' so are addresses for which RijpAdres returns Nothing.
-            If Len(Trim(mijnTos(i))) = 0 Then
-            Else
+            If Len(Trim(mijnTos(i))) <> 0 Then
                 Dim mijnAdres As Net.Mail.MailAddress
                 mijnAdres = RijpAdres(mijnTos(i))
-                If mijnAdres Is Nothing Then
-                Else
+                If mijnAdres IsNot Nothing Then
                     .To.Add(mijnAdres)
                 End If
             End If
@@ -77,50 +75,41 @@ Partial Public Class Form1
             ' Subjects with this prefix send the body as plain text instead of HTML.
             If strSubject.StartsWith("PaleEncrypted message!") Then .IsBodyHtml = False
 
-            If AltView Is Nothing Then
-            Else
+            If AltView IsNot Nothing Then
                 .AlternateViews.Add(AltView)
             End If
 
             ' Len returns 0 for Nothing as well as for "", so an omitted list is skipped.
-            If Len(strCC) = 0 Then
-            Else
+            If Len(strCC) <> 0 Then
                 Dim mijnCCs As String() = Split(strCC, ";")
                 For i As Integer = 0 To UBound(mijnCCs)
-                    If Len(Trim(mijnCCs(i))) = 0 Then
-                    Else
+                    If Len(Trim(mijnCCs(i))) <> 0 Then
                         Dim mijnAdres As Net.Mail.MailAddress
                         mijnAdres = RijpAdres(mijnCCs(i))
-                        If mijnAdres Is Nothing Then
-                        Else
+                        If mijnAdres IsNot Nothing Then
                             .CC.Add(mijnAdres)
                         End If
                     End If
                 Next
             End If
 
-            If Len(strBcc) = 0 Then
-            Else
+            If Len(strBcc) <> 0 Then
                 Dim mijnBccs As String() = Split(strBcc, ";")
                 For i As Integer = 0 To UBound(mijnBccs)
-                    If Len(Trim(mijnBccs(i))) = 0 Then
-                    Else
+                    If Len(Trim(mijnBccs(i))) <> 0 Then
                         Dim mijnAdres As Net.Mail.MailAddress
                         mijnAdres = RijpAdres(mijnBccs(i))
-                        If mijnAdres Is Nothing Then
-                        Else
+                        If mijnAdres IsNot Nothing Then
                             .Bcc.Add(mijnAdres)
                         End If
                     End If
                 Next
             End If
             ' zet de attachments
-            If Len(strAttachments) = 0 Then
-            Else
+            If Len(strAttachments) <> 0 Then
                 Dim mijnatts = Split(strAttachments, "|")
                 For Each Att In mijnatts
-                    If Len(Att) = 0 Then
-                    Else
+                    If Len(Att) <> 0 Then
                         ' Only the first ESC splits. Text before it is the file path, and
                         ' everything after it becomes the ContentId, so an HTML body can refer to
                         ' the attachment through cid:.
@@ -132,14 +121,11 @@ Partial Public Class Form1
                         If mijnExts.Count > 1 Then ext = LCase(mijnExts(mijnExts.Count - 1))
                         ' A path with no dot gives an empty extension and the generic type below;
                         ' only an empty path is left out.
-                        If Len(mijnatt(0).Trim) = 0 Then
-
-                        Else
+                        If Len(mijnatt(0).Trim) <> 0 Then
                             Dim _type As String = "application/octet-stream"
                             Select Case ext
-                                Case "jpg", "png", "jpeg", "ico", "cur", "bmp", "gif", "tiff", "tif"
-                                    _type = MimeKit.MimeTypes.GetMimeType("x." & ext)
-                                Case "pdf", "rtf", "zip", "bz2", _
+                                Case "jpg", "png", "jpeg", "ico", "cur", "bmp", "gif", "tiff", "tif", _
+                                    "pdf", "rtf", "zip", "bz2", _
                                     "ods", "odb", "odp", "odt", "odf", _
                                     "doc", "docx", "xls", "xlsx", "exe"
                                     _type = MimeKit.MimeTypes.GetMimeType("x." & ext)
@@ -160,8 +146,7 @@ Partial Public Class Form1
                                 Throw
                             End Try
                             If mijnatt.Count > 1 Then
-                                If Len(mijnatt(1).Trim) = 0 Then
-                                Else
+                                If Len(mijnatt(1).Trim) <> 0 Then
                                     att2.ContentId = mijnatt(1).Trim
                                 End If
                             End If
@@ -178,9 +163,7 @@ Partial Public Class Form1
                 .Headers.Add("Return-receipt-to", strFrom.ToString)
             End If
 
-            If orG = "" Then
-
-            Else
+            If orG <> "" Then
                 ' werkgever
                 .Headers.Add("Organisation", orG)
             End If

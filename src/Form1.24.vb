@@ -49,9 +49,8 @@ Partial Public Class Form1
                 flNm = FileNaam(nwMuisevt)
                 ' The same file ending in "ouut" right after "down", or ending in "upup", counts
                 ' as a release on the link. It forces lAct to "upup" and sets linkUpup.
-                If (flNm <> vorFlNm OrElse lAct <> "ouut" OrElse vorLAct <> "down") AndAlso (flNm <> vorFlNm OrElse lAct <> "upup") Then
-                    'nieuwe link zonder (ouut, down, menukeys) => moet altijd na een "upup"
-                Else
+                'niet bij een nieuwe link zonder (ouut, down, menukeys) => moet altijd na een "upup"
+                If Not ((flNm <> vorFlNm OrElse lAct <> "ouut" OrElse vorLAct <> "down") AndAlso (flNm <> vorFlNm OrElse lAct <> "upup")) Then
                     lAct = "upup"
                     attLinkMouseDown = True
                     linkUpup = True
