@@ -219,7 +219,7 @@ ZoekEinde:
 
     Private Async Function GaNieuwVensterOpenenAsync(inFon As EmailInfo) As Task
         Try
-            Dim niE As Integer = Await NieuwVensterAsync(inFon, "", "")
+            Await NieuwVensterAsync(inFon, "", "")
             newForm.Activate()
             Application.DoEvents()
         Catch ex As Exception

@@ -251,11 +251,11 @@ Partial Public Class Form1
                                 'crypto activeren
                                 Dim succes As Boolean = Await InstalleerCryptoAsync(.SubjectData.Substring(22).Trim)
                                 If succes Then
-                                    bericht = MsgBox("The crypto-funtionality of PaleMail is succesfully activated on your computer now.",
+                                    MsgBox("The crypto-funtionality of PaleMail is succesfully activated on your computer now.",
                                                vbInformation, "PaleMail  -  install crypto-facility")
                                     .ReadData = "crypto activated " & VB.Now & "  -  " & .ReadData
                                 Else
-                                    bericht = MsgBox("PaleMail could not activate its crypto-funtionality on your computer. It seems that the CryptoActivationCode that arrived by e-mail " &
+                                    MsgBox("PaleMail could not activate its crypto-funtionality on your computer. It seems that the CryptoActivationCode that arrived by e-mail " &
                                                              "is not the right code for this computer. Probably the request for the code is not generated on this computer. " &
                                                              "If it was generated on another computer of yours (for instance a stand-alone machine) " &
                                                              "then copy the mail with the activationcode to a usb-stick and open it with PaleMail on the other computer.",

@@ -292,7 +292,6 @@ Partial Public Class Form1
                 ' initialiseer met vooraf geselecteerd message
                 If Not IsNothing(Tag) Then  ' t.b.v. openmail -->
                     MuisEventLuisterTimer.Enabled = True
-                    inFO1 = New EmailInfo
                     inFO1 = DirectCast(Tag, EmailInfo)
                     ' test op encrypted file
                     Dim sleutel As String

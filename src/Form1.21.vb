@@ -52,18 +52,17 @@ Partial Public Class Form1
                 BWmail.CancelAsync()
                 stoppeN = True
             End If
-            Dim ex1, ex2 As Exception
             Try
                 ' The labels move to the form first so that disposing the old tree does not
                 ' dispose them as its children.
                 Me.PlusLbl1.Parent = Me
                 Me.PlusLbl2.Parent = Me
                 Me.SplitTREE.Panel1.Controls.Remove(TREE)
-            Catch ex1
+            Catch
             End Try
             Try
                 Me.TREE.Dispose()
-            Catch ex2
+            Catch
                 ' If Dispose throws, the reference is dropped and a new tree replaces it anyway.
                 Me.TREE = Nothing
             End Try

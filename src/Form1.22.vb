@@ -126,7 +126,6 @@ Partial Public Class Form1
             ' Send was switched off above; the mail stays to be completed and sent again.
             SendButton.Enabled = True
             WachtCursorUit(Me)
-            nietGeklaard = False
             Exit Sub
         End If
 

@@ -41,10 +41,6 @@ Partial Public Class Form1
                      Optional ByVal SSLDomain As String = Nothing) _
                      As Task(Of String)
 
-        Dim mijnSubject As String = strSubject
-        Dim mijnBody As String = strBody
-        Dim mijnSSL As Boolean = needsAuthentic
-
         ' Int(9 * Rnd()) adds one digit from 0 to 8, and the part after "@" is the sender's
         ' domain. The same value goes into the Message-ID header below.
         paleMsgId = "<" & UniekNummer(True) & Int(9 * Rnd() + 0) & _
