@@ -68,7 +68,7 @@ Partial Public Class Form1
             End Try
             leVelS = 0
             nTreeW = New Integer(0) {}
-            Me.TREE = New DoubleBufferedTreeViewMetScrollEvent   '-1 dit werkt uit zich in regel 438
+            Me.TREE = New DoubleBufferedTreeViewMetScrollEvent
             ' TREEsys must be reassigned, or it would keep pointing at the disposed tree.
             TREEsys = Me.TREE
             Me.SplitTREE.Panel1.Controls.Add(Me.TREE)
