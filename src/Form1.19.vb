@@ -37,21 +37,19 @@ Partial Public Class Form1
     '----------------------------------------------------------------------------
     Private Async Function ErIsEenAndereFormOpZelfdeSchermAsync(uitgangspuntForm As Form) As Task(Of Boolean)
 
-        Dim i, j As Double
+        Dim deelUitgangspunt, deelDezeForm As Double
         Dim uitgangspuntScherm, schermDezeForm As Screen
-        Dim huidigesizeDezeForm As Rectangle
         Dim frm As Form
 
-        i = 0
-        j = 0
-        uitgangspuntScherm = HoofdScherm(uitgangspuntForm, i)
+        deelUitgangspunt = 0
+        deelDezeForm = 0
+        uitgangspuntScherm = HoofdScherm(uitgangspuntForm, deelUitgangspunt)
 
         For Each frm In Application.OpenForms
             If frm IsNot uitgangspuntForm AndAlso Not frm.Modal Then
-                schermDezeForm = HoofdScherm(frm, j)
-                If (schermDezeForm Is uitgangspuntScherm) AndAlso (i > 0.8) AndAlso (j > 0.8) Then
-                    huidigesizeDezeForm = frm.Bounds
-                    If huidigesizeDezeForm.IntersectsWith(uitgangspuntForm.Bounds) Then
+                schermDezeForm = HoofdScherm(frm, deelDezeForm)
+                If (schermDezeForm Is uitgangspuntScherm) AndAlso (deelUitgangspunt > 0.8) AndAlso (deelDezeForm > 0.8) Then
+                    If frm.Bounds.IntersectsWith(uitgangspuntForm.Bounds) Then
                         Return True
                     End If
                 End If
@@ -196,8 +194,7 @@ Partial Public Class Form1
             End If
 
             'verder nog voorbereiding bij file is open
-            If IsNothing(inFO1) Then
-            Else
+            If inFO1 IsNot Nothing Then
 
                 Me.SuspendLayout()
 
@@ -212,18 +209,17 @@ Partial Public Class Form1
                 Navigeerwb(Application.CommonAppDataPath & "\inFO1HtmlStrMetKop.html")
                 Me.ResumeLayout()
 
-                If inFO1.GrRgl Is Nothing Then
-                Else
+                If inFO1.GrRgl IsNot Nothing Then
 
                     With inFO1.GrRgl
 
                         If .NotifData <> "" AndAlso leesBevAan AndAlso curAccIdx > -1 Then
                             Dim eigadres As New MailAddress(accSett(1, curAccIdx))
-                            Dim Adres = .ToData.Contains(eigadres.Address) OrElse inFO1.CcData.Contains(eigadres.Address)
+                            Dim eigenAdresAanwezig = .ToData.Contains(eigadres.Address) OrElse inFO1.CcData.Contains(eigadres.Address)
                             'True zodra eigen adres in to- of cc-veld van mail staat
                             Dim eigenDataAanwezig As Boolean = .EigenData <> "" AndAlso .EigenData <> "nnn"
 
-                            If Not Adres OrElse eigenDataAanwezig Then
+                            If Not eigenAdresAanwezig OrElse eigenDataAanwezig Then
                                 'eigenData staat in gridregel wkmee eigen outbox->'kifsent'.omgekeerd als staat waar in mailfile(op elke nonComposeForm) 
                                 'wordt in OpenWachtOpReactieMail verifieerd tegen .EigenData in ->ow als juist gevonden true, en het kan nog ok zijn
                                 ' want notif, gesent
@@ -255,11 +251,11 @@ Partial Public Class Form1
                                 'crypto activeren
                                 Dim succes As Boolean = Await InstalleerCryptoAsync(.SubjectData.Substring(22).Trim)
                                 If succes Then
-                                    bericht = MsgBox("The crypto-funtionality of PaleMail is succesfully activated on your computer now.",
+                                    MsgBox("The crypto-funtionality of PaleMail is succesfully activated on your computer now.",
                                                vbInformation, "PaleMail  -  install crypto-facility")
                                     .ReadData = "crypto activated " & VB.Now & "  -  " & .ReadData
                                 Else
-                                    bericht = MsgBox("PaleMail could not activate its crypto-funtionality on your computer. It seems that the CryptoActivationCode that arrived by e-mail " &
+                                    MsgBox("PaleMail could not activate its crypto-funtionality on your computer. It seems that the CryptoActivationCode that arrived by e-mail " &
                                                              "is not the right code for this computer. Probably the request for the code is not generated on this computer. " &
                                                              "If it was generated on another computer of yours (for instance a stand-alone machine) " &
                                                              "then copy the mail with the activationcode to a usb-stick and open it with PaleMail on the other computer.",

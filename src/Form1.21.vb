@@ -52,24 +52,23 @@ Partial Public Class Form1
                 BWmail.CancelAsync()
                 stoppeN = True
             End If
-            Dim ex1, ex2 As Exception
             Try
                 ' The labels move to the form first so that disposing the old tree does not
                 ' dispose them as its children.
                 Me.PlusLbl1.Parent = Me
                 Me.PlusLbl2.Parent = Me
                 Me.SplitTREE.Panel1.Controls.Remove(TREE)
-            Catch ex1
+            Catch
             End Try
             Try
                 Me.TREE.Dispose()
-            Catch ex2
+            Catch
                 ' If Dispose throws, the reference is dropped and a new tree replaces it anyway.
                 Me.TREE = Nothing
             End Try
             leVelS = 0
             nTreeW = New Integer(0) {}
-            Me.TREE = New DoubleBufferedTreeViewMetScrollEvent   '-1 dit werkt uit zich in regel 438
+            Me.TREE = New DoubleBufferedTreeViewMetScrollEvent
             ' TREEsys must be reassigned, or it would keep pointing at the disposed tree.
             TREEsys = Me.TREE
             Me.SplitTREE.Panel1.Controls.Add(Me.TREE)
@@ -77,7 +76,7 @@ Partial Public Class Form1
                 .Name = "TREE"
                 .SuspendLayout()
                 .AllowDrop = True
-                .Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+                .Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left
                 .BorderStyle = System.Windows.Forms.BorderStyle.None
                 .CausesValidation = False
                 .CheckBoxes = False
