@@ -195,7 +195,7 @@ Partial Public Class Form1
         ' further down.
         If filePd = "" Then Exit Sub
 
-        Dim fileNmRF As String = filePd
+        Dim bronPd As String = filePd
 
         ' Folder and name are joined without a separator, so FilePdData must end with one.
         If fNm = "" Then fNm = inFO.GrRgl.FilePdData & inFO.GrRgl.FileNmData
@@ -208,7 +208,7 @@ Partial Public Class Form1
 
             ' A file outside filePd keeps its temporary copy in its own folder, because the rename
             ' happens in place.
-            If fNm.Contains(fileNmRF) = False Then fileNmRF = My.Computer.FileSystem.GetParentPath(fNm)
+            If fNm.Contains(bronPd) = False Then bronPd = My.Computer.FileSystem.GetParentPath(fNm)
 
             Dim FileNmOr As String = ""
             Try
@@ -249,7 +249,7 @@ Partial Public Class Form1
 
             ' Dan geleidelijk de sourcefile lezen
             Try
-                fS = New IO.FileStream(fileNmRF & "\" & FileNmTmp, IO.FileMode.Open, IO.FileAccess.Read)
+                fS = New IO.FileStream(bronPd & "\" & FileNmTmp, IO.FileMode.Open, IO.FileAccess.Read)
                 r = New IO.StreamReader(fS, True)
 
                 tekstTotNuToe = r.ReadLine
@@ -305,8 +305,8 @@ SluitVerder:
             ' En ten slotte beide files l.e.s.en op hun lengte, en de kortste wint en die blijft....
             Dim fIOr As IO.FileInfo = Nothing
 
-            If My.Computer.FileSystem.FileExists(fileNmRF & "\" & FileNmTmp) Then
-                fIOr = New IO.FileInfo(fileNmRF & "\" & FileNmTmp)
+            If My.Computer.FileSystem.FileExists(bronPd & "\" & FileNmTmp) Then
+                fIOr = New IO.FileInfo(bronPd & "\" & FileNmTmp)
             End If
 
             ' Only the name in fileNm is checked here, so it has to equal fNm, which the
@@ -320,7 +320,7 @@ SluitVerder:
                 ' the temporary file gets its original name back; so too when no new file was made.
                 If fIOw.Exists AndAlso fIOw.Length >= fIOr.Length Then
                     Try
-                        My.Computer.FileSystem.DeleteFile(fileNmRF & "\" & FileNmTmp)
+                        My.Computer.FileSystem.DeleteFile(bronPd & "\" & FileNmTmp)
                     Catch ex As Exception
 
                     End Try
@@ -331,7 +331,7 @@ SluitVerder:
                         ' Doorgaan op dezelfde voet.....
                     End Try
                     Try
-                        My.Computer.FileSystem.RenameFile(fileNmRF & "\" & FileNmTmp, FileNmOr)
+                        My.Computer.FileSystem.RenameFile(bronPd & "\" & FileNmTmp, FileNmOr)
                     Catch ex As Exception
 
                     End Try

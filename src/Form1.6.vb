@@ -11,10 +11,10 @@ Partial Public Class Form1
     'eigen locals
 
     Private Sub ToonMailInfo(ByRef mM As EmailInfo)
-        Dim aXid As String = "hele" + UniekNummer(False)
-        Dim bXid As String = "html" + UniekNummer(False)
-        Dim kopHtml As String = "" : Dim kopStijl As String = ""
-        If mM.HtmlAan Then HtmlUitpluizen(True, mM.HtmlStr, kopStijl, kopHtml, bXid, aXid, mM.HtmlAan, False)
+        Dim heleId As String = "hele" + UniekNummer(False)
+        Dim bodyId As String = "html" + UniekNummer(False)
+        Dim bodyHtml As String = "" : Dim kopStijl As String = ""
+        If mM.HtmlAan Then HtmlUitpluizen(True, mM.HtmlStr, kopStijl, bodyHtml, bodyId, heleId, mM.HtmlAan, False)
         Dim bijlagen As List(Of EmailItem) = mM.Attachments
         Dim bericht As EmailItem = New EmailItem
         bericht = mM.MessageBody
@@ -78,7 +78,7 @@ Partial Public Class Form1
 
         kopRtf += Space(4) + "</head>" + vbCrLf
         kopRtf += Space(4) + "<body>" + vbCrLf
-        kopRtf += Space(4) + "<section id=""" + aXid + """>"
+        kopRtf += Space(4) + "<section id=""" + heleId + """>"
         kopRtf += Space(8) + "<div style=""text-align:left; font-family:tahoma; font-size:10pt; font-size-adjust:none; font-stretch:normal; font-color:black"">" + vbCrLf
 
         If Not BW.CancellationPending Then
@@ -104,19 +104,19 @@ Partial Public Class Form1
                 If Len(mM.GrRgl.NotifData) <> 0 Then
                     Dim notifRegels() As String = Split(mM.GrRgl.NotifData, "  -  ")
                     Dim befTekstSent As String = "notification of receipt"
-                    Dim msgA As String = ""
-                    Dim msg2 As String = ""
+                    Dim notifTekst As String = ""
+                    Dim notifHtml As String = ""
                     Dim bKleurA As String
                     Dim sentFound As Boolean = False
                     Dim prepFound As Boolean = False
                     Dim defaultFound As Boolean = False
 
                     For i As Integer = notifRegels.Count - 1 To 0 Step -1  'NotifData stonken in een array
-                        msgA = " " + notifRegels(i).Trim + " "
+                        notifTekst = " " + notifRegels(i).Trim + " "
                         Try
-                            Dim snglChar As String = ""
-                            If Len(msgA) > 4 Then snglChar = msgA.Substring(0, 5)
-                            Select Case snglChar
+                            Dim notifBegin As String = ""
+                            If Len(notifTekst) > 4 Then notifBegin = notifTekst.Substring(0, 5)
+                            Select Case notifBegin
                                 Case " sent"
                                     If sentFound Then Continue For
                                     bKleurA = "#00ff00" : sentFound = True
@@ -126,17 +126,17 @@ Partial Public Class Form1
                                 Case Else
                                     If defaultFound Then Continue For
                                     If notifRegels(i) = "" Then
-                                        msgA = befTekstSent + " (was not requested) "
+                                        notifTekst = befTekstSent + " (was not requested) "
                                     Else
-                                        msgA = befTekstSent + " requested " + msgA
+                                        notifTekst = befTekstSent + " requested " + notifTekst
                                     End If
                                     bKleurA = "#ffff00" : defaultFound = True
                             End Select
-                            msg2 += "<font style="" background-color: " + bKleurA + """>" + CType(IIf(i < notifRegels.Length - 1, "&nbsp;", ""), String) + System.Net.WebUtility.HtmlEncode(msgA) + " </font> "
+                            notifHtml += "<font style="" background-color: " + bKleurA + """>" + CType(IIf(i < notifRegels.Length - 1, "&nbsp;", ""), String) + System.Net.WebUtility.HtmlEncode(notifTekst) + " </font> "
                         Catch ex As Exception
                         End Try
                     Next
-                    kopRtf += "<br />" + msg2
+                    kopRtf += "<br />" + notifHtml
                 End If
                 kopRtf += "<br />" + vbCrLf
             End If
@@ -246,9 +246,9 @@ Partial Public Class Form1
             End If
 
             If Not BW.CancellationPending Then
-                Dim bXHtml As String = ""
+                Dim versleuteldHtml As String = ""
                 If mM.GrRgl.SubjectData.StartsWith("PaleEncrypted message!") Then
-                    bXHtml = Chr(9) + "</style></head><body><p><font color=""#a31515""" +
+                    versleuteldHtml = Chr(9) + "</style></head><body><p><font color=""#a31515""" +
                              "face=""Consolas"" size=""2""><font color=""#a31515""" +
                              " face=""Consolas"" size=""2""><font color=""#a31515""" +
                              " face=""Consolas"" size=""2"">This message is encrypted." +
@@ -257,13 +257,13 @@ Partial Public Class Form1
                 End If
                 If Not mM.HtmlAan Then
                     mM.HtmlStrMetKop = TekstNaarHtml(System.Net.WebUtility.HtmlEncode(contentTxt), "Microsoft sans serif", 10.0F, "00000")
-                    If bXHtml <> "" Then mM.HtmlStrMetKop = bXHtml
-                    mM.HtmlStrMetKop = kopRtf + vbCrLf + "<section id=""" + bXid + """>" + mM.HtmlStrMetKop + "</section></section>" + vbCrLf
+                    If versleuteldHtml <> "" Then mM.HtmlStrMetKop = versleuteldHtml
+                    mM.HtmlStrMetKop = kopRtf + vbCrLf + "<section id=""" + bodyId + """>" + mM.HtmlStrMetKop + "</section></section>" + vbCrLf
                     mM.HtmlAan = True
                 Else
-                    If bXHtml <> "" Then mM.HtmlStr = bXHtml
+                    If versleuteldHtml <> "" Then mM.HtmlStr = versleuteldHtml
 
-                    mM.HtmlStrMetKop = kopRtf + vbCrLf + kopHtml + Space(8) + "</section>" + vbCrLf
+                    mM.HtmlStrMetKop = kopRtf + vbCrLf + bodyHtml + Space(8) + "</section>" + vbCrLf
                 End If
                 mM.HtmlStrMetKop += Space(4) + "</body>" + vbCrLf
                 mM.HtmlStrMetKop += "</html>" + vbCrLf

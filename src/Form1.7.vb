@@ -106,14 +106,14 @@ Partial Public Class Form1
         gri.RowCount = teL
         gridAutoSel = False
 
-        Dim inT As Integer = 0
+        Dim rijNr As Integer = 0
 
         Dim greGL As GridRegel = Nothing
 
         ' Entry i of nwGridList fills row i. RowCount was set to teL before this loop.
         For Each greGL In nwGridList
-            GridPerRegel(greGL, inT)
-            inT = inT + 1
+            GridPerRegel(greGL, rijNr)
+            rijNr = rijNr + 1
         Next
 
         If metSortEnZo Then
@@ -140,11 +140,11 @@ Partial Public Class Form1
             fileNm = filePd & "\" & gri.Rows(gri.RowCount - 1).Cells(0).Value.ToString
 
             'omdat Windows Explorer case insensitive is
-            Dim fba As String = gri.Rows(gri.RowCount - 1).Cells(0).Tag.ToString
+            Dim tagLtr As String = gri.Rows(gri.RowCount - 1).Cells(0).Tag.ToString
             ' The first character of fileNm is the first character of filePd. It is replaced by
             ' the cell's Tag whenever the upper-cased character differs from that Tag.
             Dim ftgw As String = UCase(fileNm.Substring(0, 1))
-            If ftgw <> fba Then Mid(fileNm, 1, 1) = fba
+            If ftgw <> tagLtr Then Mid(fileNm, 1, 1) = tagLtr
 
             gridFileNm = fileNm
 
@@ -265,20 +265,20 @@ Partial Public Class Form1
     Private Sub ProgressTick()
         ' Tag holds the last reported percentage. The end signal of 200 is clamped to 100 before
         ' it reaches PBar.Value.
-        Dim inT As Integer = ProgressTimer.Tag
-        If inT > 100 Then inT = 100
+        Dim perc As Integer = ProgressTimer.Tag
+        If perc > 100 Then perc = 100
 
-        PBar.Value = inT
+        PBar.Value = perc
         ' The estimate is elapsed seconds times remaining entries, divided by entries done. For
         ' example, 20 s since PBar.Tag, 100 entries and teL 11 give 20 * 90 / 10 = 180 sec.
-        If PBar.Style <> ProgressBarStyle.Marquee AndAlso (inT > 0 AndAlso inT < 100) Then StatusLblExtra.Text = " ..." & Format(((DateDiff("s", PBar.Tag, Now) * (fileEntries.Length - teL + 1)) / (teL - 1)), "0") & " more sec. estimated (updating e-mailfilesystem)... "
-        If PBar.Style <> ProgressBarStyle.Marquee AndAlso inT >= 100 Then
+        If PBar.Style <> ProgressBarStyle.Marquee AndAlso (perc > 0 AndAlso perc < 100) Then StatusLblExtra.Text = " ..." & Format(((DateDiff("s", PBar.Tag, Now) * (fileEntries.Length - teL + 1)) / (teL - 1)), "0") & " more sec. estimated (updating e-mailfilesystem)... "
+        If PBar.Style <> ProgressBarStyle.Marquee AndAlso perc >= 100 Then
             WachtCursorAan(Me)
             PBar.Style = ProgressBarStyle.Marquee
             StatusLblExtra.Text = " ...reading e-mail, preparing view... "
         End If
         StatusExc.Text = excTxt
-        If inT = 200 Then
+        If perc = 200 Then
             ProgressTimer.Enabled = False
             If PBar.Style <> ProgressBarStyle.Marquee Then StatusLblExtra.Text = " ...0 sec. to go... "
         End If
@@ -483,24 +483,24 @@ Partial Public Class Form1
         ForwardButton.Visible = PrintPreviewButton.Visible
         OpvulLabelForwardMail.Visible = ForwardButton.Visible
         If ReplyAllButton.Visible Then
-            Dim vgL As Boolean
+            Dim eigenMail As Boolean
             Try
                 ' With no current account, any own address counts as a followup. Otherwise "eigen"
                 ' must occur in the current account's address. oRow takes precedence over geopRow.
                 If curAccIdx = -1 Then
                     If Not oRow Is Nothing Then
-                        vgL = Not (oRow.Cells("eigen").Value.ToString = "" OrElse oRow.Cells("eigen").Value.ToString = "nnn")
+                        eigenMail = Not (oRow.Cells("eigen").Value.ToString = "" OrElse oRow.Cells("eigen").Value.ToString = "nnn")
                     ElseIf Not geopRow Is Nothing Then
-                        vgL = Not (geopRow.Cells("eigen").Value.ToString = "" OrElse geopRow.Cells("eigen").Value.ToString = "nnn")
+                        eigenMail = Not (geopRow.Cells("eigen").Value.ToString = "" OrElse geopRow.Cells("eigen").Value.ToString = "nnn")
                     End If
                 Else
                     If Not oRow Is Nothing Then
-                        vgL = accSett(1, curAccIdx).Contains(oRow.Cells("eigen").Value.ToString)
+                        eigenMail = accSett(1, curAccIdx).Contains(oRow.Cells("eigen").Value.ToString)
                     ElseIf Not geopRow Is Nothing Then
-                        vgL = accSett(1, curAccIdx).Contains(geopRow.Cells("eigen").Value.ToString)
+                        eigenMail = accSett(1, curAccIdx).Contains(geopRow.Cells("eigen").Value.ToString)
                     End If
                 End If
-                If vgL Then
+                If eigenMail Then
                     ReplySenderButton.Text = "followup"
                     ReplyAllButton.Text = "followup to all"
                 Else
@@ -544,19 +544,19 @@ Partial Public Class Form1
     Private Sub ToonFileEnFilegrootte(ByVal fileNm As String, ByVal aanH As String)
 
         Try
-            Dim rB As String = ""
-            Dim chF As String = EchteFilePdNm(fileNm, False, "", False, rB, False, "", False, "")
+            Dim fileAlleenNm As String = ""
+            Dim echtPdNm As String = EchteFilePdNm(fileNm, False, "", False, fileAlleenNm, False, "", False, "")
             Dim tot As Long = 0
             ' A concept is a directory. Its size is the sum of the files directly inside it.
-            If rB.EndsWith("_paleconcept.eml") Then
-                For Each bst As String In My.Computer.FileSystem.GetFiles(chF)
+            If fileAlleenNm.EndsWith("_paleconcept.eml") Then
+                For Each bst As String In My.Computer.FileSystem.GetFiles(echtPdNm)
                     tot += My.Computer.FileSystem.GetFileInfo(bst).Length
                 Next
             Else
-                tot = My.Computer.FileSystem.GetFileInfo(chF).Length
+                tot = My.Computer.FileSystem.GetFileInfo(echtPdNm).Length
             End If
 
-            StatusLbl3.Text = "  " & aanH & "   " & rB & FileGrootte(tot, False)
+            StatusLbl3.Text = "  " & aanH & "   " & fileAlleenNm & FileGrootte(tot, False)
         Catch ex As Exception
             ' If the size cannot be read, the row for oRow is removed from the grid.
             If Not oRow Is Nothing Then VerwijderRow(oRow, False)
@@ -612,38 +612,38 @@ Partial Public Class Form1
 
         teLLer = 0
 
-        Dim n1m As String = activNode.Text
+        Dim oudNm As String = activNode.Text
         With My.Computer.FileSystem
             ' The old path is taken before the node text changes. FullPath after the change gives
             ' the new path.
-            Dim s1Ctrl As String = .CombinePath(dataPath, activNode.FullPath)
-            Dim s5 As String = InputBox("Edit foldername", "PaleMail  -  foldername", activNode.Text)
+            Dim oudPd As String = .CombinePath(dataPath, activNode.FullPath)
+            Dim nwNm As String = InputBox("Edit foldername", "PaleMail  -  foldername", activNode.Text)
             Activate()
-            activNode.Text = s5
+            activNode.Text = nwNm
             ' An empty name, which is also what a cancelled InputBox returns, restores the old
             ' text.
-            If s5.Length > 0 Then 'niet aanbieden lege naam
+            If nwNm.Length > 0 Then 'niet aanbieden lege naam
                 If .DirectoryExists(.CombinePath(dataPath, activNode.FullPath)) Then
                     ' A folder of that name exists (a sibling, or this one unchanged): MoveDirectory
                     ' would merge the two, so the old name stays.
-                    If s5 <> n1m Then MsgBox("A folder  « " & s5 & " »  exists already.", MsgBoxStyle.Exclamation, "PaleMail  -  foldername")
-                    activNode.Text = n1m
-                ElseIf .DirectoryExists(s1Ctrl) Then
-                    .MoveDirectory(s1Ctrl, .CombinePath(dataPath, activNode.FullPath))
+                    If nwNm <> oudNm Then MsgBox("A folder  « " & nwNm & " »  exists already.", MsgBoxStyle.Exclamation, "PaleMail  -  foldername")
+                    activNode.Text = oudNm
+                ElseIf .DirectoryExists(oudPd) Then
+                    .MoveDirectory(oudPd, .CombinePath(dataPath, activNode.FullPath))
                 Else
                     Try
                         .CreateDirectory(.CombinePath(dataPath, activNode.FullPath))
                     Catch ex As Exception
                         MsgBox(ex.Message)
                         MsgBox(ex.Data.ToString)
-                        activNode.Text = n1m
+                        activNode.Text = oudNm
                         ' A failed create skips HoudZichtbaar and LangsNodes and goes straight to
                         ' the refresh.
                         GoTo naamKlaar
                     End Try
                 End If
             Else
-                activNode.Text = n1m
+                activNode.Text = oudNm
             End If
 
         End With
