@@ -259,9 +259,8 @@ Partial Public Class Form1
 
 
             ' En geleidelijk naar target schrijven, zonder integraal alles in memory te zetten
-            Dim utf8withoutBOM__ As New System.Text.UTF8Encoding
             Try
-                w = New StreamWriter(fNm, True, utf8withoutBOM__)
+                w = New StreamWriter(fNm, True, New System.Text.UTF8Encoding)
                 w.WriteLine(inFO.PaleInfo)
                 ' The first ten characters are "PaleInfo:" plus the 0x1D separator. An existing
                 ' summary line is dropped rather than copied, so a file never carries two header

@@ -16,8 +16,7 @@ Partial Public Class Form1
         Dim bodyHtml As String = "" : Dim kopStijl As String = ""
         If mM.HtmlAan Then HtmlUitpluizen(True, mM.HtmlStr, kopStijl, bodyHtml, bodyId, heleId, mM.HtmlAan, False)
         Dim bijlagen As List(Of EmailItem) = mM.Attachments
-        Dim bericht As EmailItem = New EmailItem
-        bericht = mM.MessageBody
+        Dim bericht As EmailItem = mM.MessageBody
         Dim alternatieven As List(Of EmailItem) = mM.AlternateViews
 
         kopRtf = "<html>" + vbCrLf
@@ -132,7 +131,7 @@ Partial Public Class Form1
                                     End If
                                     bKleurA = "#ffff00" : defaultFound = True
                             End Select
-                            notifHtml += "<font style="" background-color: " + bKleurA + """>" + CType(IIf(i < notifRegels.Length - 1, "&nbsp;", ""), String) + System.Net.WebUtility.HtmlEncode(notifTekst) + " </font> "
+                            notifHtml += "<font style="" background-color: " + bKleurA + """>" + If(i < notifRegels.Length - 1, "&nbsp;", "") + System.Net.WebUtility.HtmlEncode(notifTekst) + " </font> "
                         Catch ex As Exception
                         End Try
                     Next

@@ -117,8 +117,7 @@ Partial Public Class Form1
         Next
 
         If metSortEnZo Then
-            Dim gC As DataGridViewColumn = gri.Columns("dt")
-            gri.Sort(gC, System.ComponentModel.ListSortDirection.Ascending)
+            gri.Sort(gri.Columns("dt"), System.ComponentModel.ListSortDirection.Ascending)
 
             gridAutoSel = True
             gri.MultiSelect = False
@@ -143,8 +142,7 @@ Partial Public Class Form1
             Dim tagLtr As String = gri.Rows(gri.RowCount - 1).Cells(0).Tag.ToString
             ' The first character of fileNm is the first character of filePd. It is replaced by
             ' the cell's Tag whenever the upper-cased character differs from that Tag.
-            Dim ftgw As String = UCase(fileNm.Substring(0, 1))
-            If ftgw <> tagLtr Then Mid(fileNm, 1, 1) = tagLtr
+            If UCase(fileNm.Substring(0, 1)) <> tagLtr Then Mid(fileNm, 1, 1) = tagLtr
 
             gridFileNm = fileNm
 
@@ -216,7 +214,7 @@ Partial Public Class Form1
             celL = Nothing
         Next
         ' Rows with empty ReadData are unread and shown in bold.
-        degeR.DefaultCellStyle.Font = New Font(GRID.Font, IIf(Len(r.ReadData) <> 0, FontStyle.Regular, FontStyle.Bold))
+        degeR.DefaultCellStyle.Font = New Font(GRID.Font, If(Len(r.ReadData) <> 0, FontStyle.Regular, FontStyle.Bold))
         degeR = Nothing
 
         GridRegelVerzendKleur(griD.Rows(idX))
@@ -390,8 +388,7 @@ Partial Public Class Form1
 
             ' Both the source and target node counts are refreshed after the moves.
             AantalTreeNodeTag(geopNode, True, True)
-            Dim toD As TreeNode = geopNode.FirstNode
-            AantalTreeNodeTag(toD, True, True)
+            AantalTreeNodeTag(geopNode.FirstNode, True, True)
 
             TREEsys.Refresh()
 
