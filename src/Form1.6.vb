@@ -177,23 +177,23 @@ Partial Public Class Form1
             If Len(kopRtf) > -1 Then
                 rtbTxt += vbCrLf + vbCrLf + vbCrLf
                 rtbTxt += "==================================" & vbCrLf
-                rtbTxt += Chr(9) + Chr(9) + "e-mail data" + vbCrLf
+                rtbTxt += vbTab + vbTab + "e-mail data" + vbCrLf
                 rtbTxt += "==================================" + vbCrLf
                 If Not IsNothing(bericht) Then
                     If bericht.ContentIsFile Then
-                        rtbTxt += "content type: " + Chr(9) + Chr(9) + bericht.ContentType + vbCrLf
-                        If bericht.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + bericht.ContentID + vbCrLf
-                        rtbTxt += "file name: " + Chr(9) + Chr(9) + bericht.ContentFileName + vbCrLf
-                        rtbTxt += "charset: " + Chr(9) + Chr(9) + bericht.ContentCharset + vbCrLf
-                        rtbTxt += "content encoding: " + Chr(9) + bericht.ContentEncoding + vbCrLf
-                        rtbTxt += "content bytes:       " + Chr(9) + bericht.ContentBytes.ToString + vbCrLf
+                        rtbTxt += "content type: " + vbTab + vbTab + bericht.ContentType + vbCrLf
+                        If bericht.ContentID <> "" Then rtbTxt += "content id:   " + vbTab + vbTab + bericht.ContentID + vbCrLf
+                        rtbTxt += "file name: " + vbTab + vbTab + bericht.ContentFileName + vbCrLf
+                        rtbTxt += "charset: " + vbTab + vbTab + bericht.ContentCharset + vbCrLf
+                        rtbTxt += "content encoding: " + vbTab + bericht.ContentEncoding + vbCrLf
+                        rtbTxt += "content bytes:       " + vbTab + bericht.ContentBytes.ToString + vbCrLf
                         rtbTxt += "... attachment (mI) ..." + vbCrLf
                     Else
-                        rtbTxt += "content type: " + Chr(9) + Chr(9) + bericht.ContentType + vbCrLf
-                        If bericht.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + bericht.ContentID + vbCrLf
-                        rtbTxt += "charset: " + Chr(9) + Chr(9) + bericht.ContentCharset + vbCrLf
-                        rtbTxt += "content encoding: " + Chr(9) + bericht.ContentEncoding + vbCrLf
-                        rtbTxt += "content bytes:       " + Chr(9) + bericht.ContentBytes.ToString + vbCrLf
+                        rtbTxt += "content type: " + vbTab + vbTab + bericht.ContentType + vbCrLf
+                        If bericht.ContentID <> "" Then rtbTxt += "content id:   " + vbTab + vbTab + bericht.ContentID + vbCrLf
+                        rtbTxt += "charset: " + vbTab + vbTab + bericht.ContentCharset + vbCrLf
+                        rtbTxt += "content encoding: " + vbTab + bericht.ContentEncoding + vbCrLf
+                        rtbTxt += "content bytes:       " + vbTab + bericht.ContentBytes.ToString + vbCrLf
                         rtbTxt += "... basic text ..." + vbCrLf
                     End If
                 End If
@@ -207,20 +207,20 @@ Partial Public Class Form1
                 If Not IsNothing(bericht) Then
                     For Each alternateItem As EmailItem In alternatieven
                         If alternateItem.ContentIsFile Then
-                            rtbTxt += "content type: " + Chr(9) + Chr(9) + alternateItem.ContentType + vbCrLf
-                            If alternateItem.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + alternateItem.ContentID + vbCrLf
-                            rtbTxt += "file name: " + Chr(9) + Chr(9) + alternateItem.ContentFileName + vbCrLf
-                            rtbTxt += "charset: " + Chr(9) + Chr(9) + alternateItem.ContentCharset + vbCrLf
-                            rtbTxt += "content encoding: " + Chr(9) + alternateItem.ContentEncoding + vbCrLf
-                            rtbTxt += "content bytes:       " + Chr(9) + alternateItem.ContentBytes.ToString + vbCrLf
+                            rtbTxt += "content type: " + vbTab + vbTab + alternateItem.ContentType + vbCrLf
+                            If alternateItem.ContentID <> "" Then rtbTxt += "content id:   " + vbTab + vbTab + alternateItem.ContentID + vbCrLf
+                            rtbTxt += "file name: " + vbTab + vbTab + alternateItem.ContentFileName + vbCrLf
+                            rtbTxt += "charset: " + vbTab + vbTab + alternateItem.ContentCharset + vbCrLf
+                            rtbTxt += "content encoding: " + vbTab + alternateItem.ContentEncoding + vbCrLf
+                            rtbTxt += "content bytes:       " + vbTab + alternateItem.ContentBytes.ToString + vbCrLf
                             rtbTxt += "... attachment (aV) ..." + vbCrLf
                             rtbTxt += "------------------------------------------------------------" + vbCrLf
                         Else
-                            rtbTxt += "content type: " + Chr(9) + Chr(9) + alternateItem.ContentType + vbCrLf
-                            If alternateItem.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + alternateItem.ContentID + vbCrLf
-                            rtbTxt += "charset: " + Chr(9) + Chr(9) + alternateItem.ContentCharset + vbCrLf
-                            rtbTxt += "content encoding: " + Chr(9) + alternateItem.ContentEncoding + vbCrLf
-                            rtbTxt += "content bytes:       " + Chr(9) + alternateItem.ContentBytes.ToString + vbCrLf
+                            rtbTxt += "content type: " + vbTab + vbTab + alternateItem.ContentType + vbCrLf
+                            If alternateItem.ContentID <> "" Then rtbTxt += "content id:   " + vbTab + vbTab + alternateItem.ContentID + vbCrLf
+                            rtbTxt += "charset: " + vbTab + vbTab + alternateItem.ContentCharset + vbCrLf
+                            rtbTxt += "content encoding: " + vbTab + alternateItem.ContentEncoding + vbCrLf
+                            rtbTxt += "content bytes:       " + vbTab + alternateItem.ContentBytes.ToString + vbCrLf
                             rtbTxt += "... alternative ..." + vbCrLf
                             rtbTxt += "------------------------------------------------------------" + vbCrLf
                             If Not IsNothing(alternateItem) AndAlso InStr(alternateItem.ContentType, "html") = 0 Then   'geen html en indien geen body=html:
@@ -230,12 +230,12 @@ Partial Public Class Form1
 
                     Next
                     For Each item As EmailItem In bijlagen
-                        rtbTxt += "content type: " + Chr(9) + Chr(9) + item.ContentType + vbCrLf
-                        If item.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + item.ContentID + vbCrLf
-                        rtbTxt += "file name: " + Chr(9) + Chr(9) + item.ContentFileName + vbCrLf
-                        rtbTxt += "charset: " + Chr(9) + Chr(9) + item.ContentCharset + vbCrLf
-                        rtbTxt += "content encoding: " + Chr(9) + item.ContentEncoding + vbCrLf
-                        rtbTxt += "content bytes:       " + Chr(9) + FileGrootte(item.ContentBytes, True) + vbCrLf
+                        rtbTxt += "content type: " + vbTab + vbTab + item.ContentType + vbCrLf
+                        If item.ContentID <> "" Then rtbTxt += "content id:   " + vbTab + vbTab + item.ContentID + vbCrLf
+                        rtbTxt += "file name: " + vbTab + vbTab + item.ContentFileName + vbCrLf
+                        rtbTxt += "charset: " + vbTab + vbTab + item.ContentCharset + vbCrLf
+                        rtbTxt += "content encoding: " + vbTab + item.ContentEncoding + vbCrLf
+                        rtbTxt += "content bytes:       " + vbTab + FileGrootte(item.ContentBytes, True) + vbCrLf
                         rtbTxt += "... attachment ..." + vbCrLf
                         rtbTxt += "------------------------------------------------------------" + vbCrLf
 
@@ -247,7 +247,7 @@ Partial Public Class Form1
             If Not BW.CancellationPending Then
                 Dim versleuteldHtml As String = ""
                 If mM.GrRgl.SubjectData.StartsWith("PaleEncrypted message!") Then
-                    versleuteldHtml = Chr(9) + "</style></head><body><p><font color=""#a31515""" +
+                    versleuteldHtml = vbTab + "</style></head><body><p><font color=""#a31515""" +
                              "face=""Consolas"" size=""2""><font color=""#a31515""" +
                              " face=""Consolas"" size=""2""><font color=""#a31515""" +
                              " face=""Consolas"" size=""2"">This message is encrypted." +
