@@ -204,7 +204,7 @@ Partial Public Class Form1
 
             ' fileNm is shared with the rest of the form and is also used in the length check
             ' below, so it is aligned with the file being rewritten.
-            If fNm.Equals(fileNm) = False Then fileNm = fNm
+            fileNm = fNm
 
             ' A file outside filePd keeps its temporary copy in its own folder, because the rename
             ' happens in place.
@@ -446,7 +446,6 @@ EindeVerversingGrid:
 
         Try
             wR.Close()
-            fS.Close()
         Catch ex As Exception
             'Gewoon verdergaan
         End Try

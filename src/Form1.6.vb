@@ -160,9 +160,6 @@ Partial Public Class Form1
                     If mM.GrRgl.FileNmData.EndsWith("_paleconcept.eml") Then
                         kopRtf += Space(28) + "<li> attachment " + CStr(mI) + " : &nbsp; <font color=""#1d90ff"">" + bijlageNaamHtml + " &nbsp; </font>" + vbCrLf + Space(28) + "</li>" + vbCrLf
                     Else
-                        Dim tst As String = AttachPad(mM.GrRgl) + bijlage.ContentFileName
-                        Dim ziten As String = tst.Replace("C:\", "file C://").Replace("\", "/").Replace(" ", "&20")
-
                         kopRtf += Space(28) + "<li> attachment " + CStr(mI) + " : &nbsp; <a class=""PaleAttachmentLink""; " +
                            "id=""AttachmentLink:" + bijlageNaamHtml + """; href=""#"" draggable=""False""; " +
                            "onMouseOver=""tonen()""; onMouseDown=""downen()""; onMouseUp=""uppen()""; onMouseOut=""ontfocus()""; >" +
@@ -174,7 +171,6 @@ Partial Public Class Form1
             If mI > 0 Then kopRtf += Space(24) + "</ul>" + vbCrLf
             kopRtf += Space(8) + "<br />" + vbCrLf
             kopRtf += Space(8) + "</div>" + vbCrLf
-            If Len(kopRtf) > -1 Then
                 rtbTxt += vbCrLf + vbCrLf + vbCrLf
                 rtbTxt += "==================================" & vbCrLf
                 rtbTxt += vbTab + vbTab + "e-mail data" + vbCrLf
@@ -223,7 +219,7 @@ Partial Public Class Form1
                             rtbTxt += "content bytes:       " + vbTab + alternateItem.ContentBytes.ToString + vbCrLf
                             rtbTxt += "... alternative ..." + vbCrLf
                             rtbTxt += "------------------------------------------------------------" + vbCrLf
-                            If Not IsNothing(alternateItem) AndAlso InStr(alternateItem.ContentType, "html") = 0 Then   'geen html en indien geen body=html:
+                            If InStr(alternateItem.ContentType, "html") = 0 Then   'geen html en indien geen body=html:
                                 contentTxt += alternateItem.ContentBody
                             End If
                         End If
@@ -242,7 +238,6 @@ Partial Public Class Form1
                     Next
                     If contentTxt = "" Then contentTxt = bericht.ContentBody
                 End If
-            End If
 
             If Not BW.CancellationPending Then
                 Dim versleuteldHtml As String = ""

@@ -228,8 +228,7 @@ Partial Public Class Form1
 
         ' An empty "eigen" or the "nnn" marker from CheckAccounts means the sender matched no own
         ' account, so the row keeps its default colours.
-        If degeR.Cells("eigen").Value Is Nothing OrElse degeR.Cells("eigen").Value.ToString = "" OrElse degeR.Cells("eigen").Value.ToString = "nnn" Then
-        Else
+        If Not (degeR.Cells("eigen").Value Is Nothing OrElse degeR.Cells("eigen").Value.ToString = "" OrElse degeR.Cells("eigen").Value.ToString = "nnn") Then
 
             If degeR.Cells(0).Value.ToString.EndsWith("_paleconcept.eml") Then
                 degeR.DefaultCellStyle.ForeColor = Color.DodgerBlue
@@ -426,7 +425,7 @@ Partial Public Class Form1
                     gR.ReadData = sR.ReadLine
                     gR.EigenData = sR.ReadLine
                     gridList.Add(gR)
-                    Dim hd As String = sR.ReadLine
+                    sR.ReadLine()
                     Application.DoEvents()
                 End While
                 gridListZoalsVastgelegd = True
