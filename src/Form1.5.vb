@@ -301,7 +301,7 @@ SluitVerder:
 
             End Try
 
-            ' En ten slotte beide files l.e.s.en op hun lengte, en de kortste wint en die blijft....
+            ' En ten slotte beide files lezen op hun lengte, en de langste wint en die blijft....
             Dim fIOr As IO.FileInfo = Nothing
 
             If My.Computer.FileSystem.FileExists(bronPd & "\" & FileNmTmp) Then

@@ -146,7 +146,8 @@ Partial Public Class Form1
 
             gridFileNm = fileNm
 
-            ' The list file is rewritten only when OpenGridList found it empty.
+            ' The list file is rewritten only when gridListVernieuwen is set: by OpenGridList for
+            ' an empty list file, or by LaadBerichten and GridData when rows are gone or new.
             If gridListVernieuwen Then
                 GridListVastleggen()
             End If
@@ -409,8 +410,8 @@ Partial Public Class Form1
 
             If My.Computer.FileSystem.GetFileInfo(gepaste & "\PaleInfo.lst").Length > 0 Then
                 Dim sR As New StreamReader(fS, True)
-                ' Each record is twelve lines: the eleven fields in column order plus one
-                ' separator line, which is read into hd and ignored.
+                ' Each record is twelve lines: the eleven fields in column order plus the TknSet
+                ' line that GridListVastleggen writes last, which is read and ignored.
                 While Not sR.EndOfStream
                     Dim gR As New GridRegel
                     gR.FileNmData = sR.ReadLine
