@@ -171,6 +171,7 @@ Partial Public Class Form1
             If mI > 0 Then kopRtf += Space(24) + "</ul>" + vbCrLf
             kopRtf += Space(8) + "<br />" + vbCrLf
             kopRtf += Space(8) + "</div>" + vbCrLf
+            If Len(kopRtf) > -1 Then
                 rtbTxt += vbCrLf + vbCrLf + vbCrLf
                 rtbTxt += "==================================" & vbCrLf
                 rtbTxt += vbTab + vbTab + "e-mail data" + vbCrLf
@@ -238,6 +239,7 @@ Partial Public Class Form1
                     Next
                     If contentTxt = "" Then contentTxt = bericht.ContentBody
                 End If
+            End If
 
             If Not BW.CancellationPending Then
                 Dim versleuteldHtml As String = ""
