@@ -195,7 +195,7 @@ Partial Public Class Form1
         ' further down.
         If filePd = "" Then Exit Sub
 
-        Dim fileNmRF As String = filePd
+        Dim bronPd As String = filePd
 
         ' Folder and name are joined without a separator, so FilePdData must end with one.
         If fNm = "" Then fNm = inFO.GrRgl.FilePdData & inFO.GrRgl.FileNmData
@@ -204,11 +204,11 @@ Partial Public Class Form1
 
             ' fileNm is shared with the rest of the form and is also used in the length check
             ' below, so it is aligned with the file being rewritten.
-            If fNm.Equals(fileNm) = False Then fileNm = fNm
+            fileNm = fNm
 
             ' A file outside filePd keeps its temporary copy in its own folder, because the rename
             ' happens in place.
-            If fNm.Contains(fileNmRF) = False Then fileNmRF = My.Computer.FileSystem.GetParentPath(fNm)
+            If fNm.Contains(bronPd) = False Then bronPd = My.Computer.FileSystem.GetParentPath(fNm)
 
             Dim FileNmOr As String = ""
             Try
@@ -249,7 +249,7 @@ Partial Public Class Form1
 
             ' Dan geleidelijk de sourcefile lezen
             Try
-                fS = New IO.FileStream(fileNmRF & "\" & FileNmTmp, IO.FileMode.Open, IO.FileAccess.Read)
+                fS = New IO.FileStream(bronPd & "\" & FileNmTmp, IO.FileMode.Open, IO.FileAccess.Read)
                 r = New IO.StreamReader(fS, True)
 
                 tekstTotNuToe = r.ReadLine
@@ -259,9 +259,8 @@ Partial Public Class Form1
 
 
             ' En geleidelijk naar target schrijven, zonder integraal alles in memory te zetten
-            Dim utf8withoutBOM__ As New System.Text.UTF8Encoding
             Try
-                w = New StreamWriter(fNm, True, utf8withoutBOM__)
+                w = New StreamWriter(fNm, True, New System.Text.UTF8Encoding)
                 w.WriteLine(inFO.PaleInfo)
                 ' The first ten characters are "PaleInfo:" plus the 0x1D separator. An existing
                 ' summary line is dropped rather than copied, so a file never carries two header
@@ -302,11 +301,11 @@ SluitVerder:
 
             End Try
 
-            ' En ten slotte beide files l.e.s.en op hun lengte, en de kortste wint en die blijft....
+            ' En ten slotte beide files lezen op hun lengte, en de langste wint en die blijft....
             Dim fIOr As IO.FileInfo = Nothing
 
-            If My.Computer.FileSystem.FileExists(fileNmRF & "\" & FileNmTmp) Then
-                fIOr = New IO.FileInfo(fileNmRF & "\" & FileNmTmp)
+            If My.Computer.FileSystem.FileExists(bronPd & "\" & FileNmTmp) Then
+                fIOr = New IO.FileInfo(bronPd & "\" & FileNmTmp)
             End If
 
             ' Only the name in fileNm is checked here, so it has to equal fNm, which the
@@ -320,7 +319,7 @@ SluitVerder:
                 ' the temporary file gets its original name back; so too when no new file was made.
                 If fIOw.Exists AndAlso fIOw.Length >= fIOr.Length Then
                     Try
-                        My.Computer.FileSystem.DeleteFile(fileNmRF & "\" & FileNmTmp)
+                        My.Computer.FileSystem.DeleteFile(bronPd & "\" & FileNmTmp)
                     Catch ex As Exception
 
                     End Try
@@ -331,7 +330,7 @@ SluitVerder:
                         ' Doorgaan op dezelfde voet.....
                     End Try
                     Try
-                        My.Computer.FileSystem.RenameFile(fileNmRF & "\" & FileNmTmp, FileNmOr)
+                        My.Computer.FileSystem.RenameFile(bronPd & "\" & FileNmTmp, FileNmOr)
                     Catch ex As Exception
 
                     End Try
@@ -447,7 +446,6 @@ EindeVerversingGrid:
 
         Try
             wR.Close()
-            fS.Close()
         Catch ex As Exception
             'Gewoon verdergaan
         End Try

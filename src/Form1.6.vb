@@ -11,13 +11,12 @@ Partial Public Class Form1
     'eigen locals
 
     Private Sub ToonMailInfo(ByRef mM As EmailInfo)
-        Dim aXid As String = "hele" + UniekNummer(False)
-        Dim bXid As String = "html" + UniekNummer(False)
-        Dim kopHtml As String = "" : Dim kopStijl As String = ""
-        If mM.HtmlAan Then HtmlUitpluizen(True, mM.HtmlStr, kopStijl, kopHtml, bXid, aXid, mM.HtmlAan, False)
+        Dim heleId As String = "hele" + UniekNummer(False)
+        Dim bodyId As String = "html" + UniekNummer(False)
+        Dim bodyHtml As String = "" : Dim kopStijl As String = ""
+        If mM.HtmlAan Then HtmlUitpluizen(True, mM.HtmlStr, kopStijl, bodyHtml, bodyId, heleId, mM.HtmlAan, False)
         Dim bijlagen As List(Of EmailItem) = mM.Attachments
-        Dim bericht As EmailItem = New EmailItem
-        bericht = mM.MessageBody
+        Dim bericht As EmailItem = mM.MessageBody
         Dim alternatieven As List(Of EmailItem) = mM.AlternateViews
 
         kopRtf = "<html>" + vbCrLf
@@ -78,7 +77,7 @@ Partial Public Class Form1
 
         kopRtf += Space(4) + "</head>" + vbCrLf
         kopRtf += Space(4) + "<body>" + vbCrLf
-        kopRtf += Space(4) + "<section id=""" + aXid + """>"
+        kopRtf += Space(4) + "<section id=""" + heleId + """>"
         kopRtf += Space(8) + "<div style=""text-align:left; font-family:tahoma; font-size:10pt; font-size-adjust:none; font-stretch:normal; font-color:black"">" + vbCrLf
 
         If Not BW.CancellationPending Then
@@ -104,19 +103,19 @@ Partial Public Class Form1
                 If Len(mM.GrRgl.NotifData) <> 0 Then
                     Dim notifRegels() As String = Split(mM.GrRgl.NotifData, "  -  ")
                     Dim befTekstSent As String = "notification of receipt"
-                    Dim msgA As String = ""
-                    Dim msg2 As String = ""
+                    Dim notifTekst As String = ""
+                    Dim notifHtml As String = ""
                     Dim bKleurA As String
                     Dim sentFound As Boolean = False
                     Dim prepFound As Boolean = False
                     Dim defaultFound As Boolean = False
 
                     For i As Integer = notifRegels.Count - 1 To 0 Step -1  'NotifData stonken in een array
-                        msgA = " " + notifRegels(i).Trim + " "
+                        notifTekst = " " + notifRegels(i).Trim + " "
                         Try
-                            Dim snglChar As String = ""
-                            If Len(msgA) > 4 Then snglChar = msgA.Substring(0, 5)
-                            Select Case snglChar
+                            Dim notifBegin As String = ""
+                            If Len(notifTekst) > 4 Then notifBegin = notifTekst.Substring(0, 5)
+                            Select Case notifBegin
                                 Case " sent"
                                     If sentFound Then Continue For
                                     bKleurA = "#00ff00" : sentFound = True
@@ -126,17 +125,17 @@ Partial Public Class Form1
                                 Case Else
                                     If defaultFound Then Continue For
                                     If notifRegels(i) = "" Then
-                                        msgA = befTekstSent + " (was not requested) "
+                                        notifTekst = befTekstSent + " (was not requested) "
                                     Else
-                                        msgA = befTekstSent + " requested " + msgA
+                                        notifTekst = befTekstSent + " requested " + notifTekst
                                     End If
                                     bKleurA = "#ffff00" : defaultFound = True
                             End Select
-                            msg2 += "<font style="" background-color: " + bKleurA + """>" + CType(IIf(i < notifRegels.Length - 1, "&nbsp;", ""), String) + System.Net.WebUtility.HtmlEncode(msgA) + " </font> "
+                            notifHtml += "<font style="" background-color: " + bKleurA + """>" + If(i < notifRegels.Length - 1, "&nbsp;", "") + System.Net.WebUtility.HtmlEncode(notifTekst) + " </font> "
                         Catch ex As Exception
                         End Try
                     Next
-                    kopRtf += "<br />" + msg2
+                    kopRtf += "<br />" + notifHtml
                 End If
                 kopRtf += "<br />" + vbCrLf
             End If
@@ -161,9 +160,6 @@ Partial Public Class Form1
                     If mM.GrRgl.FileNmData.EndsWith("_paleconcept.eml") Then
                         kopRtf += Space(28) + "<li> attachment " + CStr(mI) + " : &nbsp; <font color=""#1d90ff"">" + bijlageNaamHtml + " &nbsp; </font>" + vbCrLf + Space(28) + "</li>" + vbCrLf
                     Else
-                        Dim tst As String = AttachPad(mM.GrRgl) + bijlage.ContentFileName
-                        Dim ziten As String = tst.Replace("C:\", "file C://").Replace("\", "/").Replace(" ", "&20")
-
                         kopRtf += Space(28) + "<li> attachment " + CStr(mI) + " : &nbsp; <a class=""PaleAttachmentLink""; " +
                            "id=""AttachmentLink:" + bijlageNaamHtml + """; href=""#"" draggable=""False""; " +
                            "onMouseOver=""tonen()""; onMouseDown=""downen()""; onMouseUp=""uppen()""; onMouseOut=""ontfocus()""; >" +
@@ -178,23 +174,23 @@ Partial Public Class Form1
             If Len(kopRtf) > -1 Then
                 rtbTxt += vbCrLf + vbCrLf + vbCrLf
                 rtbTxt += "==================================" & vbCrLf
-                rtbTxt += Chr(9) + Chr(9) + "e-mail data" + vbCrLf
+                rtbTxt += vbTab + vbTab + "e-mail data" + vbCrLf
                 rtbTxt += "==================================" + vbCrLf
                 If Not IsNothing(bericht) Then
                     If bericht.ContentIsFile Then
-                        rtbTxt += "content type: " + Chr(9) + Chr(9) + bericht.ContentType + vbCrLf
-                        If bericht.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + bericht.ContentID + vbCrLf
-                        rtbTxt += "file name: " + Chr(9) + Chr(9) + bericht.ContentFileName + vbCrLf
-                        rtbTxt += "charset: " + Chr(9) + Chr(9) + bericht.ContentCharset + vbCrLf
-                        rtbTxt += "content encoding: " + Chr(9) + bericht.ContentEncoding + vbCrLf
-                        rtbTxt += "content bytes:       " + Chr(9) + bericht.ContentBytes.ToString + vbCrLf
+                        rtbTxt += "content type: " + vbTab + vbTab + bericht.ContentType + vbCrLf
+                        If bericht.ContentID <> "" Then rtbTxt += "content id:   " + vbTab + vbTab + bericht.ContentID + vbCrLf
+                        rtbTxt += "file name: " + vbTab + vbTab + bericht.ContentFileName + vbCrLf
+                        rtbTxt += "charset: " + vbTab + vbTab + bericht.ContentCharset + vbCrLf
+                        rtbTxt += "content encoding: " + vbTab + bericht.ContentEncoding + vbCrLf
+                        rtbTxt += "content bytes:       " + vbTab + bericht.ContentBytes.ToString + vbCrLf
                         rtbTxt += "... attachment (mI) ..." + vbCrLf
                     Else
-                        rtbTxt += "content type: " + Chr(9) + Chr(9) + bericht.ContentType + vbCrLf
-                        If bericht.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + bericht.ContentID + vbCrLf
-                        rtbTxt += "charset: " + Chr(9) + Chr(9) + bericht.ContentCharset + vbCrLf
-                        rtbTxt += "content encoding: " + Chr(9) + bericht.ContentEncoding + vbCrLf
-                        rtbTxt += "content bytes:       " + Chr(9) + bericht.ContentBytes.ToString + vbCrLf
+                        rtbTxt += "content type: " + vbTab + vbTab + bericht.ContentType + vbCrLf
+                        If bericht.ContentID <> "" Then rtbTxt += "content id:   " + vbTab + vbTab + bericht.ContentID + vbCrLf
+                        rtbTxt += "charset: " + vbTab + vbTab + bericht.ContentCharset + vbCrLf
+                        rtbTxt += "content encoding: " + vbTab + bericht.ContentEncoding + vbCrLf
+                        rtbTxt += "content bytes:       " + vbTab + bericht.ContentBytes.ToString + vbCrLf
                         rtbTxt += "... basic text ..." + vbCrLf
                     End If
                 End If
@@ -208,35 +204,35 @@ Partial Public Class Form1
                 If Not IsNothing(bericht) Then
                     For Each alternateItem As EmailItem In alternatieven
                         If alternateItem.ContentIsFile Then
-                            rtbTxt += "content type: " + Chr(9) + Chr(9) + alternateItem.ContentType + vbCrLf
-                            If alternateItem.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + alternateItem.ContentID + vbCrLf
-                            rtbTxt += "file name: " + Chr(9) + Chr(9) + alternateItem.ContentFileName + vbCrLf
-                            rtbTxt += "charset: " + Chr(9) + Chr(9) + alternateItem.ContentCharset + vbCrLf
-                            rtbTxt += "content encoding: " + Chr(9) + alternateItem.ContentEncoding + vbCrLf
-                            rtbTxt += "content bytes:       " + Chr(9) + alternateItem.ContentBytes.ToString + vbCrLf
+                            rtbTxt += "content type: " + vbTab + vbTab + alternateItem.ContentType + vbCrLf
+                            If alternateItem.ContentID <> "" Then rtbTxt += "content id:   " + vbTab + vbTab + alternateItem.ContentID + vbCrLf
+                            rtbTxt += "file name: " + vbTab + vbTab + alternateItem.ContentFileName + vbCrLf
+                            rtbTxt += "charset: " + vbTab + vbTab + alternateItem.ContentCharset + vbCrLf
+                            rtbTxt += "content encoding: " + vbTab + alternateItem.ContentEncoding + vbCrLf
+                            rtbTxt += "content bytes:       " + vbTab + alternateItem.ContentBytes.ToString + vbCrLf
                             rtbTxt += "... attachment (aV) ..." + vbCrLf
                             rtbTxt += "------------------------------------------------------------" + vbCrLf
                         Else
-                            rtbTxt += "content type: " + Chr(9) + Chr(9) + alternateItem.ContentType + vbCrLf
-                            If alternateItem.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + alternateItem.ContentID + vbCrLf
-                            rtbTxt += "charset: " + Chr(9) + Chr(9) + alternateItem.ContentCharset + vbCrLf
-                            rtbTxt += "content encoding: " + Chr(9) + alternateItem.ContentEncoding + vbCrLf
-                            rtbTxt += "content bytes:       " + Chr(9) + alternateItem.ContentBytes.ToString + vbCrLf
+                            rtbTxt += "content type: " + vbTab + vbTab + alternateItem.ContentType + vbCrLf
+                            If alternateItem.ContentID <> "" Then rtbTxt += "content id:   " + vbTab + vbTab + alternateItem.ContentID + vbCrLf
+                            rtbTxt += "charset: " + vbTab + vbTab + alternateItem.ContentCharset + vbCrLf
+                            rtbTxt += "content encoding: " + vbTab + alternateItem.ContentEncoding + vbCrLf
+                            rtbTxt += "content bytes:       " + vbTab + alternateItem.ContentBytes.ToString + vbCrLf
                             rtbTxt += "... alternative ..." + vbCrLf
                             rtbTxt += "------------------------------------------------------------" + vbCrLf
-                            If Not IsNothing(alternateItem) AndAlso InStr(alternateItem.ContentType, "html") = 0 Then   'geen html en indien geen body=html:
+                            If InStr(alternateItem.ContentType, "html") = 0 Then   'geen html en indien geen body=html:
                                 contentTxt += alternateItem.ContentBody
                             End If
                         End If
 
                     Next
                     For Each item As EmailItem In bijlagen
-                        rtbTxt += "content type: " + Chr(9) + Chr(9) + item.ContentType + vbCrLf
-                        If item.ContentID <> "" Then rtbTxt += "content id:   " + Chr(9) + Chr(9) + item.ContentID + vbCrLf
-                        rtbTxt += "file name: " + Chr(9) + Chr(9) + item.ContentFileName + vbCrLf
-                        rtbTxt += "charset: " + Chr(9) + Chr(9) + item.ContentCharset + vbCrLf
-                        rtbTxt += "content encoding: " + Chr(9) + item.ContentEncoding + vbCrLf
-                        rtbTxt += "content bytes:       " + Chr(9) + FileGrootte(item.ContentBytes, True) + vbCrLf
+                        rtbTxt += "content type: " + vbTab + vbTab + item.ContentType + vbCrLf
+                        If item.ContentID <> "" Then rtbTxt += "content id:   " + vbTab + vbTab + item.ContentID + vbCrLf
+                        rtbTxt += "file name: " + vbTab + vbTab + item.ContentFileName + vbCrLf
+                        rtbTxt += "charset: " + vbTab + vbTab + item.ContentCharset + vbCrLf
+                        rtbTxt += "content encoding: " + vbTab + item.ContentEncoding + vbCrLf
+                        rtbTxt += "content bytes:       " + vbTab + FileGrootte(item.ContentBytes, True) + vbCrLf
                         rtbTxt += "... attachment ..." + vbCrLf
                         rtbTxt += "------------------------------------------------------------" + vbCrLf
 
@@ -246,9 +242,9 @@ Partial Public Class Form1
             End If
 
             If Not BW.CancellationPending Then
-                Dim bXHtml As String = ""
+                Dim versleuteldHtml As String = ""
                 If mM.GrRgl.SubjectData.StartsWith("PaleEncrypted message!") Then
-                    bXHtml = Chr(9) + "</style></head><body><p><font color=""#a31515""" +
+                    versleuteldHtml = vbTab + "</style></head><body><p><font color=""#a31515""" +
                              "face=""Consolas"" size=""2""><font color=""#a31515""" +
                              " face=""Consolas"" size=""2""><font color=""#a31515""" +
                              " face=""Consolas"" size=""2"">This message is encrypted." +
@@ -257,13 +253,13 @@ Partial Public Class Form1
                 End If
                 If Not mM.HtmlAan Then
                     mM.HtmlStrMetKop = TekstNaarHtml(System.Net.WebUtility.HtmlEncode(contentTxt), "Microsoft sans serif", 10.0F, "00000")
-                    If bXHtml <> "" Then mM.HtmlStrMetKop = bXHtml
-                    mM.HtmlStrMetKop = kopRtf + vbCrLf + "<section id=""" + bXid + """>" + mM.HtmlStrMetKop + "</section></section>" + vbCrLf
+                    If versleuteldHtml <> "" Then mM.HtmlStrMetKop = versleuteldHtml
+                    mM.HtmlStrMetKop = kopRtf + vbCrLf + "<section id=""" + bodyId + """>" + mM.HtmlStrMetKop + "</section></section>" + vbCrLf
                     mM.HtmlAan = True
                 Else
-                    If bXHtml <> "" Then mM.HtmlStr = bXHtml
+                    If versleuteldHtml <> "" Then mM.HtmlStr = versleuteldHtml
 
-                    mM.HtmlStrMetKop = kopRtf + vbCrLf + kopHtml + Space(8) + "</section>" + vbCrLf
+                    mM.HtmlStrMetKop = kopRtf + vbCrLf + bodyHtml + Space(8) + "</section>" + vbCrLf
                 End If
                 mM.HtmlStrMetKop += Space(4) + "</body>" + vbCrLf
                 mM.HtmlStrMetKop += "</html>" + vbCrLf
