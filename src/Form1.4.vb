@@ -5,21 +5,17 @@ Imports System.Threading
 
 Imports System.Resources
 Imports System.Windows.Forms
-Imports Cascading
 Imports Microsoft.Win32
 Imports System.Data.OleDb
 Imports System.Net.Security
 Imports System.Text.Encoding
 Imports System.Net.Mime
 Imports System.Net.Mail
-Imports mshtml
-Imports mshtml.IHTMLDocument2
 Imports System.Security.Cryptography
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Windows.Forms.ListView
 Imports Microsoft.Web.WebView2.WinForms
 Imports Microsoft.Web.WebView2.Core
-Imports DN
 
 Imports System.Security.AccessControl
 Imports System.Globalization.CultureInfo

@@ -29,7 +29,7 @@ Partial Module Module1
         If byteS.Length - sTart > 10 AndAlso Text.Encoding.UTF8.GetString(byteS, sTart, 10) = kopL Then
             Dim eInd As Integer = Array.IndexOf(byteS, CByte(10), sTart)
             If eInd < 0 Then eInd = byteS.Length
-            inFO.PaleInfo = Text.Encoding.UTF8.GetString(byteS, sTart, eInd - sTart).TrimEnd(ChrW(13))
+            inFO.PaleInfo = Text.Encoding.UTF8.GetString(byteS, sTart, eInd - sTart).TrimEnd(ControlChars.Cr)
             Dim v() As String = Split(inFO.PaleInfo, Chr(&H1D))
             ReDim Preserve v(11)
             With inFO.GrRgl
@@ -217,7 +217,7 @@ Partial Module Module1
         If Not alleenTussen Then Return str.Substring(m.Index, Math.Min(Len(str), toT + Len(eindE)) - m.Index)
         Dim r As String = str.Substring(vaN, toT - vaN)
         If ontvouwen Then r = Replace(Replace(r, eindE & " ", " "), eindE & vbTab, " ")
-        If metBegin Then r = m.Value.TrimStart(ChrW(13), ChrW(10)) & r
+        If metBegin Then r = m.Value.TrimStart(ControlChars.Cr, ControlChars.Lf) & r
         Return r.Trim
     End Function
 
@@ -309,11 +309,11 @@ Partial Module Module1
                     sB.Append("&lt;")
                 ElseIf c = ">"c Then
                     sB.Append("&gt;")
-                ElseIf AscW(c) > 127 OrElse AscW(c) < 0 Then
+                ElseIf AscW(c) > 127 Then
                     If Char.IsSurrogatePair(s, i) Then
                         sB.Append("&#" & Char.ConvertToUtf32(s, i) & ";") : i += 1
                     Else
-                        sB.Append("&#" & (AscW(c) And &HFFFF) & ";")
+                        sB.Append("&#" & AscW(c) & ";")
                     End If
                 Else
                     sB.Append(c)

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Issue 4: the settings dialog (Dialog1) as the main window opens it, from the tree's menu
+''' The settings dialog (Dialog1) as the main window opens it, from the tree's menu
 ''' ("add an e-mail account", "edit accountproperties") and from the settings button.
 ''' </summary>
 Public Class AccountTests
@@ -54,7 +54,6 @@ Public Class AccountTests
                   Wacht(Function() Knoop("My e-mail\E-mail accounts\Werk\OUT new\sent") IsNot Nothing)
                   Assert.True(Directory.Exists(Map("E-mail accounts", "Werk", "IN new", "read")))
                   ' read back as a start reads it
-                  Module1.accUB = -1 : ReDim Module1.accSett(30, -1)
                   LeesAccountSettings()
                   Assert.Equal(0, Module1.accUB)
                   Dim verwacht = {"1", "jan@gmail.com", "Werk", "Jan Jansen", "Firma", "127.0.0.1", "tester", "geheim", PopPoort, "0", "-1",

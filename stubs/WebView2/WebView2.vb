@@ -95,7 +95,7 @@ Namespace Microsoft.Web.WebView2.WinForms
             t = Regex.Replace(t, "\s+", " ")
             t = Regex.Replace(t, "<br\b[^>]*>|</?(p|div|tr|li|h\d|table|blockquote|pre)\b[^>]*>", vbLf, RegexOptions.IgnoreCase)
             t = WebUtility.HtmlDecode(Regex.Replace(t, "<[^>]*>", ""))
-            t = String.Join(vbLf, t.Split(ChrW(10)).Select(Function(r) r.Trim()))
+            t = String.Join(vbLf, t.Split(ControlChars.Lf).Select(Function(r) r.Trim()))
             Return Regex.Replace(t, "\n{3,}", vbLf & vbLf).Trim()
         End Function
 
@@ -114,11 +114,11 @@ Namespace Microsoft.Web.WebView2.WinForms
             For Each c In s
                 Select Case c
                     Case """"c, "\"c : b.Append("\"c).Append(c)
-                    Case ChrW(10) : b.Append("\n")
-                    Case ChrW(13) : b.Append("\r")
-                    Case ChrW(9) : b.Append("\t")
-                    Case ChrW(8) : b.Append("\b")
-                    Case ChrW(12) : b.Append("\f")
+                    Case ControlChars.Lf : b.Append("\n")
+                    Case ControlChars.Cr : b.Append("\r")
+                    Case ControlChars.Tab : b.Append("\t")
+                    Case ControlChars.Back : b.Append("\b")
+                    Case ControlChars.FormFeed : b.Append("\f")
                     Case Is < " "c : b.Append("\u").Append(AscW(c).ToString("x4"))
                     Case Else : b.Append(c)
                 End Select
@@ -169,7 +169,7 @@ Namespace Microsoft.Web.WebView2.WinForms
         ' A PDF 1.4 file of the text on A4 pages: Helvetica 9 pt, lines wrapped at 90 characters, 69 lines a page.
         Friend Shared Function PdfBytes(tekst As String) As Byte()
             Dim regels As New List(Of String)
-            For Each r In tekst.Replace(vbCrLf, vbLf).Replace(vbTab, "    ").Split(ChrW(10))
+            For Each r In tekst.Replace(vbCrLf, vbLf).Replace(vbTab, "    ").Split(ControlChars.Lf)
                 Do While r.Length > 90
                     Dim k = r.LastIndexOf(" "c, 90)
                     If k <= 0 Then k = 90
