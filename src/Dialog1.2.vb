@@ -245,7 +245,7 @@ Partial Public Class Dialog1
             ' form C.
             If Not FF.Name.Trim = "" Then ComboBox2.Items.Add(FF.Name.Trim.Normalize)
         Next
-        geWijz2 = False
+        algGewijz = False
         ComboBox2.Text = defaultFontNaam
         ComboBox3.Text = defaultFontGrootte
         Button6Instellen()
@@ -268,7 +268,7 @@ Partial Public Class Dialog1
         ' Filling this tab fires change handlers, so both flags are cleared to keep loading from
         ' counting as an edit.
         geWijz = False
-        geWijz2 = False
+        algGewijz = False
     End Sub
 
     '//////////////////////////////////////////////////////////////////////////////////
@@ -319,9 +319,9 @@ Partial Public Class Dialog1
             txtBox.SelectionLength = Len(txtBox.Text)
             txtBox.Refresh()
         Else
-            Dim be As String = txtBox.Tag.ToString
-            If Len(be) Then
-                vbLbl.Text = be
+            Dim vbTekst As String = txtBox.Tag.ToString
+            If Len(vbTekst) Then
+                vbLbl.Text = vbTekst
                 vbLbl.Parent = txtBox
                 vbLbl.Visible = True
             End If
@@ -481,11 +481,11 @@ L1:
         ' vbLbl is shared, so it is shown whenever the box raising the event is empty.
         vbLbl.Visible = Len(txtBox.Text) = 0
         If Not inTro Then
-            ' These general-preference boxes set geWijz2 instead of the account flag geWijz.
+            ' These general-preference boxes set algGewijz instead of the account flag geWijz.
             If sender Is TextBox16 OrElse _
                 sender Is TextBox17 OrElse sender Is TextBox20 OrElse _
                 sender Is TextBox21 Then
-                geWijz2 = True
+                algGewijz = True
                 Exit Sub
             End If
             ' accSett(2) keeps the stored name until Vastleggen, which moves the folder from it.
@@ -495,7 +495,7 @@ L1:
 
     '//////////////////////////////////////////////////////////////////////////////////
 
-    Private Sub CheckBox_Click(sender As Object, e As EventArgs) Handles NumericUpDown1.ValueChanged, _
+    Private Sub PreviewControls_Changed(sender As Object, e As EventArgs) Handles NumericUpDown1.ValueChanged, _
         NumericUpDown2.ValueChanged, NumericUpDown3.ValueChanged, CheckBox5.CheckedChanged, _
         CheckBox16.CheckedChanged, CheckBox17.CheckedChanged, _
         RadioButton1.CheckedChanged, RadioButton2.CheckedChanged, RadioButton3.CheckedChanged, _
@@ -508,8 +508,8 @@ L1:
         If sender Is NumericUpDown1 Then
             ' Tag holds the value divided by 100 as text: 30 becomes "030" and then "0.30", and
             ' 125 becomes "1.25".
-            Dim or_ As String = Format(NumericUpDown1.Value, "000")
-            NumericUpDown1.Tag = or_.Substring(0, 1) & "." & or_.Substring(1, 2)
+            Dim opaciteit As String = Format(NumericUpDown1.Value, "000")
+            NumericUpDown1.Tag = opaciteit.Substring(0, 1) & "." & opaciteit.Substring(1, 2)
         End If
         PreviewRefresh()
     End Sub
@@ -553,7 +553,7 @@ L1:
 
     Private Sub ControlTab2_Changed(sender As Object, e As EventArgs) Handles CheckBox22.CheckedChanged
         If Not inTro Then
-            geWijz2 = True
+            algGewijz = True
             ' This setting uses a fixed 465 for SSL, not sslPort.
             Dim f As String = IIf(CheckBox22.Checked, "465", "25")
             If Not TextBox17.Text = f Then

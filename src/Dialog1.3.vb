@@ -6,8 +6,8 @@ Partial Public Class Dialog1
     Private inTro As Boolean
     Private indeX As Integer
     Private geWijz As Boolean
-    Private geWijz2 As Boolean
-    Private geWijz3 As Boolean
+    Private algGewijz As Boolean
+    Private smtpGewijz As Boolean
     Private handtekKlopt As Boolean
     Private drawFont As Font
     Private drawBrush As SolidBrush
@@ -127,16 +127,16 @@ Partial Public Class Dialog1
     Private Sub Tab2CheckBoxen_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox10.CheckedChanged,
         CheckBox11.CheckedChanged, CheckBox12.CheckedChanged, CheckBox13.CheckedChanged, CheckBox14.CheckedChanged,
         CheckBox15.CheckedChanged, CheckBox22.CheckedChanged
-        geWijz2 = True
+        algGewijz = True
     End Sub
     Private Sub TextBox20_TextChanged(sender As Object, e As EventArgs) Handles TextBox20.TextChanged
-        geWijz2 = True
+        algGewijz = True
         Button5Instellen()
     End Sub
     Private Sub ComboBoxen_TextChanged(sender As Object, e As EventArgs) Handles ComboBox2.TextChanged,
         ComboBox3.TextChanged, ComboBox4.TextChanged
         Dim bX As ComboBox = DirectCast(sender, ComboBox)
-        geWijz2 = True
+        algGewijz = True
         If sender Is ComboBox4 Then
             Button6Instellen()
             Button5Instellen()
@@ -186,7 +186,7 @@ Partial Public Class Dialog1
     Private Sub TextBox_TextChanged(sender As Object, e As EventArgs) Handles TextBox13.TextChanged,
             TextBox15.TextChanged, TextBox16.TextChanged
         If sender Is TextBox16 Then ' enkel bij html-tekst achtergrond
-            geWijz2 = True
+            algGewijz = True
         Else
             Dim tX As TextBox = DirectCast(sender, TextBox)
             Try
@@ -405,9 +405,9 @@ Partial Public Class Dialog1
         Dim handteK As String = ""
         Dim HEAD As String = vbNewLine + "<html>" + vbNewLine +
             "    <head>"
-        Dim SEC2b As String = vbNewLine + "    </head>" + vbNewLine +
+        Dim BODY As String = vbNewLine + "    </head>" + vbNewLine +
             "    <body>"
-        Dim SEC2c As String = vbNewLine + "    </body>" + vbNewLine +
+        Dim EINDE As String = vbNewLine + "    </body>" + vbNewLine +
             "</html>"
         Dim vanSUB As String = ""
         Dim naarSUB As String = ""
@@ -443,23 +443,23 @@ Partial Public Class Dialog1
         ' still has an area to show in.
         naarSUB = "<section id=""" + UN + """>some text... <br /><br />" +
                 IIf(naarSUB = "", "some text... <br /><br />some text... <br /><br />", "").ToString + naarSUB + "</section>"
-        WBdialog.DocumentText = HEAD + vanSUB + achterg + SEC2b + naarSUB + SEC2c
+        WBdialog.DocumentText = HEAD + vanSUB + achterg + BODY + naarSUB + EINDE
     End Sub
     Private Function AchtergrConfig() As String
         ' herhalen
         Dim hErh As String = IIf(CheckBox17.Checked, "", "background-repeat: no-repeat;   ").ToString
         ' formaat
-        Dim [foR] As String = "background-size: "
+        Dim formaaT As String = "background-size: "
         ' If no size button is checked, "background-size: " is emitted with no value.
         If RadioButton1.Checked Then
-            [foR] += "contain;  "
+            formaaT += "contain;  "
         ElseIf RadioButton13.Checked Then
-            [foR] += "cover;  "
+            formaaT += "cover;  "
         ElseIf RadioButton2.Checked Then
-            [foR] += NumericUpDown2.Value.ToString + "%;  "
+            formaaT += NumericUpDown2.Value.ToString + "%;  "
         ElseIf RadioButton3.Checked Then
             Dim tX As Integer = CInt(NumericUpDown3.Value)
-            [foR] += tX.ToString + "px;  "
+            formaaT += tX.ToString + "px;  "
         End If
         ' positievelden
         Dim posiT As String = "background-position: "
@@ -484,7 +484,7 @@ Partial Public Class Dialog1
         Return "{ content: """"; position: absolute; top: 0; left: 0; width: 100%; height: 100%; opacity: " +
                 NumericUpDown1.Tag.ToString + "; z-index: -1;  background-image:url(""" +
                     imG + TextBox15.Text.Replace("\", "/").Replace(" ", "%20") + """); " +
-                        posiT + hErh + [foR]
+                        posiT + hErh + formaaT
     End Function
 
 #Region "algemene instellingen"
@@ -502,7 +502,7 @@ Partial Public Class Dialog1
         gewoneSmtpServer.Add(nwSmtp)
         ComboBox4.Items.Add(naam)
         ComboBox4.SelectedItem = naam
-        geWijz3 = True
+        smtpGewijz = True
     End Sub
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         VerwijderSmtpItem(ComboBox4.Text)
@@ -511,7 +511,7 @@ Partial Public Class Dialog1
         ' Cleared fields fall back to port 25 and no secure connection.
         TextBox17.Text = "25"
         CheckBox22.Checked = False
-        geWijz3 = True
+        smtpGewijz = True
     End Sub
     Private Sub VerwijderSmtpItem(ByVal nM As String)
         For Each bU As String In gewoneSmtpServer
@@ -574,7 +574,7 @@ Partial Public Class Dialog1
     End Sub
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
         If geWijz Then Vastleggen()
-        If geWijz2 OrElse geWijz3 Then
+        If algGewijz OrElse smtpGewijz Then
             ' algemene instellingen; Register(2) van het hoofdvenster schrijft ze weg
             emailDataAlleenMetControl = CheckBox10.Checked
             leesBevAan = CheckBox11.Checked
@@ -590,7 +590,7 @@ Partial Public Class Dialog1
             ingestGewSmtpServer = ComboBox4.Text
         End If
         ' de lijst met gewone smtp-servers, zoals Register(1) van het hoofdvenster ze inleest
-        If geWijz3 Then SaveSetting(Application.ProductName, "SysServers", "SysForm", Join(gewoneSmtpServer.ToArray, Chr(28)))
+        If smtpGewijz Then SaveSetting(Application.ProductName, "SysServers", "SysForm", Join(gewoneSmtpServer.ToArray, Chr(28)))
         KlaarzettenDefaultSmtp()
         DialogResult = DialogResult.OK
         Close()
