@@ -95,10 +95,10 @@ Public Class SMTP
                     If Len(s) <> 0 Then
                         ' The limit of 2 keeps any further commas inside the content ID.
                         Dim str() As String = Split(s, ",", 2)
-                        Dim aantalpunten() As String = Split(str(0), ".")
+                        Dim naamDelen() As String = Split(str(0), ".")
                         Dim extensie As String = ""
-                        If aantalpunten.Count > 1 Then
-                            extensie = LCase(aantalpunten(aantalpunten.Count - 1))
+                        If naamDelen.Count > 1 Then
+                            extensie = LCase(naamDelen(naamDelen.Count - 1))
                         End If
                         ' A file whose name has no dot gets an empty extension and the generic
                         ' type below.
