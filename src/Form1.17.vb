@@ -255,11 +255,11 @@ IDfileGelaten:
         ' "message-id:<a@b>" becomes "Message-ID:<a@b>".
         If msgId2 <> "" AndAlso Not msgId2.StartsWith("Message-ID:") Then msgId2 = "Message-ID:" & msgId2.Substring(11, Len(msgId2) - 11)
         afzAdres = EvtHeaderDecode(vndr, Nothing, 0, Nothing, "", Nothing, "", False, True)
-        If afzAdres <> "" Then afzAdres = LCase(IsGoedMailAdres(afzAdres))
+        If afzAdres <> "" Then afzAdres = LCase(GoedMailAdres(afzAdres))
         If afzAdres = "" Then ' from
             vndr = BlokUitStr(laatsteHeaderSB.ToString, vbCrLf & "from: ", vbCrLf, True, False, "", True, False)
             afzAdres = EvtHeaderDecode(vndr, Nothing, 0, Nothing, "", Nothing, "", False, True)
-            If afzAdres <> "" Then afzAdres = LCase(IsGoedMailAdres(afzAdres))
+            If afzAdres <> "" Then afzAdres = LCase(GoedMailAdres(afzAdres))
             If afzAdres = "" Then afzAdres = LCase(vndr)
         End If
         Dim MsgId3 As String = msgId2.Replace(" ", "").Replace(vbTab, "").Replace(vbLf, "").Replace(vbCr, "")

@@ -569,7 +569,7 @@ Partial Public Class Form1
                     ' If a current account is set and the draft's From line does not contain
                     ' its address, that account replaces the sender.
                     If curAccIdx > -1 AndAlso Not ln.Contains(accSett(1, curAccIdx)) Then
-                        ln = "From: " & IsGoedMailAdres(accSett(3, curAccIdx) & "<" & accSett(1, curAccIdx) & ">")
+                        ln = "From: " & GoedMailAdres(accSett(3, curAccIdx) & "<" & accSett(1, curAccIdx) & ">")
                     End If
                     If ln <> "" Then
                         ' Substring(6) strips "From: " and the quotes are removed, so the text

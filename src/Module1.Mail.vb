@@ -385,7 +385,7 @@ Partial Module Module1
     ''' <summary>
     ''' The address in its normal form ("Name" &lt;adres&gt; or adres), or "" when it is not valid.
     ''' </summary>
-    Friend Function IsGoedMailAdres(ByVal adreS As String) As String
+    Friend Function GoedMailAdres(ByVal adreS As String) As String
         Dim mA As Net.Mail.MailAddress = RijpAdres(adreS)
         Return If(mA Is Nothing, "", mA.ToString)
     End Function
