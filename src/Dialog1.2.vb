@@ -343,8 +343,7 @@ Partial Public Class Dialog1
             On Error GoTo L0
             ' An empty address is accepted without a check.
             If e_mailbox.Text = "" Then Exit Sub
-            Dim e_m As String = e_mailbox.Text
-            testMlAdres = New MailAddress(GoedMailAdres(e_m), "", Encoding.UTF8)
+            testMlAdres = New MailAddress(GoedMailAdres(e_mailbox.Text), "", Encoding.UTF8)
             If testMlAdres IsNot Nothing Then GoTo L1
 L0:
             MsgBox("E-mail address not valid...", MsgBoxStyle.Critical, "PaleMail  -  accountproperties")

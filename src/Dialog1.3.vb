@@ -458,8 +458,7 @@ Partial Public Class Dialog1
         ElseIf RadioButton2.Checked Then
             formaaT += NumericUpDown2.Value.ToString + "%;  "
         ElseIf RadioButton3.Checked Then
-            Dim tX As Integer = CInt(NumericUpDown3.Value)
-            formaaT += tX.ToString + "px;  "
+            formaaT += CInt(NumericUpDown3.Value).ToString + "px;  "
         End If
         ' positievelden
         Dim posiT As String = "background-position: "

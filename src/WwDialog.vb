@@ -469,7 +469,7 @@ Partial Public Class WwDialog
                     keySrt = "p0"
                     Call ResetHierAlles()
                 Else
-                    plktStr = Clipboard.GetFileDropList(0).ToString
+                    plktStr = Clipboard.GetFileDropList(0)
                     keySrt &= "p2"                               '"pasted file as key
                 End If
             End If
@@ -500,7 +500,7 @@ Partial Public Class WwDialog
                 Exit Sub
             ElseIf Clipboard.GetFileDropList.Count = 1 Then
                 keySrt = "p"
-                keyFilePdNm = Clipboard.GetFileDropList(0).ToString
+                keyFilePdNm = Clipboard.GetFileDropList(0)
                 Call Ingevuld(keyFilePdNm, False)
                 If e.Button = MouseButtons.Right Then
                     ' The single file's path is written back to the clipboard as text, replacing
