@@ -567,7 +567,7 @@ bijFout:
 
     Private Sub SplitRTBenWB_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles SplitRTBenWB.Paint
         Dim spC = CType(sender, SplitContainer)
-        Gradient(spC, e.Graphics, 0, 0, Color.White, accKl, spC.DisplayRectangle)
+        Gradient(spC, e.Graphics, LinearGradientMode.Horizontal, 0, Color.White, accKl, spC.DisplayRectangle)
 
     End Sub
 

@@ -66,12 +66,12 @@ Partial Module Module1
     ''' naar kl2. moDus is een LinearGradientMode (0 horizontaal, 1 verticaal, 2 en 3 diagonaal);
     ''' focuS 1..100 legt kl2 op dat percentage en loopt daarna terug naar kl1, 0 is gewoon verloop.
     ''' </summary>
-    Friend Sub Gradient(ByVal cTl As Control, ByVal g As Graphics, ByVal moDus As Integer, ByVal focuS As Integer, ByVal kl1 As Color, ByVal kl2 As Color, ByVal rcT As Rectangle,
+    Friend Sub Gradient(ByVal cTl As Control, ByVal g As Graphics, ByVal moDus As Drawing2D.LinearGradientMode, ByVal focuS As Integer, ByVal kl1 As Color, ByVal kl2 As Color, ByVal rcT As Rectangle,
                         Optional ByVal mL As Integer = 0, Optional ByVal mB As Integer = 0, Optional ByVal mR As Integer = 0, Optional ByVal mO As Integer = 0)
         If rcT.IsEmpty Then rcT = cTl.ClientRectangle
         rcT = Rectangle.FromLTRB(rcT.Left + mL, rcT.Top + mB, rcT.Right - mR, rcT.Bottom - mO)
         If rcT.Width < 1 OrElse rcT.Height < 1 Then Exit Sub
-        Using br As New System.Drawing.Drawing2D.LinearGradientBrush(rcT, kl1, kl2, CType(moDus, System.Drawing.Drawing2D.LinearGradientMode))
+        Using br As New System.Drawing.Drawing2D.LinearGradientBrush(rcT, kl1, kl2, moDus)
             If focuS > 0 Then br.SetBlendTriangularShape(Math.Min(focuS, 100) / 100.0F)
             g.FillRectangle(br, rcT)
         End Using

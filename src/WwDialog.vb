@@ -164,7 +164,7 @@ Partial Public Class WwDialog
         If Not aLb.Text = "" Then
             If aLb.Text <> "" Then
                 ' The gradient is painted first and the text drawn over it at the top left.
-                Gradient(aLb, e.Graphics, 1, 0, nwKl1, nwKl2, aLb.DisplayRectangle, 0, 0, 0, 0)     'blauwtint
+                Gradient(aLb, e.Graphics, LinearGradientMode.Vertical, 0, nwKl1, nwKl2, aLb.DisplayRectangle, 0, 0, 0, 0)     'blauwtint
                 Dim b As New System.Drawing.SolidBrush(aLb.ForeColor)
                 Try
                     e.Graphics.DrawString(aLb.Text, aLb.Font, b, New Point(0, 0))
