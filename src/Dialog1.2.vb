@@ -334,7 +334,6 @@ Partial Public Class Dialog1
         TextBox1.Leave, TextBox2.Leave, TextBox3.Leave, TextBox5.Leave, _
         TextBox6.Leave, TextBox7.Leave, TextBox8.Leave, TextBox9.Leave
 
-        Dim tb As TextBox = sender
         If sender Is TextBox1 Then
             Dim e_mailbox As TextBox = TextBox1
             Dim testMlAdres As MailAddress
@@ -435,8 +434,6 @@ L1:
             End Select
             ' Defaults are applied only while the folder name is still empty.
             If TextBox2.Text = "" Then VulServerInstellingenIn(servSettings)
-        ElseIf sender Is TextBox2 Then
-            Dim dir_naam As TextBox = TextBox2
         End If
     End Sub
 
@@ -481,9 +478,7 @@ L1:
         vbLbl.Visible = Len(txtBox.Text) = 0
         If Not inTro Then
             ' These general-preference boxes set algGewijz instead of the account flag geWijz.
-            If sender Is TextBox16 OrElse _
-                sender Is TextBox17 OrElse sender Is TextBox20 OrElse _
-                sender Is TextBox21 Then
+            If sender Is TextBox16 OrElse sender Is TextBox20 Then
                 algGewijz = True
                 Exit Sub
             End If

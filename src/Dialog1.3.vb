@@ -135,7 +135,6 @@ Partial Public Class Dialog1
     End Sub
     Private Sub ComboBoxen_TextChanged(sender As Object, e As EventArgs) Handles ComboBox2.TextChanged,
         ComboBox3.TextChanged, ComboBox4.TextChanged
-        Dim bX As ComboBox = DirectCast(sender, ComboBox)
         algGewijz = True
         If sender Is ComboBox4 Then
             Button6Instellen()
