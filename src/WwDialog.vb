@@ -86,7 +86,6 @@ Partial Public Class WwDialog
         If Not IsNothing(Me.Tag) Then
             dtypeF = Me.Tag.ToString.EndsWith("decrypt")
         End If
-        If dtypeF AndAlso Not Me.Tag.ToString.EndsWith("decrypt") Then Me.Tag = Me.Tag.ToString & "decrypt"
         Label1.Text = "Make " & IIf(dtypeF, "decryption", "encryption").ToString & "-key" & vbCrLf & vbCrLf & Label1.Text
     End Sub
 
@@ -162,16 +161,14 @@ Partial Public Class WwDialog
         ' Shared by Label7 and Label8, so sender is always a Label.
         Dim aLb As Label = sender
         If Not aLb.Text = "" Then
-            If aLb.Text <> "" Then
-                ' The gradient is painted first and the text drawn over it at the top left.
-                Gradient(aLb, e.Graphics, LinearGradientMode.Vertical, 0, nwKl1, nwKl2, aLb.DisplayRectangle, 0, 0, 0, 0)     'blauwtint
-                Dim b As New System.Drawing.SolidBrush(aLb.ForeColor)
-                Try
-                    e.Graphics.DrawString(aLb.Text, aLb.Font, b, New Point(0, 0))
-                Catch ex As Exception           'geen melding weergeven, wat je ook doet
-                End Try
-                b.Dispose()
-            End If
+            ' The gradient is painted first and the text drawn over it at the top left.
+            Gradient(aLb, e.Graphics, LinearGradientMode.Vertical, 0, nwKl1, nwKl2, aLb.DisplayRectangle, 0, 0, 0, 0)     'blauwtint
+            Dim b As New System.Drawing.SolidBrush(aLb.ForeColor)
+            Try
+                e.Graphics.DrawString(aLb.Text, aLb.Font, b, New Point(0, 0))
+            Catch ex As Exception           'geen melding weergeven, wat je ook doet
+            End Try
+            b.Dispose()
         End If
     End Sub
     '          GEBRUIK TAGS VAN TB1 voor het verzamelen van bestanden die gedragdropd werden en gepaste bestanden
@@ -248,9 +245,6 @@ Partial Public Class WwDialog
                 ' file holding only "é" is 2 bytes (5 with BOM) but gives keyLen 1.
                 Using sR As New StreamReader(kStr, True)
                     Dim keyGrootte As Long = My.Computer.FileSystem.GetFileInfo(kStr).Length
-                    Try
-                    Catch ex As Exception
-                    End Try
                     keyFilePdNm = kStr
                     keyInh = sR.ReadToEnd()
                     keyLen = Len(keyInh)
@@ -502,11 +496,9 @@ Partial Public Class WwDialog
                 keySrt = "p"
                 keyFilePdNm = Clipboard.GetFileDropList(0)
                 Call Ingevuld(keyFilePdNm, False)
-                If e.Button = MouseButtons.Right Then
-                    ' The single file's path is written back to the clipboard as text, replacing
-                    ' the file list.
-                    Clipboard.SetText(keyFilePdNm)
-                End If
+                ' The single file's path is written back to the clipboard as text, replacing
+                ' the file list.
+                Clipboard.SetText(keyFilePdNm)
             Else
                 keyInh = Clipboard.GetText
                 keyLen = Len(keyInh)
