@@ -105,9 +105,8 @@ Public Class SMTP
                         If Len(str(0).Trim) Then
                             Dim MIMEtype As String = "application/octet-stream" 'onbekend MIME type
                             Select Case extensie
-                                Case "jpg", "png", "jpeg", "ico", "cur", "bmp", "gif", "tiff", "tif"
-                                    MimeType = MimeKit.MimeTypes.GetMimeType("x." & extensie)
-                                Case "pdf", "rtf", "zip", "bz2", "ods", "odb", "odp", "odt", "odf", "doc", "docx", "xls", "xlsx", "exe"
+                                Case "jpg", "png", "jpeg", "ico", "cur", "bmp", "gif", "tiff", "tif",
+                                     "pdf", "rtf", "zip", "bz2", "ods", "odb", "odp", "odt", "odf", "doc", "docx", "xls", "xlsx", "exe"
                                     MimeType = MimeKit.MimeTypes.GetMimeType("x." & extensie)
                                 Case "html", "htm", "xml", "plain"
                                     MimeType = "text/" & If(extensie = "htm", "html", extensie)
