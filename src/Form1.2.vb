@@ -66,8 +66,4 @@ Partial Public Class Form1
         End Try
     End Sub
 
-#Region "Windows Form Designer generated code"
-
-#End Region
-
 End Class
