@@ -27,7 +27,8 @@ Partial Public Class Form1
 
 #Region " Windows Form Designer generated code "
     ''' <summary>
-    ''' These four are Private, unlike the Friend fields above, so only this class can reach them.
+    ''' These four are Private, unlike the designer's Friend fields in Form1.vb and the Designer
+    ''' files, so only this class can reach them.
     ''' Because they are WithEvents, renaming one breaks any Handles clause that names it.
     ''' </summary>
     Private WithEvents ActiefGRID As System.Windows.Forms.DataGridView
