@@ -1,10 +1,5 @@
 Partial Public Class Dialog1
     Inherits System.Windows.Forms.Form
-    ''' <summary>
-    ''' WithEvents lets Handles clauses attach to these fields. Assigning a new control to a field
-    ''' moves its handlers to the new instance. Renaming a field breaks any Handles clause that
-    ''' names it.
-    ''' </summary>
     Friend WithEvents TextBox4 As TextBox
     Friend WithEvents Label7 As Label
     Friend WithEvents TextBox12 As TextBox
@@ -26,10 +21,6 @@ Partial Public Class Dialog1
     Friend WithEvents TextBox15 As TextBox
     Friend WithEvents Label22 As Label
     Friend WithEvents Button4 As Button
-    ''' <summary>
-    ''' Value is a Decimal kept within Minimum to Maximum; setting it outside that range throws
-    ''' ArgumentOutOfRangeException.
-    ''' </summary>
     Friend WithEvents NumericUpDown1 As NumericUpDown
     Friend WithEvents Label25 As Label
     Friend WithEvents CheckBox17 As CheckBox

@@ -103,10 +103,6 @@ Partial Public Class Form1
     '############# De WB en tekst ################################
 
     '############ Achtergrond+Voorgrond kleur knop, enz. ###########################################################
-    ''' <summary>
-    ''' This field is declared As Object, so under Option Strict On it needs an explicit cast
-    ''' before any member of a control can be used on it.
-    ''' </summary>
     Private knopHover As Object
 
     '########## EventJes #########
