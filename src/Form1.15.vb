@@ -18,12 +18,12 @@ Partial Public Class Form1
     '-------------------------------------------------------------- TOP
     Public Sub DataOverdracht(ByVal deData As String)
 
-        kopRtf = Regex.Unescape(deData)
-        MsgBox("Lus DataOverdracht 5855: " + vbCrLf + vbCrLf + kopRtf)
+        htmlTxt = Regex.Unescape(deData)
+        MsgBox("Lus DataOverdracht 5855: " + vbCrLf + vbCrLf + htmlTxt)
 
         ' Only these exact lowercase tags are removed. Tags with attributes stay and make the
         ' result count as "vol".
-        rtbTxt = kopRtf.Replace(vbCrLf, "").Replace("<html>", "").Replace("</html>", "").Replace("<head>", "").Replace("</head>", "").Replace("<title>", "").Replace("</title>", "").Replace("<body>", "").Replace("</body>", "").Replace("<span>", "").Replace("</span>", "").Replace("&nbsp;", "").Trim
+        rtbTxt = htmlTxt.Replace(vbCrLf, "").Replace("<html>", "").Replace("</html>", "").Replace("<head>", "").Replace("</head>", "").Replace("<title>", "").Replace("</title>", "").Replace("<body>", "").Replace("</body>", "").Replace("<span>", "").Replace("</span>", "").Replace("&nbsp;", "").Trim
         ' rtbTxt keeps only a marker: "leeg" when nothing but markup and spaces remains, otherwise
         ' "vol".
         If rtbTxt = "" Then

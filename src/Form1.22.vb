@@ -61,22 +61,22 @@ Partial Public Class Form1
             StatusLblExtra.Text = " ...concept is being encrypted and saved... "
         End If
 
-        kopRtf = ""
+        htmlTxt = ""
         rtbTxt = ""
 
         ' ExecuteScriptAsync returns the result JSON-encoded; Regex.Unescape turns its escape
         ' sequences back into characters.
-        kopRtf = Regex.Unescape(Await WB.CoreWebView2.ExecuteScriptAsync("CKEDITOR.instances.editor1.getData()"))
+        htmlTxt = Regex.Unescape(Await WB.CoreWebView2.ExecuteScriptAsync("CKEDITOR.instances.editor1.getData()"))
 
-        While kopRtf = ""
+        While htmlTxt = ""
             Thread.Sleep(20)
             Application.DoEvents()
         End While
 
-        ' Strips the JSON quotes that Regex.Unescape leaves (kopRtf keeps them), wrapper tags and
+        ' Strips the JSON quotes that Regex.Unescape leaves (htmlTxt keeps them), wrapper tags and
         ' non-breaking spaces so a body of markup only counts as empty.
         ' For example, "<body><span>&nbsp;</span></body>" with its quotes becomes "" and yields "leeg".
-        rtbTxt = kopRtf.Trim(""""c).Replace(vbCrLf, "").Replace("<html>", "").Replace("</html>", "").Replace("<head>", "").Replace("</head>", "").Replace("<title>", "").Replace("</title>", "").Replace("<body>", "").Replace("</body>", "").Replace("<span>", "").Replace("</span>", "").Replace("&nbsp;", "").Trim()
+        rtbTxt = htmlTxt.Trim(""""c).Replace(vbCrLf, "").Replace("<html>", "").Replace("</html>", "").Replace("<head>", "").Replace("</head>", "").Replace("<title>", "").Replace("</title>", "").Replace("<body>", "").Replace("</body>", "").Replace("<span>", "").Replace("</span>", "").Replace("&nbsp;", "").Trim()
         If rtbTxt = "" Then
             rtbTxt = "leeg"
         Else
@@ -136,7 +136,7 @@ Partial Public Class Form1
         Catch ex As Exception
         End Try
 
-        strBody = kopRtf
+        strBody = htmlTxt
         strDisc = ""
         ' MailAddress throws FormatException when FromList.Text is not a valid address.
         absFrom = New MailAddress(FromList.Text)

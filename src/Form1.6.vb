@@ -19,74 +19,74 @@ Partial Public Class Form1
         Dim bericht As EmailItem = mM.MessageBody
         Dim alternatieven As List(Of EmailItem) = mM.AlternateViews
 
-        kopRtf = "<html>" + vbCrLf
-        kopRtf += Space(4) + "<head>" + vbCrLf
-        kopRtf += Space(8) + "<title>PaleMail print</title>" + vbCrLf
-        kopRtf += Space(8) + "<style type=""text/css"">" + vbCrLf
-        kopRtf += Space(12) + "a:link  {" + vbCrLf
-        kopRtf += Space(12) + "text-decoration: underline" + vbCrLf
-        kopRtf += Space(12) + "color: #00ccff  }" + vbCrLf
-        kopRtf += Space(12) + "a:visited  {" + vbCrLf
-        kopRtf += Space(12) + "text-decoration: underline" + vbCrLf
-        kopRtf += Space(12) + "color: #00ccff  }" + vbCrLf
-        kopRtf += Space(12) + "a:hover  {" + vbCrLf
-        kopRtf += Space(12) + "text-decoration: underline;" + vbCrLf
-        kopRtf += Space(12) + "color: #ff1dce  }" + vbCrLf
-        kopRtf += Space(12) + "a:active  {" + vbCrLf
-        kopRtf += Space(12) + "text-decoration: underline;" + vbCrLf
-        kopRtf += Space(12) + "color: #ff1dce  }" + vbCrLf
+        htmlTxt = "<html>" + vbCrLf
+        htmlTxt += Space(4) + "<head>" + vbCrLf
+        htmlTxt += Space(8) + "<title>PaleMail print</title>" + vbCrLf
+        htmlTxt += Space(8) + "<style type=""text/css"">" + vbCrLf
+        htmlTxt += Space(12) + "a:link  {" + vbCrLf
+        htmlTxt += Space(12) + "text-decoration: underline" + vbCrLf
+        htmlTxt += Space(12) + "color: #00ccff  }" + vbCrLf
+        htmlTxt += Space(12) + "a:visited  {" + vbCrLf
+        htmlTxt += Space(12) + "text-decoration: underline" + vbCrLf
+        htmlTxt += Space(12) + "color: #00ccff  }" + vbCrLf
+        htmlTxt += Space(12) + "a:hover  {" + vbCrLf
+        htmlTxt += Space(12) + "text-decoration: underline;" + vbCrLf
+        htmlTxt += Space(12) + "color: #ff1dce  }" + vbCrLf
+        htmlTxt += Space(12) + "a:active  {" + vbCrLf
+        htmlTxt += Space(12) + "text-decoration: underline;" + vbCrLf
+        htmlTxt += Space(12) + "color: #ff1dce  }" + vbCrLf
         If mM.GrRgl.atMelding = "" Then
-            kopRtf += Space(8) + "</style>" + vbCrLf
-            kopRtf += kopStijl + vbCrLf
+            htmlTxt += Space(8) + "</style>" + vbCrLf
+            htmlTxt += kopStijl + vbCrLf
         Else
-            kopRtf += Space(12) + "a.PaleAttachmentLink:link  {" + vbCrLf
-            kopRtf += Space(12) + "text-decoration: underline" + vbCrLf
-            kopRtf += Space(12) + "color: #1d90ff  }" + vbCrLf
-            kopRtf += Space(12) + "a.PaleAttachmentLink:visited  {" + vbCrLf
-            kopRtf += Space(12) + "text-decoration: underline" + vbCrLf
-            kopRtf += Space(12) + "color: #1d90ff  }" + vbCrLf
-            kopRtf += Space(12) + "a.PaleAttachmentLink:hover  {" + vbCrLf
-            kopRtf += Space(12) + "text-decoration: underline;" + vbCrLf
-            kopRtf += Space(12) + "color: #ff8c00  }" + vbCrLf
-            kopRtf += Space(12) + "a.PaleAttachmentLink:active  {" + vbCrLf
-            kopRtf += Space(12) + "text-decoration: underline;" + vbCrLf
-            kopRtf += Space(12) + "color: #ff8c00  }" + vbCrLf
+            htmlTxt += Space(12) + "a.PaleAttachmentLink:link  {" + vbCrLf
+            htmlTxt += Space(12) + "text-decoration: underline" + vbCrLf
+            htmlTxt += Space(12) + "color: #1d90ff  }" + vbCrLf
+            htmlTxt += Space(12) + "a.PaleAttachmentLink:visited  {" + vbCrLf
+            htmlTxt += Space(12) + "text-decoration: underline" + vbCrLf
+            htmlTxt += Space(12) + "color: #1d90ff  }" + vbCrLf
+            htmlTxt += Space(12) + "a.PaleAttachmentLink:hover  {" + vbCrLf
+            htmlTxt += Space(12) + "text-decoration: underline;" + vbCrLf
+            htmlTxt += Space(12) + "color: #ff8c00  }" + vbCrLf
+            htmlTxt += Space(12) + "a.PaleAttachmentLink:active  {" + vbCrLf
+            htmlTxt += Space(12) + "text-decoration: underline;" + vbCrLf
+            htmlTxt += Space(12) + "color: #ff8c00  }" + vbCrLf
 
-            kopRtf += Space(8) + "</style>" + vbCrLf
-            kopRtf += kopStijl
-            kopRtf += Space(8) + "<script type=""text/javascript"">" + vbCrLf
-            kopRtf += Space(12) + "function tonen()   {" + vbCrLf
-            kopRtf += Space(12) + "  varlAct = "":over""  ;" + vbCrLf
-            kopRtf += Space(12) + "  varid = event.target.id+varlAct  ;" + vbCrLf
-            kopRtf += Space(12) + "}" + vbCrLf
-            kopRtf += Space(12) + "function downen()   {" + vbCrLf
-            kopRtf += Space(12) + "  varlAct = "":down""  ;" + vbCrLf
-            kopRtf += Space(12) + "  varid = event.target.id+varlAct  ;" + vbCrLf
-            kopRtf += Space(12) + "}" + vbCrLf
-            kopRtf += Space(12) + "function uppen()   {" + vbCrLf
-            kopRtf += Space(12) + "  varlAct = "":upup""  ;" + vbCrLf
-            kopRtf += Space(12) + "  varid = event.target.id+varlAct  ;" + vbCrLf
-            kopRtf += Space(12) + "}" + vbCrLf
-            kopRtf += Space(12) + "function ontfocus()   {" + vbCrLf
-            kopRtf += Space(12) + "  varlAct = "":ouut""  ;" + vbCrLf
-            kopRtf += Space(12) + "  varid = document.activeElement.id+varlAct  ;" + vbCrLf
-            kopRtf += Space(16) + "  { document.getElementById(varid).blur();  }" + vbCrLf
-            kopRtf += Space(12) + "}" + vbCrLf
-            kopRtf += Space(8) + "</script>" + vbCrLf
+            htmlTxt += Space(8) + "</style>" + vbCrLf
+            htmlTxt += kopStijl
+            htmlTxt += Space(8) + "<script type=""text/javascript"">" + vbCrLf
+            htmlTxt += Space(12) + "function tonen()   {" + vbCrLf
+            htmlTxt += Space(12) + "  varlAct = "":over""  ;" + vbCrLf
+            htmlTxt += Space(12) + "  varid = event.target.id+varlAct  ;" + vbCrLf
+            htmlTxt += Space(12) + "}" + vbCrLf
+            htmlTxt += Space(12) + "function downen()   {" + vbCrLf
+            htmlTxt += Space(12) + "  varlAct = "":down""  ;" + vbCrLf
+            htmlTxt += Space(12) + "  varid = event.target.id+varlAct  ;" + vbCrLf
+            htmlTxt += Space(12) + "}" + vbCrLf
+            htmlTxt += Space(12) + "function uppen()   {" + vbCrLf
+            htmlTxt += Space(12) + "  varlAct = "":upup""  ;" + vbCrLf
+            htmlTxt += Space(12) + "  varid = event.target.id+varlAct  ;" + vbCrLf
+            htmlTxt += Space(12) + "}" + vbCrLf
+            htmlTxt += Space(12) + "function ontfocus()   {" + vbCrLf
+            htmlTxt += Space(12) + "  varlAct = "":ouut""  ;" + vbCrLf
+            htmlTxt += Space(12) + "  varid = document.activeElement.id+varlAct  ;" + vbCrLf
+            htmlTxt += Space(16) + "  { document.getElementById(varid).blur();  }" + vbCrLf
+            htmlTxt += Space(12) + "}" + vbCrLf
+            htmlTxt += Space(8) + "</script>" + vbCrLf
         End If
 
-        kopRtf += Space(4) + "</head>" + vbCrLf
-        kopRtf += Space(4) + "<body>" + vbCrLf
-        kopRtf += Space(4) + "<section id=""" + heleId + """>"
-        kopRtf += Space(8) + "<div style=""text-align:left; font-family:tahoma; font-size:10pt; font-size-adjust:none; font-stretch:normal; font-color:black"">" + vbCrLf
+        htmlTxt += Space(4) + "</head>" + vbCrLf
+        htmlTxt += Space(4) + "<body>" + vbCrLf
+        htmlTxt += Space(4) + "<section id=""" + heleId + """>"
+        htmlTxt += Space(8) + "<div style=""text-align:left; font-family:tahoma; font-size:10pt; font-size-adjust:none; font-stretch:normal; font-color:black"">" + vbCrLf
 
         If Not BW.CancellationPending Then
 
             If Len(mM.GrRgl.FromData) <> 0 Then
-                kopRtf += Space(8) + "<b>From: </b>  " + System.Net.WebUtility.HtmlEncode(mM.GrRgl.FromData)
+                htmlTxt += Space(8) + "<b>From: </b>  " + System.Net.WebUtility.HtmlEncode(mM.GrRgl.FromData)
                 NaarAdresBron(mM.GrRgl.FromData)
-                If Len(mM.OrgData) <> 0 Then kopRtf += "<br />(" + System.Net.WebUtility.HtmlEncode(mM.OrgData) + ")"
-                kopRtf += "<br />" + vbCrLf
+                If Len(mM.OrgData) <> 0 Then htmlTxt += "<br />(" + System.Net.WebUtility.HtmlEncode(mM.OrgData) + ")"
+                htmlTxt += "<br />" + vbCrLf
             End If
 
             If Len(mM.GrRgl.DateData) <> 0 Then
@@ -94,11 +94,11 @@ Partial Public Class Form1
                 sent = "Sent: "
                 If mM.GrRgl.FileNmData.EndsWith("_paleconcept.eml") Then sent = "Concept: "
                 Try
-                    kopRtf += Space(8) + "<b>" + sent + "</b>  " + Format(CDate(mM.GrRgl.DateData), "dddd d MMMM yyyy  H:mm ")
+                    htmlTxt += Space(8) + "<b>" + sent + "</b>  " + Format(CDate(mM.GrRgl.DateData), "dddd d MMMM yyyy  H:mm ")
                 Catch ex As Exception
                 End Try
                 If Len(mM.GrRgl.PrioData) <> 0 AndAlso Not LCase(mM.GrRgl.PrioData).Contains("normal") Then
-                    kopRtf += " &nbsp; <font style=""background-color: #ffff00"">" + " (prio " + mM.GrRgl.PrioData + ")</font>"
+                    htmlTxt += " &nbsp; <font style=""background-color: #ffff00"">" + " (prio " + mM.GrRgl.PrioData + ")</font>"
                 End If
                 If Len(mM.GrRgl.NotifData) <> 0 Then
                     Dim notifRegels() As String = Split(mM.GrRgl.NotifData, "  -  ")
@@ -135,32 +135,32 @@ Partial Public Class Form1
                         Catch ex As Exception
                         End Try
                     Next
-                    kopRtf += "<br />" + notifHtml
+                    htmlTxt += "<br />" + notifHtml
                 End If
-                kopRtf += "<br />" + vbCrLf
+                htmlTxt += "<br />" + vbCrLf
             End If
 
             If mM.GrRgl.ToData = "" AndAlso mM.CcData = "" Then mM.GrRgl.ToData = "undisclosed recipient(s)"
 
             If Len(mM.GrRgl.ToData) <> 0 Then
-                kopRtf += Space(8) + "<b>To: </b>  " + System.Net.WebUtility.HtmlEncode(mM.GrRgl.ToData) + "<br />" + vbCrLf
+                htmlTxt += Space(8) + "<b>To: </b>  " + System.Net.WebUtility.HtmlEncode(mM.GrRgl.ToData) + "<br />" + vbCrLf
                 NaarAdresBron(mM.GrRgl.ToData)
             End If
             If Len(mM.CcData) <> 0 Then
-                kopRtf += Space(8) + "<b>Cc: </b>  " + System.Net.WebUtility.HtmlEncode(mM.CcData) + "<br />" + vbCrLf
+                htmlTxt += Space(8) + "<b>Cc: </b>  " + System.Net.WebUtility.HtmlEncode(mM.CcData) + "<br />" + vbCrLf
                 NaarAdresBron(mM.CcData)
             End If
-            If Len(mM.GrRgl.SubjectData) <> 0 Then kopRtf += Space(8) + "<b>Subject: </b>  " + System.Net.WebUtility.HtmlEncode(mM.GrRgl.SubjectData) + "<br />" + vbCrLf
+            If Len(mM.GrRgl.SubjectData) <> 0 Then htmlTxt += Space(8) + "<b>Subject: </b>  " + System.Net.WebUtility.HtmlEncode(mM.GrRgl.SubjectData) + "<br />" + vbCrLf
             Dim mI As Integer = 0
             For Each bijlage As EmailItem In bijlagen
                 If bijlage.ContentIsFile Then
                     mI += 1
-                    If mI = 1 Then kopRtf += Space(24) + "<ul style=""list-style-type:none;color:#ff8c00;padding:6;border:dotted;border-width:1"" >" + vbCrLf
+                    If mI = 1 Then htmlTxt += Space(24) + "<ul style=""list-style-type:none;color:#ff8c00;padding:6;border:dotted;border-width:1"" >" + vbCrLf
                     Dim bijlageNaamHtml As String = System.Net.WebUtility.HtmlEncode(bijlage.ContentFileName)
                     If mM.GrRgl.FileNmData.EndsWith("_paleconcept.eml") Then
-                        kopRtf += Space(28) + "<li> attachment " + CStr(mI) + " : &nbsp; <font color=""#1d90ff"">" + bijlageNaamHtml + " &nbsp; </font>" + vbCrLf + Space(28) + "</li>" + vbCrLf
+                        htmlTxt += Space(28) + "<li> attachment " + CStr(mI) + " : &nbsp; <font color=""#1d90ff"">" + bijlageNaamHtml + " &nbsp; </font>" + vbCrLf + Space(28) + "</li>" + vbCrLf
                     Else
-                        kopRtf += Space(28) + "<li> attachment " + CStr(mI) + " : &nbsp; <a class=""PaleAttachmentLink""; " +
+                        htmlTxt += Space(28) + "<li> attachment " + CStr(mI) + " : &nbsp; <a class=""PaleAttachmentLink""; " +
                            "id=""AttachmentLink:" + bijlageNaamHtml + """; href=""#"" draggable=""False""; " +
                            "onMouseOver=""tonen()""; onMouseDown=""downen()""; onMouseUp=""uppen()""; onMouseOut=""ontfocus()""; >" +
                            bijlageNaamHtml + " &nbsp; " + FileGrootte(bijlage.ContentBytes, False) + "</a>" + vbCrLf + Space(28) + "</li>" + vbCrLf
@@ -168,10 +168,10 @@ Partial Public Class Form1
                 End If
 
             Next
-            If mI > 0 Then kopRtf += Space(24) + "</ul>" + vbCrLf
-            kopRtf += Space(8) + "<br />" + vbCrLf
-            kopRtf += Space(8) + "</div>" + vbCrLf
-            If Len(kopRtf) > -1 Then
+            If mI > 0 Then htmlTxt += Space(24) + "</ul>" + vbCrLf
+            htmlTxt += Space(8) + "<br />" + vbCrLf
+            htmlTxt += Space(8) + "</div>" + vbCrLf
+            If Len(htmlTxt) > -1 Then
                 rtbTxt += vbCrLf + vbCrLf + vbCrLf
                 rtbTxt += "==================================" & vbCrLf
                 rtbTxt += vbTab + vbTab + "e-mail data" + vbCrLf
@@ -254,19 +254,19 @@ Partial Public Class Form1
                 If Not mM.HtmlAan Then
                     mM.HtmlStrMetKop = TekstNaarHtml(System.Net.WebUtility.HtmlEncode(contentTxt), "Microsoft sans serif", 10.0F, "00000")
                     If versleuteldHtml <> "" Then mM.HtmlStrMetKop = versleuteldHtml
-                    mM.HtmlStrMetKop = kopRtf + vbCrLf + "<section id=""" + bodyId + """>" + mM.HtmlStrMetKop + "</section></section>" + vbCrLf
+                    mM.HtmlStrMetKop = htmlTxt + vbCrLf + "<section id=""" + bodyId + """>" + mM.HtmlStrMetKop + "</section></section>" + vbCrLf
                     mM.HtmlAan = True
                 Else
                     If versleuteldHtml <> "" Then mM.HtmlStr = versleuteldHtml
 
-                    mM.HtmlStrMetKop = kopRtf + vbCrLf + bodyHtml + Space(8) + "</section>" + vbCrLf
+                    mM.HtmlStrMetKop = htmlTxt + vbCrLf + bodyHtml + Space(8) + "</section>" + vbCrLf
                 End If
                 mM.HtmlStrMetKop += Space(4) + "</body>" + vbCrLf
                 mM.HtmlStrMetKop += "</html>" + vbCrLf
                 mM.HtmlStrMetKop = HtmlDecode(mM.HtmlStrMetKop)
                 rtbTxt = contentTxt + vbCrLf + "--------------------------------------------------------------------------------------" + vbCrLf + rtbTxt
                 mM.PlainText = rtbTxt
-                kopRtf = ""
+                htmlTxt = ""
                 rtbTxt = ""
                 alternatieven = Nothing : bijlagen = Nothing : bericht = Nothing
             End If

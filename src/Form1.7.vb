@@ -591,7 +591,7 @@ Partial Public Class Form1
     End Sub
     Private Sub ClearMail()
 
-        kopRtf = ""
+        htmlTxt = ""
         RTBsys.Clear()
         rtbTxt = ""
         RTBsys.Rtf = ""

@@ -113,7 +113,7 @@ Partial Public Class Form1
     '########## einde EventJes #########
 
     Private fTb, aTb As TextBox
-    Private rtbTxt, kopRtf As String, contentTxt As String
+    Private rtbTxt, htmlTxt As String, contentTxt As String
     '###########################################################################
     Private gridSchrijven As Boolean
     Private bKl, fKl As Color
