@@ -5,7 +5,7 @@ Partial Module Module1
     ''' Reads every account from the settings into accSett. Account n (1-based) is the settings
     ''' section "SysAccountn", one key per field "0" to "29", as Dialog1's Vastleggen fills them;
     ''' field 0 holds the number itself, so the accounts run from 1 until the first missing one.
-    ''' Column 30, the last one (UBound), holds the time of the last full check (Form1.16, 17) and
+    ''' Column 30, the last one (UBound), holds the time of the last full check (Form1.AttachList, Form1.Pop3Fetch) and
     ''' is not stored.
     ''' </summary>
     Friend Sub LeesAccountSettings()
@@ -26,7 +26,7 @@ Partial Module Module1
     ''' Writes account van (1-based, column van - 1 of accSett) away as account naar (-1: its own
     ''' place van); field 0 gets the new number. When account van does not exist (van - 1 &gt;
     ''' accUB) place naar is removed, so the last place disappears after removing an account. The
-    ''' writing is done before this returns: Form1.8 reads all accounts back right after it.
+    ''' writing is done before this returns: Form1.TreeEvents reads all accounts back right after it.
     ''' </summary>
     Friend Function SchrijfAccountWegAsync(van As Integer, naar As Integer) As Task
         If naar = -1 Then naar = van
@@ -301,7 +301,7 @@ Partial Module Module1
 
 #Region "diversen"
     ''' <summary>
-    ''' Whether registerData (Form1.13 Register) is in the old fixed-width layout that Register(2)
+    ''' Whether registerData (Form1.Register) is in the old fixed-width layout that Register(2)
     ''' writes, rather than the newer one split by Chr(28).
     ''' </summary>
     Friend Function IsOudSysteem(registerData As String) As Boolean
